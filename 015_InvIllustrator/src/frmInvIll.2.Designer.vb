@@ -1,0 +1,54 @@
+Partial Class frmInvIll
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtClAge2 As MiteTix.Controls.TextBoxNumber
+    Friend WithEvents DataGridTextBoxColumn5 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents DataGridTextBoxColumn7 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents DataGridTextBoxColumn8 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents DataGridTextBoxColumn9 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents txtClAge As MiteTix.Controls.DatePicker
+    Friend WithEvents mnuCut As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCopy As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAgentInfo As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLangauge As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPaste As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOptions As System.Windows.Forms.MenuItem
+    Friend WithEvents txtSpAge As MiteTix.Controls.DatePicker
+    Friend WithEvents chkSpDOB As MiteTix.Controls.CheckBox
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents Datagrid1 As System.Windows.Forms.DataGrid
+    Private WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Private WithEvents DataGridTextBoxColumn1 As System.Windows.Forms.DataGridTextBoxColumn
+    Private WithEvents DataGridTextBoxColumn2 As System.Windows.Forms.DataGridTextBoxColumn
+    Private WithEvents DataGridTextBoxColumn3 As System.Windows.Forms.DataGridTextBoxColumn
+    Private WithEvents DataGridTextBoxColumn4 As System.Windows.Forms.DataGridTextBoxColumn
+    Private WithEvents DataGridTextBoxColumn6 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents mnuImport As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExport As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileSep3 As System.Windows.Forms.MenuItem
+    Friend WithEvents OpenCase2 As OpenCase.OpenCase
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents lblAccumulationProduct As MiteTix.Controls.Label
+    Friend WithEvents lblPayoutProduct As MiteTix.Controls.Label
+    Friend WithEvents lblDepositStartDate As MiteTix.Controls.Label
+    Friend WithEvents lblIncomeStartDate As MiteTix.Controls.Label
+    Friend WithEvents dpDepositStartDate As MiteTix.Controls.DatePicker2
+    Friend WithEvents dpIncomeStartDate As MiteTix.Controls.DatePicker2
+    Friend WithEvents txtLumpSumDepositMonth As MiteTix.Controls.TextBoxString
+    Friend WithEvents txtLumpSumPayoutMonth As MiteTix.Controls.TextBoxString
+    Friend WithEvents dpIllustrationDate As MiteTix.Controls.DatePicker2
+    Friend WithEvents mnuUserGuide As System.Windows.Forms.MenuItem
+    Friend WithEvents lblAgeFootNote As System.Windows.Forms.Label
+    Friend WithEvents txtIncAtAgeForCalc As MiteTix.Controls.TextBoxNumber
+    Friend WithEvents mnuDefaults As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultOpen1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultOpen2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultOpen3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultSave1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultSave2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDefaultSave3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFactory1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFactory2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFactory3 As System.Windows.Forms.MenuItem
+End Class

@@ -1,0 +1,811 @@
+using System;
+using System.Collections;
+using System.IO;
+using System.Runtime.Serialization;
+using System.Runtime.Serialization.Formatters.Soap;
+using System.Runtime.Serialization.Formatters.Binary;
+using System.Data;
+using System.Data.OleDb;
+using System.Threading;
+using System.Xml.Serialization;
+
+namespace MiteTix.Utilities 
+{
+	public class QuoteSave 
+	{
+		public string descritpion;
+		public string XMLLanguage;
+		public string XMLVersion;
+		public SortedList ListArray = System.Collections.Specialized.CollectionsUtil.CreateCaseInsensitiveSortedList();
+
+		public QuoteSave() 
+		{
+		}
+		public void SaveToFile(string filename, SerializeFileType saveMode)
+		{
+			// Open a file and serialize the list into it.
+			Stream stream = new FileStream(filename, FileMode.Create);
+			if (saveMode == SerializeFileType.SOAP)
+			{
+				SoapFormatter formatter = new SoapFormatter();
+				try
+				{
+					formatter.Serialize(stream, ListArray);
+				}
+				catch(SerializationException e)
+				{
+					Console.WriteLine("Failed to serialize. Reason: " + e.Message);
+					throw;
+				}
+				finally
+				{
+					stream.Close();
+				}
+			}
+			else 
+			{
+				BinaryFormatter formatter = new BinaryFormatter();
+				try
+				{
+					formatter.Serialize(stream, ListArray);
+				}
+				catch(SerializationException e)
+				{
+					Console.WriteLine("Failed to serialize. Reason: " + e.Message);
+					throw;
+				}
+				finally
+				{
+					stream.Close();
+				}
+			}
+
+		}
+		public void LoadFile(string filename, SerializeFileType saveMode)
+		{
+		
+			// Deserialize the object from the file and 
+			// assign the reference to the local variable.
+			Thread.Sleep(1000);
+			Stream stream; 
+			if (saveMode == SerializeFileType.SOAP)
+			{
+				stream = new FileStream(filename, FileMode.Open);
+				try
+				{
+					SoapFormatter formatter = new SoapFormatter();
+					ListArray = (SortedList) formatter.Deserialize(stream);
+				}
+				catch(SerializationException e)
+				{
+					Console.WriteLine("Failed to deserialize. Reason: " + e.Message);
+					throw;
+				}
+				finally
+				{
+					stream.Close();
+				}
+			}
+		
+			else 
+			{
+				stream = new FileStream(filename, FileMode.Open);
+				try
+				{
+					BinaryFormatter formatter = new BinaryFormatter();
+					ListArray = (SortedList) formatter.Deserialize(stream);}
+					catch(SerializationException e)
+				{
+					Console.WriteLine("Failed to deserialize. Reason: " + e.Message);
+					throw;
+				}
+				finally
+				{
+					stream.Close();
+				}
+			}
+		}
+
+
+		private string GetTV()  
+		{
+			
+			MemoryStream stream = new MemoryStream(10000);
+			SoapFormatter formatter = new SoapFormatter();
+			formatter.Serialize(stream, ListArray);
+
+			//read from the stream
+			byte[] cArr = stream.ToArray();
+			
+			string val = "";
+			for (int i=0; i<cArr.Length; i++)
+			{
+				if (cArr[i] > 0)
+				{
+					val = val + Convert.ToChar(cArr[i]);
+				}
+			}
+			return val;
+		}
+
+		private SortedList LoadTVx(string tempFolder, string s)  
+		{
+			byte[] cArr;
+			string tmpFile = tempFolder + "\\tmp.txt";
+			
+			cArr = new byte[s.Length];
+			
+			MemoryStream stream = new MemoryStream();
+
+			for (int i=0; i<s.Length; i++)
+			{
+				cArr[i] = Convert.ToByte(Convert.ToChar(s.Substring(i, 1)));
+				stream.WriteByte(cArr[i]);
+			}
+			stream.Flush();
+			stream.Position = 0;
+
+			SoapFormatter formatter = new SoapFormatter();
+			ListArray = (SortedList) formatter.Deserialize(stream);
+
+			return ListArray;
+		}
+		private string DotNetComapareFix(string s) 
+		{
+			string str, str2;
+			str = "<m_compareInfo xsi:null=\"1\"/>";
+			str2 = "</a1:Comparer>";
+
+			int i1, i2, i3;
+			i1 = s.IndexOf(str);
+			if (i1==-1)
+			{
+				i3 = s.IndexOf(str2);
+				s = s.Insert(i3, str);
+				i1 = s.IndexOf(str, i3+(str.Length)+(str2.Length));
+				if (i1==-1)
+				{
+					i3 = s.IndexOf(str2, i3+(str.Length)+(str2.Length));
+					s = s.Insert(i3, str);
+				}
+			}
+
+			return s;
+		}
+
+		private SortedList LoadTV(string tempFolder, string s)  
+		{
+			try 
+			{
+				s = DotNetComapareFix(s);
+			}
+			catch 
+			{
+			}
+			byte[] cArr;
+			string tmpFile = tempFolder + "\\tmp.txt";
+			//convert the string to a byte array
+			cArr = new byte[s.Length];
+
+			FileStream stream = new FileStream(tmpFile, FileMode.Create);
+
+			
+			for (int i=0; i<s.Length; i++)
+			{
+				cArr[i] = Convert.ToByte(Convert.ToChar(s.Substring(i, 1)));
+				stream.WriteByte(cArr[i]);
+			}
+			//close the stream
+			stream.Close();
+
+			Stream stream2 = new FileStream(tmpFile, FileMode.Open);
+			try
+			{
+				SoapFormatter formatter = new SoapFormatter();
+				ListArray = (SortedList) formatter.Deserialize(stream2);
+			}
+			catch(SerializationException e)
+			{
+				Console.WriteLine("Failed to deserialize. Reason: " + e.Message);
+				throw;
+			}
+			finally
+			{
+				stream2.Close();
+			}
+
+			return ListArray;
+		}
+
+
+		public void AddNewDefaultQuote(string agentClientConnectionString, string quoteConnectionString, int quoteID, string descritpion, string ClFName, string ClLName, int DOB)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+			
+			OleDbCommand cmQuote = new OleDbCommand("select * from DefaultQuote", cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			DataTable dtAuthors = new DataTable();
+			daAuthors.Fill(dtAuthors);
+
+			DataRow drAuthors = dtAuthors.NewRow();
+			
+			int agentID = GetAgentID(agentClientConnectionString);
+			int clientID=0;
+			
+			drAuthors["AgentID"] = agentID;
+			drAuthors["QuoteID"] = quoteID;
+			drAuthors["ClientID"] = clientID;
+			drAuthors["DescriptionE"] = descritpion;
+			drAuthors["DescriptionF"] = descritpion;
+			drAuthors["TV"] = GetTV();
+			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
+			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+
+			dtAuthors.Rows.Add(drAuthors);
+
+			//Auto Generate the VALUES for the insert and delete commands
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			//Commit changes to the DB.
+			daAuthors.Update(dtAuthors);
+			//Close the DB conncetion.
+			cnQuote.Close();
+		}
+
+		public void AddNewQuote(string agentClientConnectionString, string quoteConnectionString, int quoteID, string descritpion, string ClFName, string ClLName, int DOB)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+			
+			OleDbCommand cmQuote = new OleDbCommand("select * from Quote", cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			DataTable dtAuthors = new DataTable();
+			daAuthors.Fill(dtAuthors);
+
+			DataRow drAuthors = dtAuthors.NewRow();
+			
+			int agentID = GetAgentID(agentClientConnectionString);
+			int clientID = GetClientID(agentClientConnectionString, ClFName, ClLName, DOB, agentID);
+			
+			drAuthors["AgentID"] = agentID;
+			drAuthors["QuoteID"] = quoteID;
+			drAuthors["ClientID"] = clientID;
+			drAuthors["Description"] = descritpion;
+			drAuthors["TV"] = GetTV();
+			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
+			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+
+			dtAuthors.Rows.Add(drAuthors);
+
+			//Auto Generate the VALUES for the insert and delete commands
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			//Commit changes to the DB.
+			daAuthors.Update(dtAuthors);
+			//Close the DB conncetion.
+			cnQuote.Close();
+		}
+
+		public void UpdateDefaultQuote(string agentClientConnectionString, string quoteConnectionString, int quoteID, string descritpion, string ClFName, string ClLName, int DOB)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+			
+			DataTable dtAuthors = new DataTable();
+			string query = "select * from DefaultQuote where quoteId=" + quoteID.ToString();
+			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			daAuthors.Fill(dtAuthors);
+			DataRow drAuthors = dtAuthors.Rows[0];
+
+			int agentID = GetAgentID(agentClientConnectionString);
+			int clientID = 0;
+
+			drAuthors["AgentID"] = agentID;
+			drAuthors["ClientID"] = clientID;
+			if (descritpion!="a") 
+			{
+				drAuthors["DescriptionE"] = descritpion;
+				drAuthors["DescriptionF"] = descritpion;
+			}
+			drAuthors["TV"] = GetTV();
+			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+
+			//Auto Generate the VALUES for the insert and delete commands
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			//Commit changes to the DB.
+			daAuthors.Update(dtAuthors);
+			//Close the DB conncetion.
+			cnQuote.Close();
+		}
+
+		public void UpdateQuote(string agentClientConnectionString, string quoteConnectionString, int quoteID, string descritpion, string ClFName, string ClLName, int DOB)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+			
+			DataTable dtAuthors = new DataTable();
+			string query = "select * from Quote where quoteId=" + quoteID.ToString();
+			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			daAuthors.Fill(dtAuthors);
+			DataRow drAuthors = dtAuthors.Rows[0];
+
+			int agentID = GetAgentID(agentClientConnectionString);
+			int clientID = GetClientID(agentClientConnectionString, ClFName, ClLName, DOB, agentID);
+
+			drAuthors["AgentID"] = agentID;
+			drAuthors["ClientID"] = clientID;
+			drAuthors["Description"] = descritpion;
+			drAuthors["TV"] = GetTV();
+			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+
+			//Auto Generate the VALUES for the insert and delete commands
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			//Commit changes to the DB.
+			daAuthors.Update(dtAuthors);
+			//Close the DB conncetion.
+			cnQuote.Close();
+		}
+
+		public void SaveDefaultfirstToDB(string agentClientConnectionString, string quoteConnectionString, ref int quoteID, string description, string ClFName, string ClLName, int DOB)
+		{
+			if (quoteID!=0) AddfirstDefaultQuote(agentClientConnectionString, quoteConnectionString, quoteID, description, ClFName, ClLName, DOB);
+		}
+		public void AddfirstDefaultQuote(string agentClientConnectionString, string quoteConnectionString, int quoteID, string descritpion, string ClFName, string ClLName, int DOB)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+			
+			OleDbCommand cmQuote = new OleDbCommand("select * from DefaultQuote", cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			DataTable dtAuthors = new DataTable();
+			daAuthors.Fill(dtAuthors);
+
+			DataRow drAuthors = dtAuthors.NewRow();
+			
+			int agentID = GetAgentID(agentClientConnectionString);
+			int clientID=0;
+			
+			drAuthors["AgentID"] = agentID;
+			drAuthors["QuoteID"] = quoteID+1;
+			drAuthors["ClientID"] = clientID;
+			drAuthors["DescriptionE"] = descritpion;
+			drAuthors["DescriptionF"] = descritpion;
+			drAuthors["TV"] = GetTV();
+			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
+			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+
+			dtAuthors.Rows.Add(drAuthors);
+
+			//Auto Generate the VALUES for the insert and delete commands
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			//Commit changes to the DB.
+			daAuthors.Update(dtAuthors);
+			//Close the DB conncetion.
+			cnQuote.Close();
+		}
+		public void SaveDefaultToDB(string agentClientConnectionString, string quoteConnectionString, ref int quoteID, string description, string ClFName, string ClLName, int DOB)
+		{
+			if (quoteID!=0) AddNewDefaultQuote(agentClientConnectionString, quoteConnectionString, quoteID, description, ClFName, ClLName, DOB);
+		}
+		public void SaveToDB(string agentClientConnectionString, string quoteConnectionString, ref int quoteID, string description, string ClFName, string ClLName, int DOB)
+		{
+			quoteID = GetQuoteID(quoteConnectionString, quoteID);
+			AddNewQuote(agentClientConnectionString, quoteConnectionString, quoteID, description, ClFName, ClLName, DOB);
+		}
+
+		private int GetAgentID(string agentClientConnectionString)
+		{
+			int iAgentID=0;
+			
+			OleDbConnection oCn = new OleDbConnection(agentClientConnectionString);
+			//Create the command object
+			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			
+			//Open the database
+			oCn.Open();
+
+			//Set the type of command on the server
+			m_Cmd.CommandType = CommandType.Text;
+
+			OleDbDataReader sqlReader;
+
+			string m_CmdText = " SELECT TOP 1 myKey, myValue";
+			m_CmdText = m_CmdText + " FROM LastCase";
+			m_CmdText = m_CmdText + " WHERE myKey='AgentID'";
+			
+			m_CmdText = m_CmdText + " ORDER BY myKey DESC";
+
+
+			m_Cmd.CommandText = SafeSQL(m_CmdText);
+
+			sqlReader = m_Cmd.ExecuteReader();
+			if (sqlReader.HasRows == true) 
+			{
+				sqlReader.Read();
+				iAgentID = Convert.ToInt32(sqlReader["myValue"].ToString());
+			}
+			
+			sqlReader.Close();
+			sqlReader = null;
+			
+			//Release the command object resources
+			m_Cmd.Dispose();
+			m_Cmd= null;
+			
+			//Release DB connection resources
+			oCn.Dispose();
+			oCn = null;
+
+			return iAgentID;
+		}
+
+		private int GetClientID(string agentClientConnectionString, string ClFName, string ClLName, int DOB, int agentID)
+		{
+			int clientID=0;
+			
+			OleDbConnection oCn = new OleDbConnection(agentClientConnectionString);
+			//Open the database
+			oCn.Open();
+			//Create the command object
+			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			//Set the type of command on the server
+			m_Cmd.CommandType = CommandType.Text;
+			OleDbDataReader sqlReader;
+			
+			string m_CmdText = " SELECT TOP 1 ClientId, FirstName, LastName, DateOfBirth ";
+			m_CmdText = m_CmdText + " FROM Client";
+			m_CmdText = m_CmdText + " WHERE FirstName=? ";
+			m_CmdText = m_CmdText + " AND LastName=? ";
+			m_CmdText = m_CmdText + " AND DateOfBirth=" + DOB.ToString();
+			m_CmdText = m_CmdText + " Order by ClientID";
+			m_Cmd.CommandText = m_CmdText;
+			m_Cmd.Parameters.AddWithValue("@FirstName", (object)ClFName ?? string.Empty);
+			m_Cmd.Parameters.AddWithValue("@LastName", (object)ClLName ?? string.Empty);
+
+			sqlReader = m_Cmd.ExecuteReader();
+			if (sqlReader.HasRows == true) 
+			{
+				sqlReader.Read();
+				clientID = Convert.ToInt32(sqlReader["ClientId"].ToString());
+				sqlReader.Close();
+			}
+			else
+			{
+				sqlReader.Close();
+				m_Cmd.Parameters.Clear();
+				m_CmdText = " SELECT TOP 1 * FROM Client Order by ClientID desc";
+				m_Cmd.CommandText = m_CmdText;
+				sqlReader = m_Cmd.ExecuteReader();
+				if (sqlReader.HasRows == true) 
+				{
+					sqlReader.Read();
+					clientID = Convert.ToInt32(sqlReader["ClientId"].ToString());
+				}
+				clientID = clientID + 1;
+
+				AddNewClient(agentClientConnectionString, clientID, ClFName, ClLName, DOB, agentID);
+				sqlReader.Close();
+			}
+			//Release the command object resources
+			sqlReader = null;
+			m_Cmd.Dispose();
+			m_Cmd= null;
+			//Release DB connection resources
+			oCn.Close();
+			oCn.Dispose();
+			oCn = null;
+			//return value
+			return clientID;
+		}
+
+		public void AddNewClient(string agentClientConnectionString, int clientID, string ClFName, string ClLName, int DOB, int agentID)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(agentClientConnectionString);
+			cnQuote.Open();
+
+			DataTable dtAuthors = new DataTable();
+			OleDbCommand cmQuote = new OleDbCommand("select * from Client", cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			daAuthors.Fill(dtAuthors);
+
+			DataRow drAuthors = dtAuthors.NewRow();
+			
+			drAuthors["ClientID"] = clientID;
+			drAuthors["FirstName"] = ClFName;
+			drAuthors["LastName"] = ClLName;
+			drAuthors["DateOfBirth"] = DOB;
+			drAuthors["AgentID"] = agentID;
+
+			dtAuthors.Rows.Add(drAuthors);
+
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			daAuthors.Update(dtAuthors);
+			cnQuote.Close();
+		}
+
+		private int GetQuoteID(string quoteConnectionString, int quoteID)
+		{
+			string m_CmdText;
+			int iQuoteID=0;
+			
+			OleDbConnection oCn = new OleDbConnection(quoteConnectionString);
+			//Open the database
+			oCn.Open();
+			//Create the command object
+			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			//Set the type of command on the server
+			m_Cmd.CommandType = CommandType.Text;
+			
+			m_CmdText = " SELECT TOP 1 QuoteID FROM Quote Order by QuoteID desc";
+			m_Cmd.CommandText = m_CmdText;
+			OleDbDataReader sqlReader;
+			sqlReader = m_Cmd.ExecuteReader();
+			if (sqlReader.HasRows == true) 
+			{
+				sqlReader.Read();
+				iQuoteID = Convert.ToInt32(sqlReader["QuoteID"].ToString());
+			}
+			iQuoteID = iQuoteID + 1;
+
+			//Release the command object resources
+			sqlReader = null;
+			m_Cmd.Dispose();
+			m_Cmd= null;
+			oCn.Close();
+			//Release DB connection resources
+			oCn.Dispose();
+			oCn = null;
+			//return value
+			return iQuoteID;
+		}
+
+		private string SafeSQL(string S)
+		{
+			string val = "";
+			//check for false values
+			val = S;
+			val = S.Replace("\"","\"\"");
+			return val;
+		}
+
+		public void LoadFromDB(string tempFolder, string quoteConnectionString, int quoteID)
+		{
+			if (quoteID>0)
+			{
+				GetQuote(tempFolder, quoteConnectionString, quoteID);
+			}
+		}
+		public void GetQuote(string tempFolder, string quoteConnectionString, int quoteID)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+
+			string query;
+			query = "select * from Quote WHERE QUOTEID = " + quoteID.ToString();  
+			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			DataTable dtAuthors = new DataTable(); 
+			daAuthors.Fill(dtAuthors);
+
+
+			DataRow drAuthors = dtAuthors.Rows[0];
+			descritpion = drAuthors["Description"].ToString();
+			ListArray = LoadTV(tempFolder, drAuthors["TV"].ToString()); 
+			cnQuote.Close();
+
+		}
+		public void LoadDefaultsFromDB(string tempFolder, string quoteConnectionString, int quoteID)
+		{
+			if (quoteID>0)
+			{
+				GetDefaultQuote(tempFolder, quoteConnectionString, quoteID);
+			}
+		}
+		public void GetDefaultQuote(string tempFolder, string quoteConnectionString, int quoteID)
+		{
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
+			cnQuote.Open();
+
+			string query;
+			query = "select * from DefaultQuote WHERE QUOTEID = " + quoteID.ToString();  
+			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
+			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
+			DataTable dtAuthors = new DataTable(); 
+			daAuthors.Fill(dtAuthors);
+
+
+			DataRow drAuthors = dtAuthors.Rows[0];
+			descritpion = drAuthors["DescriptionE"].ToString();
+			ListArray = LoadTV(tempFolder, drAuthors["TV"].ToString()); 
+			cnQuote.Close();
+
+		}
+
+		public void DeleteDefaultQuote(string quoteConnectiongString, int quoteID)
+		{
+
+			OleDbConnection cnQuote = new OleDbConnection(quoteConnectiongString);
+			cnQuote.Open();
+
+			string query;
+			query = "delete * from DefaultQuote WHERE QUOTEID = " + quoteID.ToString();  
+			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
+			
+			cmQuote.ExecuteNonQuery();
+			cnQuote.Close();
+
+		}
+
+
+
+		public void SaveXMLFile(string fileName)
+		{
+			ClassPlusXML classPlus = new ClassPlusXML();
+			XmlSerializer xSerializer = new XmlSerializer(classPlus.GetType());
+
+			FileStream fileStream = new FileStream(fileName, FileMode.Create);
+
+			MyForm[] myArrayForm = new MyForm[ListArray.Count];
+			MyForm myFormObject; 
+			MyControl[] myArrayControl;
+			MyControl myControlObject;
+			for (int i=0; i<ListArray.Count; i++)
+			{
+				myFormObject = new MyForm();
+				myFormObject.Name = ListArray.GetKey(i).ToString();
+
+				SortedList FormListArray = System.Collections.Specialized.CollectionsUtil.CreateCaseInsensitiveSortedList();
+				FormListArray = (SortedList)ListArray.GetByIndex(i);
+				myArrayControl = new MyControl[FormListArray.Count];
+				for (int j=0; j<FormListArray.Count; j++)
+				{
+					myControlObject = new MyControl();
+					myControlObject.Name = FormListArray.GetKey(j).ToString();
+					myControlObject.Value = FormListArray.GetByIndex(j).ToString();
+					myArrayControl[j] = myControlObject;
+				}
+				myFormObject.Controls = myArrayControl;
+				myArrayForm[i] = myFormObject;
+			}
+			classPlus= new ClassPlusXML("1.0", "English", myArrayForm);
+			xSerializer.Serialize ( fileStream, classPlus);
+			
+			fileStream.Close();
+		}
+		public void SaveAdvisorXMLFile(string fileName)
+		{
+		}
+
+		public void LoadXMLFile(string fileName)
+		{
+			ClassPlusXML classPlus = new ClassPlusXML();
+			XmlSerializer xSerializer = new XmlSerializer(classPlus.GetType());
+			SortedList FormListArray = System.Collections.Specialized.CollectionsUtil.CreateCaseInsensitiveSortedList();
+			FileStream fileStream = new FileStream(fileName, FileMode.Open);
+
+			classPlus = (ClassPlusXML) xSerializer.Deserialize ( fileStream);
+			XMLLanguage = classPlus.Language;
+			XMLVersion = classPlus.Version;
+			ListArray.Clear();
+
+			MyForm myFormObject; 
+			MyForm[] myArrayOfForm = classPlus.Forms;
+			MyControl myControlObject;
+			for (int i=0; i<myArrayOfForm.Length; i++)
+			{
+				myFormObject = myArrayOfForm[i];
+
+				FormListArray = new SortedList(); 
+				MyControl[] myArrayOfControl = myFormObject.Controls;
+				for (int j=0; j < myArrayOfControl.Length; j++)
+				{
+					myControlObject = myArrayOfControl[j];
+					FormListArray.Add (myControlObject.Name, myControlObject.Value);
+				}
+				ListArray.Add(myFormObject.Name, FormListArray);
+			}
+			fileStream.Close();
+		}
+
+
+		public void LoadXMLFileWithAdHocArray(string fileName)
+		{
+			ClassPlusXML classPlus = new ClassPlusXML();
+			XmlSerializer xSerializer = new XmlSerializer(classPlus.GetType());
+			SortedList FormListArray = System.Collections.Specialized.CollectionsUtil.CreateCaseInsensitiveSortedList();
+			FileStream fileStream = new FileStream(fileName, FileMode.Open);
+
+			classPlus = (ClassPlusXML) xSerializer.Deserialize ( fileStream);
+			XMLLanguage = classPlus.Language;
+			XMLVersion = classPlus.Version;
+			ListArray.Clear();
+
+			MyForm myFormObject; 
+			MyForm[] myArrayOfForm = classPlus.Forms;
+			MyControl myControlObject;
+			for (int i=0; i<myArrayOfForm.Length; i++)
+			{
+				myFormObject = myArrayOfForm[i];
+
+				FormListArray = new SortedList(); 
+				MyControl[] myArrayOfControl = myFormObject.Controls;
+				for (int j=0; j < myArrayOfControl.Length; j++)
+				{
+					myControlObject = myArrayOfControl[j];
+					if (myControlObject.Type == "ArrayContainer") 
+					{
+						try 
+						{
+							DataTable dt = new DataTable();
+							dt.Columns.Add("Year");
+							dt.Columns.Add("Value");
+							string[] sx;
+							sx = myControlObject.Value.Split('|');
+
+							foreach (string s in sx)
+							{
+								object[] d = new object[2];
+								d[0] = Convert.ToInt32(s.Substring(0,s.IndexOf(',')));
+								d[1] = Convert.ToDouble(s.Substring(s.IndexOf(',')+1));
+								dt.Rows.Add(d);
+							}
+							FormListArray.Add (myControlObject.Name, dt);
+						}
+						catch (Exception)
+						{
+						}
+					}
+					else 
+					{
+						FormListArray.Add (myControlObject.Name, myControlObject.Value);
+					}
+				}
+				ListArray.Add(myFormObject.Name, FormListArray);
+			}
+			fileStream.Close();
+		}
+	}
+
+	[XmlRoot("ClassPlus")] 
+	public class ClassPlusXML
+	{
+		public string Version;
+		public string Language;
+		[XmlArrayItem ("Form")]
+		public MyForm[] Forms;
+		public ClassPlusXML(){}
+		public ClassPlusXML(string version, string language, MyForm[] forms)
+		{
+			Version = version;
+			Language = language;
+			Forms = forms;
+		}
+	}
+	public class MyForm
+	{
+		[XmlAttribute ("name")]
+		public string Name;
+		[XmlArrayItem ("Control")] 
+		public MyControl[] Controls;
+		public MyForm(){}
+		public MyForm (string name, MyControl[] controls)
+		{
+			Name = name;
+			Controls = controls;
+		}
+	}
+	public class MyControl
+	{
+		public string Name;
+		public string Type;
+		public string Value;
+		public MyControl(){}
+		public MyControl (string name, string type, string value)
+		{
+			Name = name;
+			Type = type;
+			Value = value;
+		}
+	}
+}
