@@ -78,7 +78,7 @@ Partial Public Class frmInvIll
         C = CType(base, Controls.Button)
 
         If C.F1HelpMessage.Length > 0 Then
-            Dim T As New TooltipWindow
+            Dim T As New MiteTix.Controls.F1HelpWindow
             T.F1HelpMessage = C.F1HelpMessage
             ' The tooltip opens 25 pixels right of the button's top-left corner, in screen
             ' coordinates.
@@ -90,7 +90,7 @@ Partial Public Class frmInvIll
 
     Private Sub ShowTooltip(ByVal strMessage As String, ByVal pos As Point)
         If strMessage.Length > 0 Then
-            Dim T As New TooltipWindow
+            Dim T As New MiteTix.Controls.F1HelpWindow
             T.F1HelpMessage = strMessage
             T.Location = New Point(pos)
             T.Show()

@@ -6,12 +6,12 @@ Imports System.Data.OleDb
 ''' Hashtable keyed by control. It loads captions and choice lists from the database and pushes them
 ''' to the registered controls.
 ''' </summary>
-<System.Serializable(), System.ComponentModel.ProvideProperty("Language", GetType(Control))> Public Class AttributeEx
+<System.Serializable(), System.ComponentModel.ProvideProperty("Language", GetType(Control))> Public Class TitleEx
     Inherits ComponentModel.Component
     Implements ComponentModel.IExtenderProvider
     Private ds As New DataSet("Captions")
     Private ColumnName As String = "English"
-    Public formName As String
+    Public Property formName As String
 
     ''' <summary>
     ''' Values Store Language Information for Controls, if all controls has language property than, then this value unnecessary
@@ -191,6 +191,13 @@ Imports System.Data.OleDb
         myAdapter = New OleDbDataAdapter(sSQL, ConnectionStringValue)
         myTable = ds.Tables.Add("ChoiceSetsExtra")
         myAdapter.Fill(myTable)
+
+        ' Prompt messages by control, for GetPromptMsg once the file is gone.
+        sSQL = "SELECT GUIFields.[ControlName], PromptMsgs.English, PromptMsgs.French"
+        sSQL = sSQL & " FROM GUIFields INNER JOIN PromptMsgs ON GUIFields.PromptMessageID = PromptMsgs.PromptID"
+        myAdapter = New OleDbDataAdapter(sSQL, ConnectionStringValue)
+        myTable = ds.Tables.Add("Prompts")
+        myAdapter.Fill(myTable)
     End Sub
 
     ''' <summary>
@@ -303,5 +310,24 @@ Imports System.Data.OleDb
         End If
     End Sub
 
+    ''' <summary>
+    ''' The form's own caption: the Captions row loaded by GetCaptionSet whose ControlName is formName.
+    ''' </summary>
+    Public Function GetFormCaption() As String
+        If ds.Tables("Captions") Is Nothing Then Return ""
+        Dim objRows() As DataRow = ds.Tables("Captions").Select("[ControlName]='" & formName & "'")
+        If objRows.Length = 0 OrElse IsDBNull(objRows(0)(ColumnName)) Then Return ""
+        Return objRows(0)(ColumnName)
+    End Function
+
+    ''' <summary>
+    ''' The prompt message of the GUIFields row named key, in the current language, from what
+    ''' GetCaptionSet loaded.
+    ''' </summary>
+    Public Function GetPromptMsg(ByVal key As String) As String
+        Dim objRows() As DataRow = ds.Tables("Prompts").Select("[ControlName]='" & key & "'")
+        If objRows.Length = 0 OrElse IsDBNull(objRows(0)(ColumnName)) Then Return ""
+        Return objRows(0)(ColumnName)
+    End Function
 
 End Class

@@ -120,7 +120,7 @@ Friend Class BizRules
                 End If
 
                 ' CompareMethod.Text also matches the placeholder in any letter case.
-                myMsg = Replace(Expression:=myMsg, Find:="#var1", Replace:=MinimumPurchase, Compare:=CompareMethod.Text)
+                myMsg = Replace(Expression:=myMsg, Find:="#var1", Replacement:=MinimumPurchase, Compare:=CompareMethod.Text)
 
             End If
             If InStr(myMsg, "#var2") Then
@@ -132,7 +132,7 @@ Friend Class BizRules
                 ElseIf CultureString = "en-CA" Then
                     MaximumPurchase = Format(myLimit, "#,###,##0")
                 End If
-                myMsg = Replace(Expression:=myMsg, Find:="#var2", Replace:=MaximumPurchase, Compare:=CompareMethod.Text)
+                myMsg = Replace(Expression:=myMsg, Find:="#var2", Replacement:=MaximumPurchase, Compare:=CompareMethod.Text)
             End If
         End If
 

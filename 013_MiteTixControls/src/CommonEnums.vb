@@ -9,6 +9,12 @@ Public Enum NumericalTypes
     PercentRatio
     Percent100
     Monetary
+    Currency = Monetary
+    Money = Monetary
+    CanPesosOnly = Monetary
+    [Integer] = Number
+    Percent = Percent100
+    Percentage = Percent100
 End Enum
 
 Public Enum MaskedTextBoxType
@@ -16,6 +22,9 @@ Public Enum MaskedTextBoxType
     Dateformat
     PlainString
     UserDefine
+    OfficePhone
+    FullDisplay
+    PhoneNumber
 End Enum
 
 Public Enum StringTextBoxType
@@ -26,11 +35,36 @@ Public Enum StringTextBoxType
     PlainString
     Dateformat
     NumberOnly
+    Any
+    AreaCode
+    FirstName
+    FullString
+    NameString
+    NormalAlphabeticOneCaseUnderscore
+    OccupationTypesSpsLName
+    [ReadOnly]
+    SixDigits
+    Title
 End Enum
 
 Public Enum ControlType
     Regular
     System
+    None
+    TransientControl
+    UserDefined
+    Output
+    Normal
+    Standard
+    Button
+    Container
+    Currency
+    HtmlButton
+    LifeContainer
+    Numerical
+    NumericalDataEntry
+    QuestionControl
+    Text
 End Enum
 
 Public Enum DOBBehaviorType
@@ -42,6 +76,7 @@ End Enum
 Public Enum LanguageTypes
     English
     French
+    English_US = English
 End Enum
 
 Public Enum LastEventType

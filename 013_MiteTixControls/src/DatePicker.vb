@@ -754,7 +754,7 @@ Partial Public Class DatePicker
             If years >= MinAgeValue And years <= MaxAgeValue And (wdo.SelectedDate >= MinDate And wdo.SelectedDate <= MaxDate) Then
                 ' Choosing the date already held does nothing and raises no event.
                 If ValueValue <> wdo.SelectedDate Then
-                    Value = wdo.SelectedDate()
+                    Value = wdo.SelectedDate
                     AgeValue = GetAgeMonth(ValueValue, GetMonthEndDate(Today), AgeValue, AgeMonthValue)
                     SelectedDateStringValue = FormatDate(ValueValue)
                     If LanguageValue = LanguageTypes.English Then
@@ -777,7 +777,7 @@ Partial Public Class DatePicker
                 ' An out-of-range pick is still stored as Value. It is shown in ErrorForeColor
                 ' and raises ValidationFailed, not DateValueChanged.
                 If ValueValue <> wdo.SelectedDate Then
-                    Value = wdo.SelectedDate()
+                    Value = wdo.SelectedDate
                     AgeValue = GetAgeMonth(ValueValue, GetMonthEndDate(Today), AgeValue, AgeMonthValue)
                     SelectedDateStringValue = FormatDate(ValueValue)
                     If LanguageValue = LanguageTypes.English Then

@@ -27,7 +27,7 @@ Public Class F1HelpMessageEx : Inherits Component : Implements IExtenderProvider
     ''' <summary>
     ''' Matched against GUIFields.formName. Nothing is sent as an empty string.
     ''' </summary>
-    Public formName As String
+    Public Property formName As String
 
     Protected ControlF1HelpMessageValues As Hashtable = New Hashtable
     Protected ControlTypeValue As ControlType
@@ -120,11 +120,11 @@ Public Class F1HelpMessageEx : Inherits Component : Implements IExtenderProvider
 
     <Category("MiteTix"), _
     Description("Language Value")> _
-    Public Property Language() As Data.LanguageTypes
+    Public Property Language() As LanguageTypes
         Get
             Return LanguageValue
         End Get
-        Set(ByVal Value As Data.LanguageTypes)
+        Set(ByVal Value As LanguageTypes)
             LanguageValue = Value
 
             ' Any value other than English selects the French column.
@@ -321,11 +321,11 @@ Public Sub SetAutoHighlight(ByVal ctrl As Control, ByVal value As Boolean)
 
     <Category("MiteTix"), _
     Description("Auto Highlight Value")> _
-    Public Property AutoHighlight() As Data.AutoHighlightType
+    Public Property AutoHighlight() As AutoHighlightType
         Get
             Return AutoHighlightValue
         End Get
-        Set(ByVal Value As Data.AutoHighlightType)
+        Set(ByVal Value As AutoHighlightType)
             AutoHighlightValue = Value
             RefreshAllControlSettings()
         End Set

@@ -10,7 +10,7 @@ Imports MiteTix.Windows.Forms
 ''' </summary>
 <Serializable()> _
 Public Class Label : Inherits System.Windows.Forms.Label
-  Protected LanguageValue As Data.LanguageTypes = Data.LanguageTypes.English
+  Protected LanguageValue As LanguageTypes = LanguageTypes.English
   Protected AutoHighlightValue As Boolean = True
   Protected CaptionValue As String = ""
 
@@ -46,11 +46,11 @@ End Property
   <Description("Language Setting"), _
   DefaultValue(True), _
   Category("MiteTix")> _
-  Public Property Language() As Data.LanguageTypes
+  Public Property Language() As LanguageTypes
       Get
           Return LanguageValue
       End Get
-      Set(ByVal Value As Data.LanguageTypes)
+      Set(ByVal Value As LanguageTypes)
           LanguageValue = Value
       End Set
   End Property

@@ -19,7 +19,7 @@ Public Class MessageEx : Inherits Component : Implements IExtenderProvider
     Private ds As DataSet = New DataSet("Messages")
 
     Private ColumnName As String = "English"
-    Public formName As String
+    Public Property formName As String
 
     Protected ControlMessageValues As Hashtable = New Hashtable
     Protected StatusBarControlObject As System.Windows.Forms.Control
@@ -110,11 +110,11 @@ Public Class MessageEx : Inherits Component : Implements IExtenderProvider
 
     <Category("MiteTix"), _
     Description("Language Value")> _
-    Public Property Language() As Data.LanguageTypes
+    Public Property Language() As LanguageTypes
         Get
             Return LanguageValue
         End Get
-        Set(ByVal Value As Data.LanguageTypes)
+        Set(ByVal Value As LanguageTypes)
             LanguageValue = Value
 
             ' Any value other than English selects the French column.

@@ -24,3 +24,10 @@ Public Class Prompt
 #End Region
 
 End Class
+
+''' <summary>
+''' Passed to PromptControlNeeded handlers.
+''' </summary>
+Public Class PromptEventArgs
+    Inherits EventArgs
+End Class

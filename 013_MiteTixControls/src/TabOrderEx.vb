@@ -10,7 +10,7 @@ Public Class TabOrderEx
     Inherits Component
     Implements IExtenderProvider
 
-    Public formName As String
+    Public Property formName As String
     Protected TabOrderExValues As Hashtable = New Hashtable()
     Protected TabOrderSettingValue As TabOrderType
     Protected ConnectionStringValue As String

@@ -1,5 +1,5 @@
 Option Strict On
-Partial Friend Class TooltipWindow
+Partial Public Class F1HelpWindow
     Private MaxLength As Integer = 60
     Private NEW_LINE As String = Environment.NewLine
     Private SEPARATOR As String = "|"

@@ -1,4 +1,4 @@
-Partial Friend Class TooltipWindow
+Partial Public Class F1HelpWindow
     Inherits System.Windows.Forms.Form
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
