@@ -196,7 +196,7 @@ namespace RegressionManager
                 {
                     // A load failure is swallowed; the XML is still written from whatever
                     // agentData then holds.
-                    agentData.LoadFile(Agent_dat, SerializeFileType.Binary);
+                    agentData.LoadFile(Agent_dat, SerializeFileType.Soap);
                 }
                 catch (Exception exc22)
                 {
@@ -244,7 +244,7 @@ namespace RegressionManager
                 var agentData = new QuoteSave();
                 try
                 {
-                    agentData.LoadFile(Agent_dat, SerializeFileType.Binary);
+                    agentData.LoadFile(Agent_dat, SerializeFileType.Soap);
                 }
                 catch (Exception ee )
                 {

@@ -139,6 +139,8 @@ namespace DalviVan
 				m_chart1.Export(FileFormat.Metafile, msRet);
 				objBitmap = new Bitmap(msRet);
 
+				// GDI+ takes the name as it is: the callers' "\" becomes this system's separator.
+				strImageFileName = strImageFileName.Replace('\\', Path.DirectorySeparatorChar);
 				// If the name has no dot, ind is -1 and the whole name is compared, which falls
 				// through to the BMP default.
 				int ind = strImageFileName.LastIndexOf(".");
@@ -298,6 +300,7 @@ namespace DalviVan
 
 		public int RestoreCSCFile(string strCSCFileName)
 		{
+			new CSCFile.CSCFile(strCSCFileName).RestoreCSCFile();
 			return 1;
 		}
 
@@ -496,6 +499,7 @@ namespace DalviVan
 			objSeria.strSeriesLineMarkerShape = ((int)(colSeries[i].MarkerShape)).ToString();
 			objSeria.strSeriesLineMarkerSize = colSeries[i].MarkerSize.ToString();
 				objSeria.strSeriesFillColor = Convert.ToInt32(colSeries[i].Color.ToArgb()).ToString();
+				objSeria.strSeriesStacked = colSeries[i].Stacked.ToString();
 				myCSC.m_Series[i] = objSeria;
 			}
 
@@ -529,7 +533,7 @@ namespace DalviVan
 			myCSC.strChartGallery = GetGalaryStr(chart1.Gallery);
 			myCSC.strChartPointLabels = chart1.AllSeries.PointLabels.Visible.ToString();
 			myCSC.strChartFillScheme = ((int)(chart1.AllSeries.FillMode)).ToString();
-			myCSC.strChartBorder = chart1.Border.ToString();
+			myCSC.strChartBorder = chart1.AllSeries.Border.Visible.ToString();
 			myCSC.strChartBorderEffect = ((int)(chart1.AllSeries.Border.Effect)).ToString();
 			myCSC.strChartBorderColor = Convert.ToString(Convert.ToInt32(chart1.AllSeries.Border.Color.ToArgb()));
 			myCSC.strChartBorderStyle = ((int)(chart1.AllSeries.Line.Style)).ToString();
@@ -551,7 +555,7 @@ namespace DalviVan
 			}
 			myCSC.strChartCluster = chart1.View3D.Cluster.ToString();
 			myCSC.strChartThreeD = chart1.View3D.Enabled.ToString();
-			myCSC.strChartThreeDRotatedView = chart1.View3D.ToString();
+			myCSC.strChartThreeDRotatedView = chart1.View3D.Enabled.ToString();
 			myCSC.strChartThreeDRotatedViewX = chart1.View3D.AngleX.ToString();
 			myCSC.strChartThreeDRotatedViewY = chart1.View3D.AngleY.ToString();
 			myCSC.strChartFontName = chart1.Font.Name.ToString();
@@ -566,7 +570,7 @@ namespace DalviVan
 			myCSC.strLegendBoxFontName = chart1.LegendBox.Font.Name.ToString();
 			myCSC.strLegendBoxFontSize = chart1.LegendBox.Font.Size.ToString();
 			myCSC.strLegendBoxFontStyle = Convert.ToInt16(chart1.LegendBox.Font.Style).ToString();
-			myCSC.strAxesYGrid = chart1.AxisY.Grids.Minor.Visible.ToString();
+			myCSC.strAxesYGrid = chart1.AxisY.Grids.Major.Visible.ToString();
 			myCSC.strAxesYTickMark = ((int)(chart1.AxisY.Grids.Major.TickMark)).ToString();
 			myCSC.strAxesYColor = Convert.ToInt32(chart1.AxisY.Grids.Major.Line.Color.ToArgb()).ToString();
 			myCSC.strAxesYStyle = ((int)(chart1.AxisY.Grids.Major.Line.Style)).ToString();
@@ -580,7 +584,7 @@ namespace DalviVan
 			myCSC.strAxesYLabelsFontName = chart1.AxisY.Font.Name.ToString();
 			myCSC.strAxesYLabelsFontSize = chart1.AxisY.Font.Size.ToString();
 			myCSC.strAxesYLabelsFontStyle = Convert.ToInt16(chart1.AxisY.Font.Style).ToString();
-			myCSC.strAxesXGrid = chart1.AxisX.Grids.Minor.Visible.ToString();
+			myCSC.strAxesXGrid = chart1.AxisX.Grids.Major.Visible.ToString();
 			myCSC.strAxesXVerticalLabels = chart1.AxisX.LabelAngle.ToString();
 			myCSC.strAxesXStaggered = chart1.AxisX.Staggered.ToString();
 			myCSC.strAxesXLabelsFontName = chart1.AxisX.Font.Name.ToString();

@@ -25,7 +25,7 @@ namespace MiteTix.Utilities
 		{
 			// Open a file and serialize the list into it.
 			Stream stream = new FileStream(filename, FileMode.Create);
-			if (saveMode == SerializeFileType.SOAP)
+			if (saveMode == SerializeFileType.Soap)
 			{
 				SoapFormatter formatter = new SoapFormatter();
 				try
@@ -68,7 +68,7 @@ namespace MiteTix.Utilities
 			// assign the reference to the local variable.
 			Thread.Sleep(1000);
 			Stream stream; 
-			if (saveMode == SerializeFileType.SOAP)
+			if (saveMode == SerializeFileType.Soap)
 			{
 				stream = new FileStream(filename, FileMode.Open);
 				try

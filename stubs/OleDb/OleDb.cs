@@ -51,7 +51,7 @@ namespace System.Data.OleDb
         }
     }
 
-    public class OleDbConnection
+    internal class OleDbConnection
     {
         internal SqliteConnection Inner = new SqliteConnection();
 
@@ -80,7 +80,7 @@ namespace System.Data.OleDb
         public void Dispose() { Inner.Dispose(); }
     }
 
-    public class OleDbCommand
+    internal class OleDbCommand
     {
         internal SqliteCommand Inner = new SqliteCommand();
         internal OleDbConnection Connection;
@@ -107,7 +107,8 @@ namespace System.Data.OleDb
             set { Inner.CommandType = value; }
         }
 
-        // OLE DB binds ? by position: SQLite binds parameters whose names are not in the SQL the same way.
+        // OLE DB binds ? by position: SQLite binds parameters whose names are not in the SQL the same way
+        // (a name given twice replaces the first; the callers give each name once).
         public SqliteParameterCollection Parameters { get { return Inner.Parameters; } }
 
         public OleDbDataReader ExecuteReader() { return new OleDbDataReader(Inner.ExecuteReader()); }
@@ -116,7 +117,7 @@ namespace System.Data.OleDb
         public void Dispose() { Inner.Dispose(); }
     }
 
-    public class OleDbDataReader
+    internal class OleDbDataReader
     {
         private SqliteDataReader inner;
 
@@ -130,7 +131,7 @@ namespace System.Data.OleDb
         public void Close() { inner.Close(); }
     }
 
-    public class OleDbDataAdapter
+    internal class OleDbDataAdapter
     {
         internal SqliteDataAdapter Inner = new SqliteDataAdapter();
         private OleDbConnection connection;
@@ -145,7 +146,7 @@ namespace System.Data.OleDb
         public int Update(DataTable dataTable) { return connection.Use(() => Inner.Update(dataTable)); }
     }
 
-    public class OleDbCommandBuilder
+    internal class OleDbCommandBuilder
     {
         private SqliteCommandBuilder inner;
 

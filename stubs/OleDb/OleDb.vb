@@ -48,7 +48,7 @@ Namespace Global.System.Data.OleDb
 
     End Module
 
-    Public Class OleDbConnection
+    Friend Class OleDbConnection
         Friend Inner As New SqliteConnection()
         Private m_connectionString As String
 
@@ -95,7 +95,7 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    Public Class OleDbCommand
+    Friend Class OleDbCommand
         Friend Inner As New SqliteCommand()
         Friend Connection As OleDbConnection
         Private m_commandText As String
@@ -125,7 +125,8 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        ' OLE DB binds ? by position: SQLite binds parameters whose names are not in the SQL the same way.
+        ' OLE DB binds ? by position: SQLite binds parameters whose names are not in the SQL the same way
+        ' (a name given twice replaces the first; the callers give each name once).
         Public ReadOnly Property Parameters() As SqliteParameterCollection
             Get
                 Return Inner.Parameters
@@ -149,7 +150,7 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    Public Class OleDbDataReader
+    Friend Class OleDbDataReader
         Private inner As SqliteDataReader
 
         Friend Sub New(ByVal inner As SqliteDataReader)
@@ -195,7 +196,7 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    Public Class OleDbDataAdapter
+    Friend Class OleDbDataAdapter
         Friend Inner As New SqliteDataAdapter()
         Private m_selectCommand As OleDbCommand
 
@@ -231,7 +232,7 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    Public Class OleDbCommandBuilder
+    Friend Class OleDbCommandBuilder
         Private inner As SqliteCommandBuilder
 
         ' Rows are found by their key alone: SQLite keeps dates as the text it was given, so comparing
