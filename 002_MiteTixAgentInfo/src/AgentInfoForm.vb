@@ -110,7 +110,7 @@ Public Class AgentInfoForm
         ' defaults.
         Try
             Dim objQuoteSave As New QuoteSave
-            objQuoteSave.LoadFile(agentDatFile, SerializeFileType.Xml)
+            objQuoteSave.LoadFile(agentDatFile, SerializeFileType.Soap)
             myUDT.ControlList = objQuoteSave.ListArray
             myUDT.FillControls(Me)
 
@@ -189,7 +189,7 @@ Public Class AgentInfoForm
         myUDT.FillControlList(Me)
         AgentInfoList = myUDT.ControlList
         objQuoteSave.ListArray = AgentInfoList
-        objQuoteSave.SaveToFile(agentDatFile, SerializeFileType.Xml)
+        objQuoteSave.SaveToFile(agentDatFile, SerializeFileType.Soap)
     End Sub
 
     Private Sub AgentCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgentCode.TextChanged

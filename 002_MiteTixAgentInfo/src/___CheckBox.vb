@@ -74,7 +74,7 @@ Public Class frmAgentPref
         iSave.ListArray = AgentPrefList
         ' Saved as binary to match the binary LoadFile in LoadAgentPref; changing one format
         ' means changing both.
-        iSave.SaveToFile(agentPrefFile, Utilities.QuoteSave.SerializeFileType.asBinary)
+        iSave.SaveToFile(agentPrefFile, SerializeFileType.Binary)
     End Sub
     Private Sub frmAgentPref_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -102,7 +102,7 @@ Public Class frmAgentPref
         Try
             Dim iLoad As New Utilities.QuoteSave
             If System.IO.File.Exists(agentPrefFile) Then
-                iLoad.LoadFile(agentPrefFile, Utilities.QuoteSave.SerializeFileType.asBinary)
+                iLoad.LoadFile(agentPrefFile, SerializeFileType.Binary)
                 myUDT.ControlList = iLoad.ListArray
                 myUDT.FillControls(Me)
                 AgentPrefList = myUDT.ControlList

@@ -38,6 +38,7 @@ Public Class frmAgentPref
 
         InitGui()
         GetAgentPrefDataTable(CStr(Me.AgentID))
+        isNew = (myAgentPrefTable.Rows.Count = 0)
         FillPrefValue(Me.chkGoToPDF, "GoToPDF")
 
     End Sub
@@ -251,8 +252,7 @@ Public Class frmAgentPref
 
         tmpAgentPrefRow = myAgentPrefTable.NewRow
         tmpAgentPrefRow("AgentID") = Me.AgentID
-        tmpAgentPrefRow("sTag") = "GoToPDF"
-        tmpAgentPrefRow("bValue") = Me.chkGoToPDF.Checked
+        tmpAgentPrefRow("GoToPDF") = IIf(Me.chkGoToPDF.Checked, "Yes", "No")
         myAgentPrefTable.Rows.Add(tmpAgentPrefRow)
 
         UpDateLastCase("AgentID", Me.AgentID.ToString)
@@ -267,8 +267,7 @@ Public Class frmAgentPref
         If tmpAgentPrefRows.Length > 0 Then
             tmpAgentPrefRow = tmpAgentPrefRows(0)
             tmpAgentPrefRow("AgentID") = Me.AgentID
-            tmpAgentPrefRow("sTag") = "GoToPDF"
-            tmpAgentPrefRow("bValue") = Me.chkGoToPDF.Checked
+            tmpAgentPrefRow("GoToPDF") = IIf(Me.chkGoToPDF.Checked, "Yes", "No")
 
             UpDateLastCase("AgentID", Me.AgentID.ToString)
         End If
@@ -324,7 +323,7 @@ Public Class frmAgentPref
     End Function
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-
+        SaveAgentPref()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

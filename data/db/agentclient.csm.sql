@@ -7,8 +7,9 @@ CREATE TABLE Agent (AgentID INT PRIMARY KEY, AgentCode TEXT(20), AgentFName TEXT
 -- DateOfBirth is yyyymmdd; Source is the column UpdateACForSource makes sure of
 CREATE TABLE Client (ClientID INT PRIMARY KEY, FirstName TEXT(50), LastName TEXT(50), DateOfBirth INT, AgentID INT, Source TEXT(50));
 CREATE TABLE LastCase (MyKey TEXT(50) PRIMARY KEY, MyValue TEXT(50));
--- GoToPDF is read by the programs (YES/NO); sTag/bValue are written by the preferences form
-CREATE TABLE AgentPreferences (AgentID INT, sTag TEXT(50), bValue TEXT(10), GoToPDF TEXT(10));
+-- GoToPDF (YES/NO) is written by the preferences form (010) and read by the programs; the form's
+-- command builder updates the row by its key, AgentID
+CREATE TABLE AgentPreferences (AgentID INT PRIMARY KEY, sTag TEXT(50), bValue TEXT(10), GoToPDF TEXT(10));
 
 INSERT INTO Agent VALUES (1, '10234', 'Claire', 'Tremblay', 'M', 'CFP', 'Financial Advisor', '6135550142', '21',
   'claire.tremblay@example.ca', '6135550199', '', '', 'Rideau Financial Services', '240 Sparks Street', 'Suite 600', '',
