@@ -118,9 +118,8 @@ Public Class ReportEngine
                 Dim text As New StringBuilder(caption & ":")
                 For Each c As String In columns
                     For i As Integer = 0 To rd.FieldCount - 1
-                        If String.Equals(rd.GetName(i), c, StringComparison.OrdinalIgnoreCase) AndAlso Not rd.IsDBNull(i) Then
-                            text.Append(" " & Convert.ToString(rd.GetValue(i), CultureInfo.InvariantCulture).Trim)
-                        End If
+                        Dim v As String = If(rd.IsDBNull(i), "", Convert.ToString(rd.GetValue(i), CultureInfo.InvariantCulture).Trim)
+                        If String.Equals(rd.GetName(i), c, StringComparison.OrdinalIgnoreCase) AndAlso v <> "" Then text.Append(" " & v)
                     Next
                 Next
                 lines.Add(text.ToString)
