@@ -3,7 +3,7 @@ Public Class frmSpecialProv
     ''' <summary>
     ''' Parent form, read only for its portfolio allocation choice.
     ''' </summary>
-    Private f As GMWB.frmInvIll
+    Private f As frmInvIll
 
     ''' <summary>
     ''' The caller's list is kept by reference, so OK writes the values straight back into it.
@@ -182,7 +182,7 @@ Public Class frmSpecialProv
         ' Dispose closes the form without a DialogResult, so the caller reads Mybutton to see how
         ' it closed. Cancel leaves specialprov unchanged.
         Me.Mybutton = System.Windows.Forms.DialogResult.Cancel
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -190,7 +190,7 @@ Public Class frmSpecialProv
         ' Saves the control values into specialprov before Dispose destroys the controls.
         specialprov.FillControlList(Me)
         Mybutton = System.Windows.Forms.DialogResult.OK
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub txtUnlockAmount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUnlockAmount.TextChanged

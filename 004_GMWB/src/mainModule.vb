@@ -105,7 +105,7 @@ Module mainModule
                 ' isreg is True when a first argument other than sessioninv.tmp was given, and the
                 ' window then starts minimized and off the taskbar.
                 If isreg = True Then
-                    frm.ShowInTaskbar = False
+                    ' (ShowInTaskbar is left on: Load turns it on again, and under Mono that change recreates the window and raises Load twice.)
                     frm.WindowState = FormWindowState.Minimized
                 End If
                 frm.ShowDialog()
@@ -121,7 +121,7 @@ Module mainModule
             Dim strPath As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
             ' Drops the last folder of the per-user application data path to get its parent, where
             ' System.dat is read.
-            strPath = strPath.Remove(strPath.LastIndexOf("\"))
+            strPath = IO.Path.GetDirectoryName(strPath)
             ' Directory.Delete without recursion throws if the folder holds anything, and the
             ' message below is then not shown.
             Directory.Delete(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData)

@@ -651,12 +651,22 @@ Imports System.ComponentModel
 	''' alone keeps its selection. Re-enabling restores the backup only when RetainValue is
 	''' True.
 	''' </summary>
+	''' <summary>
+	''' Set while the whole form is disabled because it shows a modal dialog (Mono disables the
+	''' owner form itself); the selection is kept through it.
+	''' </summary>
+	Private disabledWithForm As Boolean
+
 	Private Sub ComboBox_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
 		If Not Me.Enabled Then
-			If (Not Me.Parent Is Nothing) AndAlso Not (Me.Parent.Enabled) Then
+			If FindForm() IsNot Nothing AndAlso Not FindForm().Enabled Then
+				disabledWithForm = True
+			ElseIf (Not Me.Parent Is Nothing) AndAlso Not (Me.Parent.Enabled) Then
 				BackupChoiceIDValue = SelectedChoiceIDValue
 				DisableAndEmpty()
 			End If
+		ElseIf disabledWithForm Then
+			disabledWithForm = False
 		Else
 			If RetainValueValue Then
 				SelectedChoiceIDValue = BackupChoiceIDValue

@@ -15,6 +15,9 @@ Public Enum NumericalTypes
     [Integer] = Number
     Percent = Percent100
     Percentage = Percent100
+    DollarValues = Monetary
+    IntegerValue = Number
+    Percentages = Percent100
 End Enum
 
 Public Enum MaskedTextBoxType
@@ -57,14 +60,17 @@ Public Enum ControlType
     Normal
     Standard
     Button
-    Container
     Currency
     HtmlButton
-    LifeContainer
     Numerical
     NumericalDataEntry
     QuestionControl
     Text
+    Control
+    Detail
+    ArrayContainer = Output ' a hidden year table the calculation reads: saved whatever its visibility
+    Container = Output ' (004) the hidden lump-sum deposit table, likewise
+    LifeContainer = Output ' (004) hidden fields the calculation reads and the lump-sum payout table, likewise
 End Enum
 
 Public Enum DOBBehaviorType
@@ -88,12 +94,14 @@ Public Enum AutoHighlightType
     AutoHighlightOn
     AutoHighlightOff
     NoControl
+    Font = AutoHighlightOn
 End Enum
 
 Public Enum TabOrderType
     Automatic
     Database
     None
+    BySequence = Database
 End Enum
 
 #End Region

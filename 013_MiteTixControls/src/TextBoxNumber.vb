@@ -1033,13 +1033,23 @@ Imports MiteTix.Misc
         lastEvent = LastEventType.Click
     End Sub
 
+    ''' <summary>
+    ''' Set while the whole form is disabled because it shows a modal dialog (Mono disables the
+    ''' owner form itself); the value is kept through it.
+    ''' </summary>
+    Private disabledWithForm As Boolean
+
     Private Sub TextBoxNumber_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
         ' if the textbox is disabled
         If Not Me.Enabled Then
+            If FindForm() IsNot Nothing AndAlso Not FindForm().Enabled Then
+                disabledWithForm = True
             ' start disable, if the parent is also disabled, empty and disable the number textbox
-            If Not Me.Parent Is Nothing AndAlso Not Me.Parent.Enabled Then
+            ElseIf Not Me.Parent Is Nothing AndAlso Not Me.Parent.Enabled Then
                 DisableAndEmpty()
             End If
+        ElseIf disabledWithForm Then
+            disabledWithForm = False
         Else ' start enable. 
             ' Re-enabling restores BackupValue only with RetainValue; otherwise the cleared or
             ' zero value stays.

@@ -747,8 +747,9 @@ Public Property [AutoHighlight]() As Boolean
 
             If Not Me.Parent Is Nothing Then
                 ' The box is cleared only when it is disabled together with its parent. Disabling
-                ' the box alone keeps its value.
-                If Me.Parent.Enabled = False Then
+                ' the box alone keeps its value, and so does a form disabled while it shows a modal
+                ' dialog (Mono disables the owner form itself).
+                If Me.Parent.Enabled = False AndAlso (FindForm() Is Nothing OrElse FindForm().Enabled) Then
                     Me.DisableAndEmpty()
                 End If
             End If

@@ -1655,7 +1655,7 @@ Public Class BizRules
 
             File.Copy(picName, newDest)
 
-            BitMap1 = New Bitmap(newDest)
+            BitMap1 = New Bitmap(newDest.Replace("\", "/"))
             pictureBox1.Image = BitMap1
             pictureBox1.Tag = newDest
         Else

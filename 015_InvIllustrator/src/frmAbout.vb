@@ -99,7 +99,7 @@ Public Class frmAbout
         ' Display the file in a PictureBox. 
         If System.IO.File.Exists(Application.StartupPath & "\" & fileToDisplay) Then
             Dim newImage As System.Drawing.Bitmap
-            newImage = New Bitmap(Application.StartupPath & "\" & fileToDisplay)
+            newImage = New Bitmap((Application.StartupPath & "\" & fileToDisplay).Replace("\", "/"))
             pictureBox1.Image = newImage
         Else
             pictureBox1.Image = Nothing

@@ -203,7 +203,7 @@ Partial Public Class frmInvIll
 
 	End Function
 
-	Public Function ReportForRegression()
+	Public Function ReportForRegression(ByVal soutputfolder As String, ByVal iquoteid As Integer)
 
 
 		CreateReportImages()
@@ -212,7 +212,7 @@ Partial Public Class frmInvIll
 		Application.DoEvents()
 
 		CollectGarbage()
-		ReportForRegression()
+		WriteCSRComp(soutputfolder, iquoteid)
 		CollectGarbage()
 
 
@@ -348,7 +348,7 @@ Partial Public Class frmInvIll
 		PermFolder = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
 
 		' PermFolder is the parent of the per-user application data folder, one level up.
-		PermFolder = PermFolder.Remove(PermFolder.LastIndexOf("\"))
+		PermFolder = PermFolder.Remove(PermFolder.LastIndexOf(Path.DirectorySeparatorChar))
 
 		' Reading CurrentUserApplicationData creates that folder, and this removes it again.
 		' Directory.Delete without recursion throws if the folder is not empty.
@@ -446,7 +446,7 @@ Partial Public Class frmInvIll
 			UserGuideFR = ConfigSetting.GetConfigValue("USERGUIDEFR")
 
 			Agent_Folder = PermFolder
-			Agent_Folder = Agent_Folder.Remove(Agent_Folder.LastIndexOf("\"))
+			Agent_Folder = Agent_Folder.Remove(Agent_Folder.LastIndexOf(Path.DirectorySeparatorChar))
 
 			Agent_Folder = Agent_Folder & "\" & System.Configuration.ConfigurationManager.AppSettings("AGENT_FOLDER")
 

@@ -20,10 +20,10 @@ Partial Public Class frmInvIll
     Private mapleConnectionString As String
     Private CalcResult(,,) As Double
     Private AgentDatFile As String
-    Private ReportList As SortedList
+    Private ReportList As New SortedList
     Private projvalueudt As UDTSortedList
     Private specialprov As UDTSortedList
-    Private GridDataTable As DataTable
+    Private GridDataTable As New DataTable
 
     Private m_wndRep As Integer
     Private objReportInstance As Object

@@ -206,7 +206,7 @@ Partial Public Class frmInvIll
     End Sub
 
     Private Sub dpIncomeStartDate_ValidationSucceeded(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dpIncomeStartDate.ValidationSucceeded
-
+        CheckIncomeStartDate()
     End Sub
 
     ''' <summary>

@@ -28,6 +28,7 @@ namespace MiteTix.Utilities
 			if (saveMode == SerializeFileType.Soap)
 			{
 				SoapFormatter formatter = new SoapFormatter();
+				DatesAsText(ListArray);
 				try
 				{
 					formatter.Serialize(stream, ListArray);
@@ -107,11 +108,24 @@ namespace MiteTix.Utilities
 		}
 
 
+		// Mono's SoapFormatter cannot read back a DateTime held in a list (an xsd:dateTime item of an
+		// object array), so dates are written as sortable text; UDTSortedList reads either form.
+		private static void DatesAsText(SortedList list)
+		{
+			for (int i = 0; i < list.Count; i++)
+			{
+				object v = list.GetByIndex(i);
+				if (v is DateTime) list.SetByIndex(i, ((DateTime)v).ToString("s"));
+				else if (v is SortedList) DatesAsText((SortedList)v);
+			}
+		}
+
 		private string GetTV()  
 		{
 			
 			MemoryStream stream = new MemoryStream(10000);
 			SoapFormatter formatter = new SoapFormatter();
+			DatesAsText(ListArray);
 			formatter.Serialize(stream, ListArray);
 
 			//read from the stream

@@ -1,23 +1,24 @@
 -- Chart definitions read by 003 ChartBridgeII.GenerateGraph3 / GenerateGraphToMemStream:
 -- one GraphProperties row per image name the programs ask for (004: .bmp, "Zm" = zoomed, 015: .jpg;
 -- "_F" = French), one GraphItems row per series: Table = scenario (0 requested, 1 primary, 2 alternate),
--- Col = column of the calculation output (future 4 deposits, 5 withdrawals, 6 fund value; today 9, 10, 11).
+-- Col = column of the calculation output (future 4 deposits, 5 withdrawals, 6 fund value; today 9, 10, 11;
+-- 21 fund value for 004, whose chart copy flips the sign of column 6).
 CREATE TABLE GraphProperties (GraphID INTEGER PRIMARY KEY, GraphName TEXT COLLATE NOCASE, CSC TEXT, Height SMALLINT, Width SMALLINT);
 CREATE TABLE GraphItems (GraphID INTEGER, "Table" SMALLINT, Col SMALLINT, Legend TEXT);
 INSERT INTO GraphProperties VALUES (1, 's1fv.bmp', 'fv.csc', 252, 430);
-INSERT INTO GraphItems VALUES (1, 0, 6, 'Fund Value');
+INSERT INTO GraphItems VALUES (1, 0, 21, 'Fund Value');
 INSERT INTO GraphProperties VALUES (2, 's1wa.bmp', 'wa.csc', 252, 430);
 INSERT INTO GraphItems VALUES (2, 0, 5, 'Withdrawals');
 INSERT INTO GraphProperties VALUES (3, 'Zms1fv.bmp', 'fv.csc', 510, 800);
-INSERT INTO GraphItems VALUES (3, 0, 6, 'Fund Value');
+INSERT INTO GraphItems VALUES (3, 0, 21, 'Fund Value');
 INSERT INTO GraphProperties VALUES (4, 'Zms1wa.bmp', 'wa.csc', 510, 800);
 INSERT INTO GraphItems VALUES (4, 0, 5, 'Withdrawals');
 INSERT INTO GraphProperties VALUES (5, 's2fv.bmp', 'fv.csc', 252, 430);
-INSERT INTO GraphItems VALUES (5, 1, 6, 'Fund Value');
+INSERT INTO GraphItems VALUES (5, 1, 21, 'Fund Value');
 INSERT INTO GraphProperties VALUES (6, 's2wa.bmp', 'wa.csc', 252, 430);
 INSERT INTO GraphItems VALUES (6, 1, 5, 'Withdrawals');
 INSERT INTO GraphProperties VALUES (7, 'Zms2fv.bmp', 'fv.csc', 510, 800);
-INSERT INTO GraphItems VALUES (7, 1, 6, 'Fund Value');
+INSERT INTO GraphItems VALUES (7, 1, 21, 'Fund Value');
 INSERT INTO GraphProperties VALUES (8, 'Zms2wa.bmp', 'wa.csc', 510, 800);
 INSERT INTO GraphItems VALUES (8, 1, 5, 'Withdrawals');
 INSERT INTO GraphProperties VALUES (9, 'rtfv.bmp', 'fv.csc', 252, 430);
@@ -75,19 +76,19 @@ INSERT INTO GraphProperties VALUES (32, 'atdw.jpg', 'dw.csc', 230, 390);
 INSERT INTO GraphItems VALUES (32, 2, 9, 'Deposits');
 INSERT INTO GraphItems VALUES (32, 2, 10, 'Withdrawals');
 INSERT INTO GraphProperties VALUES (33, 's1fv_F.bmp', 'fv_f.csc', 252, 430);
-INSERT INTO GraphItems VALUES (33, 0, 6, 'Valeur du fonds');
+INSERT INTO GraphItems VALUES (33, 0, 21, 'Valeur du fonds');
 INSERT INTO GraphProperties VALUES (34, 's1wa_F.bmp', 'wa_f.csc', 252, 430);
 INSERT INTO GraphItems VALUES (34, 0, 5, 'Retraits');
 INSERT INTO GraphProperties VALUES (35, 'Zms1fv_F.bmp', 'fv_f.csc', 510, 800);
-INSERT INTO GraphItems VALUES (35, 0, 6, 'Valeur du fonds');
+INSERT INTO GraphItems VALUES (35, 0, 21, 'Valeur du fonds');
 INSERT INTO GraphProperties VALUES (36, 'Zms1wa_F.bmp', 'wa_f.csc', 510, 800);
 INSERT INTO GraphItems VALUES (36, 0, 5, 'Retraits');
 INSERT INTO GraphProperties VALUES (37, 's2fv_F.bmp', 'fv_f.csc', 252, 430);
-INSERT INTO GraphItems VALUES (37, 1, 6, 'Valeur du fonds');
+INSERT INTO GraphItems VALUES (37, 1, 21, 'Valeur du fonds');
 INSERT INTO GraphProperties VALUES (38, 's2wa_F.bmp', 'wa_f.csc', 252, 430);
 INSERT INTO GraphItems VALUES (38, 1, 5, 'Retraits');
 INSERT INTO GraphProperties VALUES (39, 'Zms2fv_F.bmp', 'fv_f.csc', 510, 800);
-INSERT INTO GraphItems VALUES (39, 1, 6, 'Valeur du fonds');
+INSERT INTO GraphItems VALUES (39, 1, 21, 'Valeur du fonds');
 INSERT INTO GraphProperties VALUES (40, 'Zms2wa_F.bmp', 'wa_f.csc', 510, 800);
 INSERT INTO GraphItems VALUES (40, 1, 5, 'Retraits');
 INSERT INTO GraphProperties VALUES (41, 'rtfv_F.bmp', 'fv_f.csc', 252, 430);
