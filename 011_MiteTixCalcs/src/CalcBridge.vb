@@ -1074,9 +1074,9 @@ Public Class CalcBridge
         arrGeneral(GENERAL.InflationRate) = 0 '//Inflation Rate = 0 for this calc.
         arrGeneral(GENERAL.Frequency) = 12
         arrGeneral(GENERAL.PPP) = 0
-        ' The WithdrawalType slot carries the txtAccReqRt rate only for the fixed-rate sequence;
-        ' every other sequence sends 0.
-        If CType(GetUDTValue("cboSqnsOfReturns"), String) = "C_SOR_FixedRate" Then
+        ' The WithdrawalType slot carries the txtAccReqRt rate only for the fixed-rate sequence, or
+        ' where the form has no sequence list (015); every other sequence sends 0.
+        If CType(GetUDTValue("cboSqnsOfReturns"), String) = "C_SOR_FixedRate" OrElse Not UDT.ControlList.ContainsKey("cboSqnsOfReturns") Then
             arrGeneral(GENERAL.WithdrawalType) = Me.GetUDTValue_Double("txtAccReqRt")
         Else
             arrGeneral(GENERAL.WithdrawalType) = 0

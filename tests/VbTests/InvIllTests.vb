@@ -207,7 +207,7 @@ Public Class InvIllTests
                      Assert.True(future.Count > 10)
                      ' Year 1: 10,000 at 5 % with 500 deposited each month.
                      Dim fund1 As Double = CDbl(future(0)("Fund Value"))
-                     Assert.True(fund1 > 16000 AndAlso fund1 < 17000, fund1.ToString)
+                     Assert.True(fund1 > 16700 AndAlso fund1 < 17000, fund1.ToString)
 
                      ' The primary tab shows another scenario of the same calculation.
                      f.TabControl1.SelectedIndex = 1
@@ -234,7 +234,7 @@ Public Class InvIllTests
                      Assert.True(File.Exists(pdf))
                      Dim text As String = File.ReadAllText(pdf)
                      Assert.Contains("Client: Anne Roy", text)
-                     Assert.Contains("16,160", text)
+                     Assert.Contains("16,960", text)
                      ' The chart images of the report.
                      Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "rffv.jpg")))
                  End Sub)
