@@ -1780,7 +1780,7 @@ Public Class BizRules
             ' The PictureBox gets its own copy because a Bitmap built from a file keeps that file
             ' open. The chart file itself can then be deleted and regenerated.
             System.IO.File.Copy(newTempFile, srcFile)
-            tempPic = New Bitmap(srcFile)
+            tempPic = New Bitmap(IO.File.OpenRead(srcFile))
             PictureBox1.Image = tempPic
             PictureBox1.Tag = srcFile
         Else
@@ -1865,7 +1865,7 @@ Public Class BizRules
 
         If System.IO.File.Exists(newTempFile) Then
             System.IO.File.Copy(newTempFile, srcFile)
-            tempPic = New Bitmap(srcFile)
+            tempPic = New Bitmap(IO.File.OpenRead(srcFile))
             pictureBox1.Image = tempPic
             pictureBox1.Tag = srcFile
         Else

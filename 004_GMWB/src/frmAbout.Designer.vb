@@ -56,6 +56,7 @@
         'LogoList
         '
         Me.LogoList.ImageStream = CType(resources.GetObject("LogoList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.LogoList.Images.AddStrip(New System.Drawing.Bitmap(16 * 2, 16)) 'blank images in place of the icons not in the repo
         Me.LogoList.TransparentColor = System.Drawing.Color.Transparent
         Me.LogoList.Images.SetKeyName(0, "")
         Me.LogoList.Images.SetKeyName(1, "")

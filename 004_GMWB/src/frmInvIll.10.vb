@@ -111,7 +111,7 @@ Partial Public Class frmInvIll
     Private Sub btnReturnsHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReturnsHelp.Click
         ShowTooltipFor(CType(sender, Control))
     End Sub
-    Private Sub txtClAge_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtClAge_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtClAge.Validated
         myBizRule.GeneralRule()
     End Sub
     Private Sub txtSpAge_ValidationFailed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSpAge.ValidationFailed
@@ -312,7 +312,7 @@ Partial Public Class frmInvIll
                 ' Advisor data from the case replaces the local Agent.dat.
                 agentUDT.ControlList = CType(qsave.ListArray("Advisor"), SortedList)
                 qsave.ListArray = agentUDT.ControlList
-                qsave.SaveToFile(Agent_Folder & "\" & "Agent.dat", SerializeFileType.Agent)
+                qsave.SaveToFile(Agent_Folder & "\" & "Agent.dat", SerializeFileType.Soap)
 
                 Dim sProcessedFileName As String
                 ' For example, "...\case.xml" becomes "P_case.xml" in the processed folder. The

@@ -360,6 +360,7 @@ Partial Class frmInvIll
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.Images.AddStrip(New System.Drawing.Bitmap(16 * 12, 16)) 'blank images in place of the icons not in the repo
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "")
         Me.ImageList1.Images.SetKeyName(1, "")
@@ -771,12 +772,14 @@ Partial Class frmInvIll
         'ImageList2
         '
         Me.ImageList2.ImageStream = CType(resources.GetObject("ImageList2.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList2.Images.AddStrip(New System.Drawing.Bitmap(16 * 1, 16)) 'blank images in place of the icons not in the repo
         Me.ImageList2.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList2.Images.SetKeyName(0, "")
         '
         'LogoList
         '
         Me.LogoList.ImageStream = CType(resources.GetObject("LogoList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.LogoList.Images.AddStrip(New System.Drawing.Bitmap(16 * 2, 16)) 'blank images in place of the icons not in the repo
         Me.LogoList.TransparentColor = System.Drawing.Color.Transparent
         Me.LogoList.Images.SetKeyName(0, "")
         Me.LogoList.Images.SetKeyName(1, "")

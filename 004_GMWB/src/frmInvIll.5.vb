@@ -24,7 +24,7 @@ Partial Public Class frmInvIll
         Me.ShowInTaskbar = True
         ' The form stays hidden while it loads and is shown further down, once the defaults and
         ' business rules have been applied.
-        Me.Visible = False
+        ' Me.Visible = False   (not under Mono: a window hidden while Load maximizes it waits forever at Me.Visible = True below)
         Me.WindowState = FormWindowState.Maximized
         Dim old_cursor As Cursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
@@ -201,7 +201,7 @@ Partial Public Class frmInvIll
         PermFolder = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
         ' This drops the last path segment. For example, ...\Company\Product\<version> becomes
         ' ...\Company\Product, so the files are shared by every version.
-        PermFolder = PermFolder.Remove(PermFolder.LastIndexOf("\")) 'by taking the away \, the version number
+        PermFolder = IO.Path.GetDirectoryName(PermFolder) 'by taking the away \, the version number
         ' Reading CurrentUserApplicationData creates the version folder, and this removes it
         ' again. A non-recursive delete throws if the folder holds anything.
         System.IO.Directory.Delete(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData)
@@ -273,7 +273,7 @@ Partial Public Class frmInvIll
                 Agent_Folder = PermFolder
                 ' This strips one more segment from PermFolder, so the agent folder sits beside
                 ' the product folder under the company folder.
-                Agent_Folder = Agent_Folder.Remove(Agent_Folder.LastIndexOf("\")) 'by taking the away \, the version number
+                Agent_Folder = IO.Path.GetDirectoryName(Agent_Folder) 'by taking the away \, the version number
                 Agent_Folder = Agent_Folder + "\" & ConfigurationManager.AppSettings("AGENT_FOLDER")
                 If Not IO.Directory.Exists(Agent_Folder) Then
                     IO.Directory.CreateDirectory(Agent_Folder)
@@ -333,6 +333,7 @@ Partial Public Class frmInvIll
         If ConfigSetting.GetConfigValue("ConvertAgentInfo") = "TRUE" Then
             ConvertAgentData(AgentDatFile)
             ConfigSetting.SetConfigValue("ConvertAgentInfo", "FALSE")
+            ConfigSetting.SetConfigSetting()
         End If
 
     End Sub

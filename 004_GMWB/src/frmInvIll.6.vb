@@ -802,7 +802,7 @@ Partial Public Class frmInvIll
             AgentQuoteSave = New Utilities.QuoteSave
             Try
                 ' Any load failure is swallowed, and agentUDT then takes whatever ListArray holds.
-                AgentQuoteSave.LoadFile(AgentDatFile, SerializeFileType.SoapSerialize)
+                AgentQuoteSave.LoadFile(AgentDatFile, SerializeFileType.Soap)
             Catch ex As Exception
             End Try
             agentUDT.ControlList = AgentQuoteSave.ListArray

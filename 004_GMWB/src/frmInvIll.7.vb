@@ -208,7 +208,7 @@ ReportDone:
 		myBizRule.LimitRule()
 	End Sub
 
-	Private Sub txtEndFdAtAge_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub txtEndFdAtAge_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEndFdAtAge.Validated
 		myBizRule.LimitRule()
 	End Sub
 
@@ -355,7 +355,7 @@ ReportDone:
 
 	Private Sub mnuAgentPref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAgentPref.Click
 		If (ConfigSetting.GetConfigValue("SaveToDB").ToUpper() = "ON") Then
-			Dim frm As New MiteTix.AgentInfoDB.frmAgentPref(Language, mapleConnectionString, Convert.ToInt32(GetAgentID()))
+			Dim frm As New MiteTix.AgentInfoDB.frmAgentPref(Language, agentConnectionString, Convert.ToInt32(GetAgentID()))
 			frm.ShowDialog(Me)
 			frm.Dispose()
 			frm = Nothing

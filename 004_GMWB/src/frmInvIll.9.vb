@@ -437,7 +437,7 @@ Partial Public Class frmInvIll
 
 #End Region
 
-    Private Sub btnSpecialProv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSpecialProv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSpecialProv.Click
         Dim specialfrm As frmSpecialProv
         ' Province and current savings are removed and then re-added, so the dialog always
         ' receives their current values, not the ones stored on an earlier open.
@@ -475,7 +475,7 @@ Partial Public Class frmInvIll
         specialprov = specialfrm.specialprov
     End Sub
 
-    Private Sub dpPurchaseDate_DateValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dpPurchaseDate_DateValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dpPurchaseDate.DateValueChanged
         myBizRule.GeneralRule()
         myBizRule.OnpurchasedateChangeCOOP()
 
@@ -527,7 +527,7 @@ Partial Public Class frmInvIll
         ' starting with ".." is resolved against the application's startup folder.
         Dim esfCalc As String = System.Configuration.ConfigurationManager.AppSettings("InvIllustratorPath").ToString
         If esfCalc.Substring(0, 2) = ".." Then
-            esfCalc = Application.StartupPath & "\" & esfCalc
+            esfCalc = (Application.StartupPath & "\" & esfCalc).Replace("\"c, IO.Path.DirectorySeparatorChar)
         End If
         If File.Exists(esfCalc) Then
             Dim esfProcess = New Process

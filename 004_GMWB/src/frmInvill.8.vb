@@ -69,7 +69,7 @@ Partial Public Class frmInvIll
             Dim myQS1 As New QuoteSave
             ' A failed file load is ignored, and the list is taken from myQS1 in either case.
             Try
-                myQS1.LoadFile(AgentDatFile, SerializeFileType.Binary)
+                myQS1.LoadFile(AgentDatFile, SerializeFileType.Soap)
             Catch ex As Exception
             End Try
             agentUDT.ControlList = myQS1.ListArray
@@ -92,7 +92,7 @@ Partial Public Class frmInvIll
                 reader.Read()
                 agentPrefUDT.ControlList.Clear()
                 ' In database mode this is the only preference loaded.
-                agentPrefUDT.ControlList.Add("GoToPDF", reader.Item("GoToPDF"))
+                agentPrefUDT.ControlList.Add("chkGoToPDF", (reader.Item("GoToPDF").ToString.ToUpper = "YES").ToString)
             End If
             connection2.Close()
         Else

@@ -157,7 +157,7 @@ Partial Public Class F1HelpWindow
     ''' </summary>
     Private Sub F1HelpWindow_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         Try
-            If Not RichTextBox1.Focused Then
+            If Not RichTextBox1.Focused AndAlso Not closingValue Then
                 Me.Close()
             End If
         Catch ex As Exception
@@ -201,7 +201,13 @@ Partial Public Class F1HelpWindow
         Me.Close()
     End Sub
     Private Sub RichTextBox1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.LostFocus
-        Me.Close()
+        If Not closingValue Then Me.Close()
+    End Sub
+
+    ' Closing moves the focus, which raises LostFocus again (under Mono); the window closes once.
+    Private closingValue As Boolean
+    Private Sub F1HelpWindow_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        closingValue = True
     End Sub
     Function ScreenResolution() As String
         Dim intWidth As Integer = Screen.PrimaryScreen.Bounds.Width

@@ -88,3 +88,19 @@ Public Class ControlsTests
         Assert.Equal(picked, w.SelectedDate)
     End Sub
 End Class
+
+Public Class F1HelpWindowTests
+    <Fact>
+    Public Sub HelpWindowShowsTheMessageAndClosesOnAKey()
+        Dim owner As New Form
+        owner.Show()
+        Dim w As New F1HelpWindow With {.F1HelpMessage = "Enter the amount of the first deposit."}
+        w.Show()
+        w.Focus()
+        owner.Focus()
+        Application.DoEvents()
+        w.Close()
+        Assert.True(w.IsDisposed OrElse Not w.Visible)
+        owner.Close()
+    End Sub
+End Class

@@ -409,6 +409,31 @@ Public Class InvIllTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub StartsFromTheSessionOfGmwbAndHandsItsCaseBack()
+        WithForm(Sub(f)
+                     Dim qs As New MiteTix.Utilities.QuoteSave()
+                     Dim l As New SortedList()
+                     l.Add("txtCurrSav", "54321")
+                     l.Add("cboClProv", "C_Quebec")
+                     qs.ListArray.Add("frmInvIll", l)
+                     qs.SaveToFile(Path.Combine(Path.GetTempPath(), "sessionCP.tmp"), MiteTix.SerializeFileType.Binary)
+                     Raise(f, "LoadShuffleData")
+                     Assert.Equal(54321.0, f.txtCurrSav.Value)
+                     Assert.Equal("C_Quebec", f.cboClProv.SelectedChoiceID)
+
+                     Dim started As New List(Of Integer)(Children())
+                     Raise(f, "tbMainTB_ButtonClick", New ToolBarButtonClickEventArgs(f.tbGMWB))
+                     For Each pid As Integer In Children()
+                         If Not started.Contains(pid) Then Process.GetProcessById(pid).Kill()
+                     Next
+                     Dim back As New MiteTix.Utilities.QuoteSave()
+                     back.LoadFile(Path.Combine(Path.GetTempPath(), "sessionInv.tmp"), MiteTix.SerializeFileType.Binary)
+                     Assert.Equal("54321", CStr(CType(back.ListArray("frmInvIll"), SortedList)("txtCurrSav")))
+                     Assert.False(f.Visible)
+                 End Sub)
+    End Sub
+
     ' The processes this test host started (Linux: the parent id is the 4th field of /proc/<pid>/stat).
     Private Shared Function Children() As List(Of Integer)
         Dim me_ As Integer = Process.GetCurrentProcess().Id

@@ -1,0 +1,459 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports Xunit
+Imports GMWB
+
+<CollectionDefinition("GMWB", DisableParallelization:=True)>
+Public Class GmwbCollection
+End Class
+
+' GMWB (004): its main form started as the program starts it (from bin/ with a language argument, its App.config,
+' the databases in the per-user folder) and driven through its own handlers.
+<Collection("GMWB")>
+Public Class GmwbTests
+    Private Shared ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ' Mono's own call that sets the command line the runtime reports (Environment.GetCommandLineArgs, and so
+    ' Application.StartupPath): the form then finds its files beside GMWB.exe, as when a user starts it.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
+    End Function
+
+    Private Shared Function AppSettingsOf(ByVal configFile As String) As Specialized.NameValueCollection
+        Dim col As New Specialized.NameValueCollection()
+        Dim x As New Xml.XmlDocument()
+        x.Load(configFile)
+        For Each n As Xml.XmlElement In x.SelectNodes("/configuration/appSettings/add")
+            col(n.GetAttribute("key")) = n.GetAttribute("value")
+        Next
+        Return col
+    End Function
+
+    ' Starts the program's main window with these arguments and runs body on it once it is up; the form is then closed
+    ' without the ask-to-save question. An assertion that fails in body fails the test.
+    Private Shared Sub Run(ByVal args() As String, ByVal body As Action(Of frmInvIll), Optional ByVal freshDatabases As Boolean = True)
+        Dim oldArgs() As String = Environment.GetCommandLineArgs()
+        Dim all As New List(Of String)({Path.Combine(Bin, "GMWB.exe")})
+        all.AddRange(args)
+        mono_runtime_set_main_args(all.Count, all.ToArray())
+        ' GMWB.exe.config's appSettings in the test host's configuration (Mono keeps it in ClientConfigurationSystem.cfg)
+        Dim loaded As Integer = Configuration.ConfigurationManager.AppSettings.Count
+        Dim sys As Object = GetType(Configuration.ConfigurationManager).GetField("configSystem", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim settings As Configuration.KeyValueConfigurationCollection = CType(sys.GetType().GetField("cfg", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(sys), Configuration.Configuration).AppSettings.Settings
+        Dim own As Specialized.NameValueCollection = AppSettingsOf(Path.Combine(Bin, "GMWB.exe.config"))
+        Dim saved As New Dictionary(Of String, String)
+        For Each k As String In own.AllKeys
+            If settings(k) Is Nothing Then
+                saved(k) = Nothing
+                settings.Add(k, own(k))
+            Else
+                saved(k) = settings(k).Value
+                settings(k).Value = own(k)
+            End If
+        Next
+        Dim perm As String = Path.GetDirectoryName(Application.UserAppDataPath)
+        Directory.CreateDirectory(perm)
+        For Each db As String In New String() {"agentclient.csm", "maple.csm", "DefaultMaple.csm"}
+            If freshDatabases Or Not File.Exists(Path.Combine(perm, db)) Then File.Copy(Path.Combine(Bin, db), Path.Combine(perm, db), True)
+        Next
+        mainModule.ConfigSetting = New MiteTix.Utilities.Config()
+
+        Dim f As New frmInvIll()
+        ' mainModule.Main starts the window minimized when a language argument is given
+        f.WindowState = FormWindowState.Minimized
+        Dim failure As Exception = Nothing
+        Dim noSave As Timer = Nothing
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                   IO.File.AppendAllText("/tmp/gmwb_err.txt", e.Exception.ToString() & vbLf)
+                                                                   If failure Is Nothing Then failure = e.Exception
+                                                               End Sub
+        AddHandler Application.ThreadException, onError
+        Dim tm As New Timer()
+        tm.Interval = 100
+        AddHandler tm.Tick, Sub()
+                                tm.Stop()
+                                Try
+                                    body(f)
+                                Catch ex As Exception
+                                    failure = ex
+                                Finally
+                                    Call Invoke(f, "ResetChangeFlags")
+                                    ' closing validates every field under Mono, and a rule that changes one brings the
+                                    ' ask-to-save question: answered No
+                                    noSave = OnDialog("frmYesNo", AddressOf AnswerNo)
+                                    f.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+        Try
+            f.ShowDialog()
+        Finally
+            For Each p As Timer In Pending
+                p.Stop()
+            Next
+            Pending.Clear()
+            f.Dispose()
+            RemoveHandler Application.ThreadException, onError
+            mono_runtime_set_main_args(oldArgs.Length, oldArgs)
+            For Each k As String In own.AllKeys
+                If saved(k) Is Nothing Then settings.Remove(k) Else settings(k).Value = saved(k)
+            Next
+        End Try
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    ' Calls one of the form's own private members.
+    Private Shared Function Invoke(ByVal f As frmInvIll, ByVal name As String, ByVal ParamArray a() As Object) As Object
+        Return GetType(frmInvIll).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, Type.GetTypeArray(a), Nothing).Invoke(f, a)
+    End Function
+
+    ' No to the ask-to-save question (frmYesNo, or frmYesNoSwitch, whose form is also named frmYesNo).
+    Private Shared Sub AnswerNo(ByVal d As Form)
+        If TypeOf d Is frmYesNoSwitch Then
+            CType(d, frmYesNoSwitch).btnNo.PerformClick()
+        Else
+            CType(d, frmYesNo).btnNo.PerformClick()
+        End If
+    End Sub
+
+    ' One of the form's private fields.
+    Private Shared Function Field(ByVal f As frmInvIll, ByVal name As String) As Object
+        Return GetType(frmInvIll).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+    ' Types a path into the open or save file dialog once it is shown and presses its Open/Save button.
+    Private Shared Sub OnFileDialog(ByVal dlg As FileDialog, ByVal fileName As String)
+        Dim tm As New Timer()
+        Pending.Add(tm)
+        tm.Interval = 100
+        AddHandler tm.Tick, Sub()
+                                Dim fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                                Dim frm As Form = CType(GetType(FileDialog).GetField("form", fl).GetValue(dlg), Form)
+                                If frm Is Nothing OrElse Not frm.Visible Then Return
+                                tm.Stop()
+                                CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(dlg), ComboBox).Text = fileName
+                                CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(dlg), Button).PerformClick()
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ' Acts on the dialog of this name once it is shown, then closes it if the action left it open.
+    Private Shared ReadOnly Pending As New List(Of Timer)
+    Private Shared Function OnDialog(ByVal name As String, ByVal act As Action(Of Form)) As Timer
+        Dim tm As New Timer()
+        Pending.Add(tm)
+        tm.Interval = 100
+        AddHandler tm.Tick, Sub()
+                                Dim d As Form = Nothing
+                                For Each o As Form In Application.OpenForms
+                                    If o.Name = name AndAlso o.Visible Then d = o
+                                Next
+                                If d Is Nothing Then Return
+                                tm.Stop()
+                                Try
+                                    act(d)
+                                Finally
+                                    If Not d.IsDisposed AndAlso d.Visible Then d.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function GridRows(ByVal f As frmInvIll) As DataView
+        Return CType(f.dgvGMWB.DataSource, DataView)
+    End Function
+
+    <Fact>
+    Public Sub StartsInEnglishWithCaptionsFilledCombosAndTheDefaultCase()
+        Run({"1"}, Sub(f)
+                       Assert.StartsWith("Investment Illustrator", f.Text)
+                       Assert.Equal("First Name", f.lblClFName.Text)
+                       Assert.True(f.cboClProv.Items.Count >= 13)
+                       Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
+                       Assert.Equal(100000.0, f.txtCurrSav.Value)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StartsInFrenchWithArgument2()
+        Run({"2"}, Sub(f)
+                       Assert.StartsWith("Illustrateur de placements", f.Text)
+                       Assert.Equal("Prénom", f.lblClFName.Text)
+                       Assert.Equal("&Fichier", f.mnuFile.Text)
+                       Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
+                   End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub F9CalculatesTheTableAndADepositChangesIt()
+        Run({"1"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       Assert.True(f.CalcFlag)
+                       f.rdoShowTbl.Checked = True
+                       Dim rows As DataView = GridRows(f)
+                       Assert.True(rows.Count > 10)
+                       Dim fund As Double = CDbl(rows(0)("Fund Value"))
+                       Assert.True(fund > 0)
+
+                       f.txtCurrSav.Value = 200000
+                       f.btnF9.PerformClick()
+                       Assert.True(CDbl(GridRows(f)(0)("Fund Value")) > fund)
+                       f.rdoDispToday.Checked = True
+                       Assert.NotEqual(CDbl(GridRows(f)(9)("Fund Value")), 0.0)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub F9WithAMissingFieldShowsTheSoftLandingListAndGoesToIt()
+        Run({"1"}, Sub(f)
+                       f.cboClProv.SelectedIndex = -1
+                       Dim listed As New List(Of String)
+                       OnDialog("frmSoftLanding", Sub(d)
+                                                      For Each it As ListViewItem In Find(Of ListView)(d, "ListView1").Items
+                                                          listed.Add(it.SubItems(4).Text)
+                                                      Next
+                                                  End Sub)
+                       f.btnF9.PerformClick()
+                       Assert.False(f.CalcFlag)
+                       Assert.Contains("cboClProv", listed)
+                   End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub F10WritesThePdfNamedAfterTheClient()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Value = "Ann"
+                       f.txtClLName.Value = "Lee"
+                       Dim pdf As String = Field(f, "PDF_Folder").ToString().Replace("\", "/") & "/Ann Lee1.pdf"
+                       If File.Exists(pdf) Then File.Delete(pdf)
+                       OnDialog("frmOK", Sub(d) d.Close())
+                       f.mnuProcess.PerformClick()
+                       Assert.True(File.Exists(pdf), pdf)
+                       Assert.StartsWith("%PDF", File.ReadAllText(pdf))
+                   End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub SavedToTheDatabaseOpensAgainAndDeleteRemovesIt()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Value = "Ben"
+                       f.txtClLName.Value = "Roy"
+                       f.txtCurrSav.Value = 123456
+                       OnDialog("frmSaveQuoteDB", Sub(d)
+                                                      Find(Of TextBox)(d, "TextBoxString1").Text = "Roy case"
+                                                      Find(Of Button)(d, "btnOK").PerformClick()
+                                                  End Sub)
+                       f.mnuSave.PerformClick()
+                       Dim id As Integer = f.QuoteID
+                       Assert.True(id > 0)
+
+                       f.txtClFName.Value = "Other"
+                       f.txtCurrSav.Value = 5
+                       OnDialog("FrmOpenCase", Sub(d) f.OpenCase2.OK_Click(id, 1, 0))
+                       f.mnuOpen.PerformClick()
+                       Assert.Equal("Ben", f.txtClFName.Text)
+                       Assert.Equal(123456.0, f.txtCurrSav.Value)
+
+                       OnDialog("FrmOpenCase", Sub(d)
+                                                   f.OpenCase2.Delete_Click(id)
+                                                   f.OpenCase2.Exit_Click()
+                                               End Sub)
+                       f.mnuOpen.PerformClick()
+                       Assert.Empty(f.OpenCase2.CaseData.Select("QuoteID = " & id.ToString))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SavedToAFileOpensAgain()
+        Dim sav As String = Path.Combine(Path.GetTempPath(), "gmwb" & Guid.NewGuid().ToString("N") & ".sav")
+        Run({"1"}, Sub(f)
+                       mainModule.ConfigSetting.SetConfigValue("SaveToDB", "OFF")
+                       f.txtClFName.Value = "Cleo"
+                       f.txtCurrSav.Value = 65432
+                       OnFileDialog(f.saveFileDialog1, sav)
+                       f.mnuSave.PerformClick()
+                       Assert.True(File.Exists(sav))
+
+                       f.txtClFName.Value = "Other"
+                       f.txtCurrSav.Value = 5
+                       OnFileDialog(f.openFileDialog1, sav)
+                       f.mnuOpen.PerformClick()
+                       Assert.Equal("Cleo", f.txtClFName.Text)
+                       Assert.Equal(65432.0, f.txtCurrSav.Value)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedDefaultOpensInANewSession()
+        Run({"1"}, Sub(f)
+                       f.txtCurrSav.Value = 77777
+                       f.mnuDefaultSave1.PerformClick()
+                   End Sub)
+        Run({"1"}, Sub(f)
+                       Assert.Equal(100000.0, f.txtCurrSav.Value)
+                       f.mnuDefaultOpen1.PerformClick()
+                       Assert.Equal(77777.0, f.txtCurrSav.Value)
+                   End Sub, freshDatabases:=False)
+    End Sub
+
+    <Fact>
+    Public Sub StartsFromTheSessionFileInvIllustratorHandsOver()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Value = "Sam"
+                       f.txtCurrSav.Value = 55555
+                       Invoke(f, "SerializeShuffleData", Path.Combine(Path.GetTempPath(), "sessionInv.tmp"))
+                   End Sub)
+        Run({"sessionInv.tmp", "1"}, Sub(f)
+                                         Assert.Equal("Sam", f.txtClFName.Text)
+                                         Assert.Equal(55555.0, f.txtCurrSav.Value)
+                                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChangeLanguageRedrawsCaptionsAndMenus()
+        Run({"1"}, Sub(f)
+                       f.mnuLangauge.PerformClick()
+                       Assert.Equal("Prénom", f.lblClFName.Text)
+                       Assert.Equal("&Fichier", f.mnuFile.Text)
+                       Assert.StartsWith("Illustrateur de placements", f.Text)
+                       Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksToSaveAChangedCaseAndCancelKeepsTheWindow()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Value = "Changed"
+                       Dim asked As Boolean = False
+                       OnDialog("frmYesNo", Sub(d)
+                                                asked = True
+                                                CType(d, frmYesNo).btnCancel.PerformClick()
+                                            End Sub)
+                       f.mnuExit.PerformClick()
+                       Assert.True(asked)
+                       Assert.False(f.IsDisposed)
+                       Assert.True(f.Visible)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LumpSumDepositsAreEnteredInTheirDialog()
+        Run({"1"}, Sub(f)
+                       OnDialog("frmAdHocDeposit", Sub(d)
+                                                       f.ACEAdHocPremium.dt.Rows(2)("Value1") = 5000.0
+                                                       Find(Of Button)(d, "btnOK").PerformClick()
+                                                   End Sub)
+                       f.btnLumpSumDpst.PerformClick()
+                       Assert.Equal(5000.0, CDbl(f.ACEAdHocPremium.dt.Rows(2)("Value1")))
+                       Assert.NotNull(f.btnLumpSumDpst.Image)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AgentInformationReloadsTheAgentIntoTheTitle()
+        Run({"1"}, Sub(f)
+                       Dim shown As Boolean = False
+                       OnDialog("AgentInfoDBForm2", Sub(d) shown = True)
+                       f.mnuAgentInfo.PerformClick()
+                       Assert.True(shown)
+                       Assert.EndsWith("Claire Tremblay", f.Text)
+                   End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub ChartsAreDrawnAndADoubleClickZoomsOne()
+        Run({"1"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       f.rdoShowChart.Checked = True
+                       Assert.NotNull(f.pctChartFV.Image)
+                       Assert.NotNull(f.pctChartDW.Image)
+                       Dim zoomed As Image = Nothing
+                       OnDialog("frmZoomChart", Sub(d) zoomed = Find(Of PictureBox)(d, "PictureBox1").Image)
+                       Invoke(f, "pctChartFV_DoubleClick", f.pctChartFV, EventArgs.Empty)
+                       Assert.NotNull(zoomed)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ATabChangeShowsThatScenariosTable()
+        Run({"1"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       f.rdoShowTbl.Checked = True
+                       f.TabControl1.SelectedIndex = 1
+                       Assert.Same(f.tpPrimaryTabPage, f.dgvGMWB.Parent)
+                       Assert.True(GridRows(f).Count > 10)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheToolbarIllustrationButtonCalculates()
+        Run({"1"}, Sub(f)
+                       Invoke(f, "tbMainTB_ButtonClick", f.tbMainTB, New ToolBarButtonClickEventArgs(f.tbCalculate))
+                       Assert.True(f.CalcFlag)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DepositEndAgeSetsTheDepositEndYear()
+        Run({"1"}, Sub(f)
+                       f.txtSubDepEndAge.Value = 70
+                       Invoke(f, "txtSubDepEndAge_Validated", f.txtSubDepEndAge, EventArgs.Empty)
+                       Assert.Equal(70 - (f.dpIPDDpstStartDate.Value.Year - f.txtClAge.Value.Year) + 1, CInt(f.txtSubDepEndYear.Value))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HistoryShowsTheSequenceOfReturns()
+        Run({"1"}, Sub(f)
+                       Dim shown As Boolean = False
+                       f.cboSqnsOfReturns.SelectedIndex = 1
+                       Assert.True(f.btnHistory.Enabled)
+                       OnDialog("frmSOR", Sub(d) shown = True)
+                       f.btnHistory.PerformClick()
+                       Assert.True(shown)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InvIllustratorIsLaunchedWithTheSession()
+        Dim session As String = Path.Combine(Path.GetTempPath(), "sessionCP.tmp")
+        If File.Exists(session) Then File.Delete(session)
+        ' InvIllustrator's own databases where its installer leaves them, so the started program stays up
+        Dim invPerm As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Inv_Illustrator", "Inv_Illustrator")
+        Directory.CreateDirectory(invPerm)
+        For Each db As String In New String() {"agentclient.csm", "maple.csm", "DefaultMaple.csm"}
+            File.Copy(Path.Combine(Bin, db), Path.Combine(invPerm, db), True)
+        Next
+        Dim before As New HashSet(Of Integer)(Array.ConvertAll(Process.GetProcesses(), Function(p) p.Id))
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Value = "Zoe"
+                       OnDialog("frmYesNo", AddressOf AnswerNo)
+                       Invoke(f, "tbMainTB_ButtonClick", f.tbMainTB, New ToolBarButtonClickEventArgs(f.tbInvIll))
+                   End Sub)
+        ' the program the button started, with the session file and the language: ended here by its id
+        Dim started As String = Nothing
+        For Each p As Process In Process.GetProcesses()
+            Dim cmd As String = "/proc/" & p.Id & "/cmdline"
+            If Not before.Contains(p.Id) AndAlso File.Exists(cmd) AndAlso File.ReadAllText(cmd).Contains("InvIllustrator.exe") Then
+                started = File.ReadAllText(cmd).Replace(ChrW(0), " ")
+                p.Kill()
+            End If
+        Next
+        Assert.NotNull(started)
+        Assert.Contains("sessionCP.tmp 1", started)
+        Dim qs As New MiteTix.Utilities.QuoteSave()
+        qs.LoadFile(session, MiteTix.SerializeFileType.Binary)
+        Assert.Equal("Zoe", CType(qs.ListArray("frmInvIll"), SortedList)("txtClFName"))
+    End Sub
+
+End Class
