@@ -325,6 +325,7 @@ Partial Public Class frmInvIll
                 ' isRetrievingCase is true only while FillControls restores the saved values.
                 isRetrievingCase = True
                 myUDT.FillControls(Me)
+                FillFromRuleLists()
                 isRetrievingCase = False
                 isNewedOne = False
                 UpdateDisabledControls()

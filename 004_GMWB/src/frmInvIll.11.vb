@@ -300,9 +300,23 @@ Partial Public Class frmInvIll
         myBizRule.InitAll(Me)
         isRetrievingCase = True
         myUDT.FillControls(Me)
+        FillFromRuleLists()
         isRetrievingCase = False
         GetSessionData()
         isNewedOne = False
+    End Sub
+
+    ''' <summary>
+    ''' After a load with the rules off: the rules give the lists of the loaded products once, and the
+    ''' values that only those lists hold (a payout product such as SWP, LWA) are filled again.
+    ''' </summary>
+    Private Sub FillFromRuleLists()
+        myBizRule.isRuleOn = True
+        myBizRule.GeneralRule()
+        myBizRule.isRuleOn = False
+        myUDT.FillControls(Me)
+        myBizRule.RefreshWithdrawalMethod()
+        myUDT.FillControl(cboInitInc)
     End Sub
 
     Private Function OpenQuoteFile(ByVal fileName As String) As Boolean

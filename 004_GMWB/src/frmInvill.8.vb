@@ -598,6 +598,7 @@ Partial Public Class frmInvIll
 
         myBizRule.InitAll(Me)
         myUDT.FillControls(Me)
+        FillFromRuleLists()
 
         isNewedOne = False
         ResetChangeFlags()
@@ -625,6 +626,7 @@ Partial Public Class frmInvIll
         ' values into the controls, so keep this order.
         myBizRule.InitAll(Me)
         myUDT.FillControls(Me)
+        FillFromRuleLists()
 
         isNewedOne = False
         ResetChangeFlags()

@@ -248,6 +248,7 @@ Public Class GmwbTests
                        f.txtClFName.Value = "Ben"
                        f.txtClLName.Value = "Roy"
                        f.txtCurrSav.Value = 123456
+                       f.cboInitInc.SelectedChoiceID = "C_WM_LifeTimeAmt"
                        OnDialog("frmSaveQuoteDB", Sub(d)
                                                       Find(Of TextBox)(d, "TextBoxString1").Text = "Roy case"
                                                       Find(Of Button)(d, "btnOK").PerformClick()
@@ -262,6 +263,7 @@ Public Class GmwbTests
                        f.mnuOpen.PerformClick()
                        Assert.Equal("Ben", f.txtClFName.Text)
                        Assert.Equal(123456.0, f.txtCurrSav.Value)
+                       Assert.Equal("C_WM_LifeTimeAmt", f.cboInitInc.SelectedChoiceID)
 
                        OnDialog("FrmOpenCase", Sub(d)
                                                    f.OpenCase2.Delete_Click(id)
@@ -454,6 +456,27 @@ Public Class GmwbTests
         Dim qs As New MiteTix.Utilities.QuoteSave()
         qs.LoadFile(session, MiteTix.SerializeFileType.Binary)
         Assert.Equal("Zoe", CType(qs.ListArray("frmInvIll"), SortedList)("txtClFName"))
+    End Sub
+
+    <Fact>
+    Public Sub AnSwpCaseWithLwaExportedToAFileImportsUnchanged()
+        Dim sav As String = Path.Combine(Path.GetTempPath(), "gmwb" & Guid.NewGuid().ToString("N") & ".sav")
+        Run({"1"}, Sub(f)
+                       f.cboAccPrd.SelectedChoiceID = "C_Non-RRSP"
+                       f.cboPOPrd.SelectedChoiceID = "C_SWP"
+                       f.cboInitInc.SelectedChoiceID = "C_WM_LifeTimeAmt"
+                       OnFileDialog(f.saveFileDialog1, sav)
+                       f.mnuExport.PerformClick()
+
+                       f.cboAccPrd.SelectedChoiceID = "C_RRSP"
+                       ' a lost withdrawal method brings the list of missing fields: closed, and the test fails below
+                       OnDialog("frmSoftLanding", Sub(d) d.Close())
+                       OnFileDialog(f.openFileDialog1, sav)
+                       f.mnuImport.PerformClick()
+                       Assert.Equal("C_Non-RRSP", f.cboAccPrd.SelectedChoiceID)
+                       Assert.Equal("C_SWP", f.cboPOPrd.SelectedChoiceID)
+                       Assert.Equal("C_WM_LifeTimeAmt", f.cboInitInc.SelectedChoiceID)
+                   End Sub)
     End Sub
 
 End Class
