@@ -861,6 +861,15 @@ Partial Public Class frmInvIll
     End Sub
 
     ''' <summary>
+    ''' Closing validates only the field being left, as on Windows: Mono's close validates every
+    ''' field, and the rules behind them would change a case nobody edited.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        SwitchFocus()
+        Return True
+    End Function
+
+    ''' <summary>
     ''' A tab change shows that scenario's table or charts; while rules are off it recalculates.
     ''' </summary>
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged

@@ -171,6 +171,13 @@ Imports System.Data.OleDb
         sSQL = sSQL & " FROM GUIFields INNER JOIN Choices ON GUIFields.ChoiceID = Choices.ChoiceID;"
         myAdapter = New OleDbDataAdapter(sSQL, ConnectionStringValue)
         myTable = ds.Tables.Add("Captions")
+        ' This form's rows come first, so a control name that other forms use too (Label1) gets the
+        ' caption of formName's row.
+        If formName <> "" Then
+            Dim ownRows As New OleDbDataAdapter(sSQL.TrimEnd(";"c) & " WHERE GUIFields.formName = ?", ConnectionStringValue)
+            ownRows.SelectCommand.Parameters.AddWithValue("?", formName)
+            ownRows.Fill(myTable)
+        End If
         myAdapter.Fill(myTable)
         ' Combo items for each control, sorted by ChoiceSet.Order so they appear in that order.
         sSQL = "SELECT GUIFields.[ControlName], ChoiceSet.ChoiceSetID, "

@@ -158,7 +158,7 @@ Partial Public Class F1HelpWindow
     Private Sub F1HelpWindow_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         Try
             If Not RichTextBox1.Focused AndAlso Not closingValue Then
-                Me.Close()
+                BeginInvoke(New MethodInvoker(AddressOf CloseUnlessFocused))
             End If
         Catch ex As Exception
         End Try
@@ -200,8 +200,15 @@ Partial Public Class F1HelpWindow
     Private Sub RichTextBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.Click
         Me.Close()
     End Sub
+    ''' <summary>
+    ''' Under Mono the text box and the window also lose the focus to each other (Focus after Show),
+    ''' so the window closes once the focus has settled outside it.
+    ''' </summary>
     Private Sub RichTextBox1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.LostFocus
-        If Not closingValue Then Me.Close()
+        If Not closingValue Then BeginInvoke(New MethodInvoker(AddressOf CloseUnlessFocused))
+    End Sub
+    Private Sub CloseUnlessFocused()
+        If Not closingValue AndAlso Not ContainsFocus Then Me.Close()
     End Sub
 
     ' Closing moves the focus, which raises LostFocus again (under Mono); the window closes once.

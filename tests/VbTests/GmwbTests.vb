@@ -79,8 +79,7 @@ Public Class GmwbTests
                                     failure = ex
                                 Finally
                                     Call Invoke(f, "ResetChangeFlags")
-                                    ' closing validates every field under Mono, and a rule that changes one brings the
-                                    ' ask-to-save question: answered No
+                                    ' a field the body left changed brings the ask-to-save question: answered No
                                     noSave = OnDialog("frmYesNo", AddressOf AnswerNo)
                                     f.Close()
                                 End Try
@@ -108,7 +107,7 @@ Public Class GmwbTests
         Return GetType(frmInvIll).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, Type.GetTypeArray(a), Nothing).Invoke(f, a)
     End Function
 
-    ' No to the ask-to-save question (frmYesNo, or frmYesNoSwitch, whose form is also named frmYesNo).
+    ' No to the ask-to-save question (frmYesNo or frmYesNoSwitch).
     Private Shared Sub AnswerNo(ByVal d As Form)
         If TypeOf d Is frmYesNoSwitch Then
             CType(d, frmYesNoSwitch).btnNo.PerformClick()
@@ -332,23 +331,32 @@ Public Class GmwbTests
     End Sub
 
     <Fact>
-    Public Sub ExitAsksToSaveAChangedCaseAndCancelKeepsTheWindow()
+    Public Sub ExitAsksToSaveOnlyAChangedCaseAndCancelKeepsTheWindow()
+        Dim exitAsks As Func(Of frmInvIll, Boolean) = Function(f)
+                                                          Dim asked As Boolean = False
+                                                          OnDialog("frmYesNo", Sub(d)
+                                                                                   asked = True
+                                                                                   CType(d, frmYesNo).btnCancel.PerformClick()
+                                                                               End Sub)
+                                                          f.mnuExit.PerformClick()
+                                                          Return asked
+                                                      End Function
         Run({"1"}, Sub(f)
-                       f.txtClFName.Value = "Changed"
-                       Dim asked As Boolean = False
-                       OnDialog("frmYesNo", Sub(d)
-                                                asked = True
-                                                CType(d, frmYesNo).btnCancel.PerformClick()
-                                            End Sub)
-                       f.mnuExit.PerformClick()
-                       Assert.True(asked)
+                       f.txtClFName.Focus()
+                       f.txtClFName.Text = "Changed"
+                       Assert.True(exitAsks(f))
                        Assert.False(f.IsDisposed)
                        Assert.True(f.Visible)
+                   End Sub)
+        ' a case nobody edited closes without the question
+        Run({"1"}, Sub(f)
+                       Assert.False(exitAsks(f))
+                       Assert.False(f.Visible)
                    End Sub)
     End Sub
 
     <Fact>
-    Public Sub LumpSumDepositsAreEnteredInTheirDialog()
+    Public Sub LumpSumDepositsAndPayoutsAreEnteredInTheirDialogs()
         Run({"1"}, Sub(f)
                        OnDialog("frmAdHocDeposit", Sub(d)
                                                        f.ACEAdHocPremium.dt.Rows(2)("Value1") = 5000.0
@@ -357,7 +365,118 @@ Public Class GmwbTests
                        f.btnLumpSumDpst.PerformClick()
                        Assert.Equal(5000.0, CDbl(f.ACEAdHocPremium.dt.Rows(2)("Value1")))
                        Assert.NotNull(f.btnLumpSumDpst.Image)
+
+                       ' the payout table runs over the payout years, from the income start age
+                       Dim firstPayoutYear As Integer = -1
+                       OnDialog("frmAdHocDeposit", Sub(d)
+                                                       firstPayoutYear = CInt(f.ACEAdHocPayout.dt.Rows(0)("Year"))
+                                                       f.ACEAdHocPayout.dt.Rows(1)("Value1") = 2500.0
+                                                       Find(Of Button)(d, "btnOK").PerformClick()
+                                                   End Sub)
+                       f.btnLumpSumPayout.PerformClick()
+                       Assert.True(firstPayoutYear > 1)
+                       Assert.Equal(2500.0, CDbl(f.ACEAdHocPayout.dt.Rows(1)("Value1")))
+                       Assert.NotNull(f.btnLumpSumPayout.Image)
                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFieldShowsItsPromptAndItsQuestionMarkButtonItsHelp()
+        Run({"1"}, Sub(f)
+                       f.txtCurrSav.Focus()
+                       ' the prompt and the field's limits
+                       Assert.StartsWith("Enter the amount of the initial deposit.  Limits ($ 0.00 - $ 5,000,000.00", f.sbar.Text)
+
+                       f.btnIPDHelp.PerformClick()
+                       Application.DoEvents()
+                       Dim tip As MiteTix.Controls.F1HelpWindow = Nothing
+                       For Each o As Form In Application.OpenForms
+                           If TypeOf o Is MiteTix.Controls.F1HelpWindow Then tip = CType(o, MiteTix.Controls.F1HelpWindow)
+                       Next
+                       Assert.NotNull(tip)
+                       Assert.Equal("The initial plan deposit is the amount invested at the start of the contract.", tip.F1HelpMessage)
+                       ' back in the main window, the help closes
+                       f.Activate()
+                       f.txtCurrSav.Focus()
+                       Application.DoEvents()
+                       Assert.True(tip.IsDisposed)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CutCopyAndPasteMoveValuesBetweenFields()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Focus()
+                       f.txtClFName.Text = "Ada"
+                       f.txtClFName.SelectAll()
+                       f.mnuCut.PerformClick()
+                       Assert.Equal("", f.txtClFName.Text)
+                       f.txtClLName.Focus()
+                       f.mnuPaste.PerformClick()
+                       Assert.Equal("Ada", f.txtClLName.Value)
+
+                       ' a copied amount goes into a number field without its $ and commas
+                       f.txtClLName.Text = "$1,234.50"
+                       f.txtClLName.SelectAll()
+                       f.mnuCopy.PerformClick()
+                       f.txtCurrSav.Focus()
+                       f.mnuPaste.PerformClick()
+                       Assert.Equal(1234.5, f.txtCurrSav.Value)
+                   End Sub)
+    End Sub
+
+    ' Started as a user starts it, with the config saying ConvertAgentInfo TRUE: the agent of Envision.ini goes into
+    ' the existing agent.dat, and the setting is written back FALSE.
+    <Fact>
+    Public Sub ConvertsTheAgentOfEnvisionAtStartWhenTheConfigSaysSo()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "gmwbconv" & Guid.NewGuid().ToString("N"))
+        Dim regDir As String = Path.Combine(root, "reg", "LocalMachine", "software", "empire financial group")
+        Directory.CreateDirectory(regDir)
+        File.WriteAllText(Path.Combine(regDir, "values.xml"), "<values><value name=""InstallPath"" type=""string"">" & root & "</value></values>")
+        File.WriteAllText(Path.Combine(root, "Envision.ini"), "[Producer]" & vbLf & "AgentsName=Jane Doe" & vbLf & "Prov=16" & vbLf)
+        Dim perm As String = Path.Combine(root, "GMWB", "GMWB")
+        Directory.CreateDirectory(perm)
+        For Each db As String In New String() {"agentclient.csm", "maple.csm", "DefaultMaple.csm"}
+            File.Copy(Path.Combine(Bin, db), Path.Combine(perm, db))
+        Next
+        Dim agentDat As String = Path.Combine(root, "GMWB", "Agent", "agent.dat")
+        Directory.CreateDirectory(Path.GetDirectoryName(agentDat))
+        File.WriteAllText(agentDat, "")
+
+        Dim config As New MiteTix.Utilities.Config()
+        config.PermFolder = Bin
+        config.GetConfigSetting()
+        config.SetConfigValue("ConvertAgentInfo", "TRUE")
+        config.SetConfigSetting()
+        Dim written As String
+        Try
+            Dim info As New ProcessStartInfo("mono", """" & Path.Combine(Bin, "GMWB.exe") & """ 1")
+            info.UseShellExecute = False
+            info.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(root, "reg")
+            info.EnvironmentVariables("MONO_IOMAP") = "all"
+            info.EnvironmentVariables("XDG_CONFIG_HOME") = root
+            Using p As Process = Process.Start(info)
+                Dim waited As Integer = 0
+                Do While New FileInfo(agentDat).Length = 0 And waited < 120
+                    Threading.Thread.Sleep(500)
+                    waited += 1
+                Loop
+                Threading.Thread.Sleep(2000)
+                p.Kill()
+            End Using
+            Dim qs As New MiteTix.Utilities.QuoteSave()
+            qs.LoadFile(agentDat, MiteTix.SerializeFileType.Soap)
+            Assert.Equal("Jane Doe", qs.ListArray("AgentFName"))
+            Assert.Equal("C_Ontario", qs.ListArray("AgentProvince"))
+        Finally
+            Dim after As New MiteTix.Utilities.Config()
+            after.PermFolder = Bin
+            after.GetConfigSetting()
+            written = after.GetConfigValue("ConvertAgentInfo")
+            after.SetConfigValue("ConvertAgentInfo", "FALSE")
+            after.SetConfigSetting()
+        End Try
+        Assert.Equal("FALSE", written)
     End Sub
 
     <Fact>
@@ -437,9 +556,14 @@ Public Class GmwbTests
             File.Copy(Path.Combine(Bin, db), Path.Combine(invPerm, db), True)
         Next
         Dim before As New HashSet(Of Integer)(Array.ConvertAll(Process.GetProcesses(), Function(p) p.Id))
+        Dim question As String = Nothing
         Run({"1"}, Sub(f)
-                       f.txtClFName.Value = "Zoe"
-                       OnDialog("frmYesNo", AddressOf AnswerNo)
+                       f.txtClFName.Focus()
+                       f.txtClFName.Text = "Zoe"
+                       OnDialog("frmYesNoSwitch", Sub(d)
+                                                      question = CType(d, frmYesNoSwitch).Label1.Text
+                                                      AnswerNo(d)
+                                                  End Sub)
                        Invoke(f, "tbMainTB_ButtonClick", f.tbMainTB, New ToolBarButtonClickEventArgs(f.tbInvIll))
                    End Sub)
         ' the program the button started, with the session file and the language: ended here by its id
@@ -451,6 +575,7 @@ Public Class GmwbTests
                 p.Kill()
             End If
         Next
+        Assert.Equal("The current case has changed. Do you want to save it before switching programs?", question)
         Assert.NotNull(started)
         Assert.Contains("sessionCP.tmp 1", started)
         Dim qs As New MiteTix.Utilities.QuoteSave()
