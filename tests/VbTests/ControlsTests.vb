@@ -89,8 +89,6 @@ Public Class ControlsTests
     End Sub
 End Class
 
-' Focus moves between windows, so not beside the program tests.
-<Collection("GMWB")>
 Public Class F1HelpWindowTests
     <Fact>
     Public Sub HelpWindowShowsTheMessageAndClosesOnAKey()

@@ -4,6 +4,9 @@ Imports System.Runtime.InteropServices
 Imports Xunit
 Imports GMWB
 
+' Windows of one test take the focus from those of another: the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 <CollectionDefinition("GMWB", DisableParallelization:=True)>
 Public Class GmwbCollection
 End Class
@@ -480,16 +483,55 @@ Public Class GmwbTests
     End Sub
 
     <Fact>
-    Public Sub AgentInformationReloadsTheAgentIntoTheTitle()
+    Public Sub AgentInformationFromTheDatabaseOrItsFileShowsInTheTitle()
         Run({"1"}, Sub(f)
                        Dim shown As Boolean = False
                        OnDialog("AgentInfoDBForm2", Sub(d) shown = True)
                        f.mnuAgentInfo.PerformClick()
                        Assert.True(shown)
                        Assert.EndsWith("Claire Tremblay", f.Text)
+
+                       ' without the database, the agent is edited in its file form and kept in agent.dat
+                       mainModule.ConfigSetting.SetConfigValue("SaveToDB", "OFF")
+                       OnDialog("AgentInfoForm", Sub(d)
+                                                     Find(Of MiteTix.Controls.TextBoxString)(d, "AgentFName").Value = "Marie"
+                                                     Find(Of MiteTix.Controls.TextBoxString)(d, "AgentLName").Value = "Roy"
+                                                     Find(Of Button)(d, "btnOK").PerformClick()
+                                                 End Sub)
+                       f.mnuAgentInfo.PerformClick()
+                       Assert.EndsWith("Marie Roy", f.Text)
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AgentPreferencesAreSavedAndReadBackForTheReport()
+        Run({"1"}, Sub(f)
+                       ' the preference GoToPDF reads where GeneragePDFDirectly is O
+                       Dim pref As Func(Of String) = Function() CStr(CType(Field(f, "agentPrefUDT"), MiteTix.Utilities.UDTSortedList).ControlList("chkGoToPDF"))
+                       Assert.Equal("False", pref())
+                       OnDialog("frmAgentPref", Sub(d)
+                                                    Find(Of MiteTix.Controls.CheckBox)(d, "chkGoToPDF").Checked = True
+                                                    Find(Of Button)(d, "btnOK").PerformClick()
+                                                End Sub)
+                       f.mnuAgentPref.PerformClick()
+                       Assert.Equal("True", pref())
+                   End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub AboutShowsTheVersionAndTheBuild()
+        Run({"1"}, Sub(f)
+                       Dim line1 As String = Nothing, line2 As String = Nothing
+                       OnDialog("frmAbout", Sub(d)
+                                                line1 = Find(Of Control)(d, "line1").Text
+                                                line2 = Find(Of Control)(d, "line2").Text
+                                            End Sub)
+                       f.mnuHelpAbout.PerformClick()
+                       Assert.Contains(" " & CStr(Field(f, "version")) & " ", line1)
+                       Assert.Matches(" \d{4}$", line2)
+                   End Sub)
+    End Sub
 
     <Fact>
     Public Sub ChartsAreDrawnAndADoubleClickZoomsOne()
