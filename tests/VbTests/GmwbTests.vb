@@ -245,6 +245,25 @@ Public Class GmwbTests
 
 
     <Fact>
+    Public Sub NewAsksToSaveTheChangedCaseAndStartsFromTheDefault()
+        Run({"1"}, Sub(f)
+                       f.txtClFName.Focus()
+                       f.txtClFName.Text = "Ida"
+                       f.txtCurrSav.Focus()
+                       f.txtCurrSav.Text = "2500"
+                       Dim question As String = Nothing
+                       OnDialog("frmYesNoforNew", Sub(d)
+                                                      question = Find(Of Control)(d, "Label1").Text
+                                                      Find(Of Button)(d, "btnNo").PerformClick()
+                                                  End Sub)
+                       f.mnuNew.PerformClick()
+                       Assert.Equal("Do you want to save the current case before starting a new one?", question)
+                       Assert.Equal("", f.txtClFName.Text)
+                       Assert.Equal(100000.0, f.txtCurrSav.Value)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SavedToTheDatabaseOpensAgainAndDeleteRemovesIt()
         Run({"1"}, Sub(f)
                        f.txtClFName.Value = "Ben"
@@ -351,11 +370,16 @@ Public Class GmwbTests
                        Assert.False(f.IsDisposed)
                        Assert.True(f.Visible)
                    End Sub)
-        ' a case nobody edited closes without the question
+        ' a case nobody edited closes without the question, and its chart images go with the window
+        Dim chart As String = Path.Combine(Path.GetTempPath(), "s1fv.bmp")
         Run({"1"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       f.rdoShowChart.Checked = True
+                       Assert.True(File.Exists(chart))
                        Assert.False(exitAsks(f))
                        Assert.False(f.Visible)
                    End Sub)
+        Assert.False(File.Exists(chart))
     End Sub
 
     <Fact>
