@@ -247,10 +247,11 @@ Public Class GmwbTests
     <Fact>
     Public Sub NewAsksToSaveTheChangedCaseAndStartsFromTheDefault()
         Run({"1"}, Sub(f)
+                       f.txtCurrSav.Value = 2500
+                       ' a typed name, taken when the focus moves on
                        f.txtClFName.Focus()
                        f.txtClFName.Text = "Ida"
                        f.txtCurrSav.Focus()
-                       f.txtCurrSav.Text = "2500"
                        Dim question As String = Nothing
                        OnDialog("frmYesNoforNew", Sub(d)
                                                       question = Find(Of Control)(d, "Label1").Text
