@@ -24,18 +24,6 @@ Partial Public Class frmInvIll
     End Sub
 
     ''' <summary>
-    ''' The form caption from the caption table, followed by the agent's name once one is known.
-    ''' </summary>
-    Private Function GetTitle() As String
-        Dim s As String = TitleEx1.GetFormCaption()
-        Dim agentName As String = GetAgentFLName()
-        If agentName <> "" Then
-            s = s & " - " & agentName
-        End If
-        Return s
-    End Function
-
-    ''' <summary>
     ''' Shows the company logo named in the configuration (Logofile, or Logofilefr in French).
     ''' </summary>
     Private Sub CosmeticConfig()
@@ -181,23 +169,6 @@ Partial Public Class frmInvIll
             tpAlternateTabPage.Text = "Autre"
         End If
         SetDataGridColumStyles()
-    End Sub
-
-    Private Sub SwitchLanguage()
-        If Language = LanguageTypes.English Then
-            Language = LanguageTypes.French
-        Else
-            Language = LanguageTypes.English
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' Moves the focus off the current field so its Validated rules run before a toolbar or menu
-    ''' action reads the form.
-    ''' </summary>
-    Private Sub SwitchFocus()
-        txtClFName.Focus()
-        btnF9.Focus()
     End Sub
 
 #End Region
@@ -365,19 +336,6 @@ Partial Public Class frmInvIll
         GetSessionData()
     End Sub
 
-    ''' <summary>
-    ''' This form's list and the lists of its dialogs, in the shape the open code reads.
-    ''' </summary>
-    Private Sub FillListArray()
-        myUDT.FillControlList(Me)
-        ControlList = myUDT.ControlList
-        ListArray.Clear()
-        ListArray.Add(Me.Name, ControlList)
-        ListArray.Add("frmProjSal", projSalUDT.ControlList)
-        ListArray.Add("frmProjValue", projvalueudt.ControlList)
-        ListArray.Add("fromSpecialProv", specialprov.ControlList)
-    End Sub
-
     Private Sub SaveAsQuote()
         saveFileDialog1.InitialDirectory = Quotesave_Folder
         If QuoteFileName <> "" Then saveFileDialog1.FileName = Path.GetFileName(QuoteFileName)
@@ -403,22 +361,6 @@ Partial Public Class frmInvIll
         mySaveToDB.Dispose()
     End Sub
 
-    Private Sub SaveUserDataToDB()
-        Dim myQuote As New QuoteSave
-        FillListArray()
-        myQuote.ListArray = ListArray
-        Dim newID As Integer = QuoteID
-        myQuote.SaveToDB(agentConnectionString, mapleConnectionString, newID, QuoteName, txtClFName.Value, txtClLName.Value, GetYYYYMMDD_DOB())
-        QuoteID = newID
-        ResetChangeFlags()
-        isNewedOne = False
-    End Sub
-
-    Private Function GetYYYYMMDD_DOB() As Integer
-        Dim d As Date = txtClAge.Value
-        Return d.Year * 10000 + d.Month * 100 + d.Day
-    End Function
-
     ''' <summary>
     ''' Marks every entry field as unchanged, so a later change is seen against the case as it now
     ''' stands.
@@ -426,29 +368,6 @@ Partial Public Class frmInvIll
     Private Sub ResetChangeFlags()
         ResetChangeFlags(Me)
         isChanged = False
-    End Sub
-
-    Private Sub ResetChangeFlags(ByVal parent As Control)
-        Dim c As Control
-        For Each c In parent.Controls
-            If TypeOf c Is TextBoxNumber Then
-                CType(c, TextBoxNumber).ResetChangeFlag()
-            ElseIf TypeOf c Is TextBoxString Then
-                CType(c, TextBoxString).ResetChangeFlag()
-            ElseIf TypeOf c Is MiteTix.Controls.ComboBox Then
-                CType(c, MiteTix.Controls.ComboBox).ResetChangeFlag()
-            ElseIf TypeOf c Is MiteTix.Controls.CheckBox Then
-                CType(c, MiteTix.Controls.CheckBox).ResetChangeFlag()
-            ElseIf TypeOf c Is MiteTix.Controls.RadioButton Then
-                CType(c, MiteTix.Controls.RadioButton).ResetChangeFlag()
-            ElseIf TypeOf c Is DatePicker Then
-                CType(c, DatePicker).ResetChangeFlag()
-            ElseIf TypeOf c Is DatePicker2 Then
-                CType(c, DatePicker2).ResetChangeFlag()
-            ElseIf c.Controls.Count > 0 Then
-                ResetChangeFlags(c)
-            End If
-        Next
     End Sub
 
     ''' <summary>
@@ -634,16 +553,6 @@ Partial Public Class frmInvIll
         Return False
     End Function
 
-    Private Sub AddSoftlandingError(ByVal aControl As Control)
-        If Not SoftLandingErrors.Contains(aControl.Name) Then
-            SoftLandingErrors.Add(aControl.Name, aControl)
-        End If
-    End Sub
-
-    Private Sub RemoveSoftladingError(ByVal aControl As Control)
-        SoftLandingErrors.Remove(aControl.Name)
-    End Sub
-
     Private Function GetFirstLiveControl() As Control
         Dim c As Control
         For Each c In New Control() {txtCurrSav, txtSubDepAmt, txtIncAmt}
@@ -827,14 +736,6 @@ Partial Public Class frmInvIll
         Next
     End Sub
 
-    Friend Sub DeleteFile(ByVal fileName As String)
-        Try
-            If fileName <> "" AndAlso File.Exists(fileName) Then File.Delete(fileName)
-        Catch ex As Exception
-            Debug.WriteLine("DeleteFile")
-        End Try
-    End Sub
-
 #End Region
 
 #Region "Handlers"
@@ -911,19 +812,7 @@ Partial Public Class frmInvIll
         myBizRule.CheckACEAdHocPayout()
     End Sub
 
-    Private Sub cboAccPrd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAccPrd.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
-    Private Sub cboClProv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboClProv.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
     Private Sub cboPOFreq_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPOFreq.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
-    Private Sub cboPOPrd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPOPrd.SelectedIndexChanged
         myBizRule.GeneralRule()
     End Sub
 

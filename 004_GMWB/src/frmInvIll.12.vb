@@ -1,7 +1,11 @@
 Option Strict Off
 Option Explicit On
 
+Imports System.IO
 Imports System.Data.OleDb
+Imports MiteTix
+Imports MiteTix.Controls
+Imports MiteTix.Utilities
 
 ''' <summary>
 ''' frmInvIll members that GMWB and InvIllustrator share word for word; InvIllustrator compiles
@@ -28,6 +32,113 @@ Partial Class frmInvIll
             cmd.ExecuteNonQuery()
         End If
         objCn.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The form caption from the caption table, followed by the agent's name once one is known.
+    ''' </summary>
+    Private Function GetTitle() As String
+        Dim s As String = TitleEx1.GetFormCaption()
+        Dim agentName As String = GetAgentFLName()
+        If agentName <> "" Then
+            s = s & " - " & agentName
+        End If
+        Return s
+    End Function
+
+    Private Sub SwitchLanguage()
+        If Language = LanguageTypes.English Then
+            Language = LanguageTypes.French
+        Else
+            Language = LanguageTypes.English
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Moves the focus off the current field so its Validated rules run before a toolbar or menu
+    ''' action reads the form.
+    ''' </summary>
+    Private Sub SwitchFocus()
+        txtClFName.Focus()
+        btnF9.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' This form's list and the lists of its dialogs, in the shape the open code reads.
+    ''' </summary>
+    Private Sub FillListArray()
+        myUDT.FillControlList(Me)
+        ControlList = myUDT.ControlList
+        ListArray.Clear()
+        ListArray.Add(Me.Name, ControlList)
+        ListArray.Add("frmProjSal", projSalUDT.ControlList)
+        ListArray.Add("frmProjValue", projvalueudt.ControlList)
+        ListArray.Add("fromSpecialProv", specialprov.ControlList)
+    End Sub
+
+    Private Sub SaveUserDataToDB()
+        Dim myQuote As New QuoteSave
+        FillListArray()
+        myQuote.ListArray = ListArray
+        Dim newID As Integer = QuoteID
+        myQuote.SaveToDB(agentConnectionString, mapleConnectionString, newID, QuoteName, txtClFName.Value, txtClLName.Value, GetYYYYMMDD_DOB())
+        QuoteID = newID
+        ResetChangeFlags()
+        isNewedOne = False
+    End Sub
+
+    Private Function GetYYYYMMDD_DOB() As Integer
+        Dim d As Date = txtClAge.Value
+        Return d.Year * 10000 + d.Month * 100 + d.Day
+    End Function
+
+    Private Sub ResetChangeFlags(ByVal parent As Control)
+        Dim c As Control
+        For Each c In parent.Controls
+            If TypeOf c Is TextBoxNumber Then
+                CType(c, TextBoxNumber).ResetChangeFlag()
+            ElseIf TypeOf c Is TextBoxString Then
+                CType(c, TextBoxString).ResetChangeFlag()
+            ElseIf TypeOf c Is MiteTix.Controls.ComboBox Then
+                CType(c, MiteTix.Controls.ComboBox).ResetChangeFlag()
+            ElseIf TypeOf c Is MiteTix.Controls.CheckBox Then
+                CType(c, MiteTix.Controls.CheckBox).ResetChangeFlag()
+            ElseIf TypeOf c Is MiteTix.Controls.RadioButton Then
+                CType(c, MiteTix.Controls.RadioButton).ResetChangeFlag()
+            ElseIf TypeOf c Is DatePicker Then
+                CType(c, DatePicker).ResetChangeFlag()
+            ElseIf TypeOf c Is DatePicker2 Then
+                CType(c, DatePicker2).ResetChangeFlag()
+            ElseIf c.Controls.Count > 0 Then
+                ResetChangeFlags(c)
+            End If
+        Next
+    End Sub
+
+    Private Sub AddSoftlandingError(ByVal aControl As Control)
+        If Not SoftLandingErrors.Contains(aControl.Name) Then
+            SoftLandingErrors.Add(aControl.Name, aControl)
+        End If
+    End Sub
+
+    Private Sub RemoveSoftladingError(ByVal aControl As Control)
+        SoftLandingErrors.Remove(aControl.Name)
+    End Sub
+
+    Friend Sub DeleteFile(ByVal fileName As String)
+        Try
+            If fileName <> "" AndAlso File.Exists(fileName) Then File.Delete(fileName)
+        Catch ex As Exception
+            Debug.WriteLine("DeleteFile")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A product or a province chosen applies the rules again.
+    ''' </summary>
+    Private Sub ProductOrProvince_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles cboAccPrd.SelectedIndexChanged, cboClProv.SelectedIndexChanged, cboPOPrd.SelectedIndexChanged
+        myBizRule.GeneralRule()
     End Sub
 
 End Class

@@ -231,10 +231,6 @@ Partial Public Class frmInvIll
         End If
     End Sub
 
-    Private Sub cboAccPrd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAccPrd.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
     Private Sub cboCalcKnow_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCalcKnow.SelectedIndexChanged
         myBizRule.GeneralRule()
     End Sub
@@ -243,15 +239,7 @@ Partial Public Class frmInvIll
         myBizRule.GeneralRule()
     End Sub
 
-    Private Sub cboClProv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboClProv.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
     Private Sub cboInitInc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboInitInc.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
-    Private Sub cboPOPrd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPOPrd.SelectedIndexChanged
         myBizRule.GeneralRule()
     End Sub
 
