@@ -68,7 +68,6 @@ Public Class GmwbTests
         Dim failure As Exception = Nothing
         Dim noSave As Timer = Nothing
         Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e)
-                                                                   IO.File.AppendAllText("/tmp/gmwb_err.txt", e.Exception.ToString() & vbLf)
                                                                    If failure Is Nothing Then failure = e.Exception
                                                                End Sub
         AddHandler Application.ThreadException, onError
@@ -88,9 +87,23 @@ Public Class GmwbTests
                                 End Try
                             End Sub
         tm.Start()
+        ' A window nobody answers (a message box, a dialog) is closed after a minute, and the test fails with its name.
+        Dim guard As New Timer()
+        guard.Interval = 60000
+        AddHandler guard.Tick, Sub()
+                                   guard.Stop()
+                                   Dim open As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                   If failure Is Nothing Then failure = New TimeoutException("still open: " & String.Join(", ", open.Select(Function(o) o.Name)))
+                                   open.Reverse()
+                                   For Each d As Form In open
+                                       d.Close()
+                                   Next
+                               End Sub
+        guard.Start()
         Try
             f.ShowDialog()
         Finally
+            guard.Stop()
             For Each p As Timer In Pending
                 p.Stop()
             Next
