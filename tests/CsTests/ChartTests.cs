@@ -8,6 +8,9 @@ using DalviVan;
 using MiteTix.Charts;
 using Xunit;
 
+// Windows Forms under Mono is used from one thread at a time: the test classes run one after the other.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 // Charts: 003 ChartBridgeII, 014 CSCShow / frmCSCEditor, 005 CSCFile, on the ChartFX stand-in and
 // the shipped templates and graph rows (bin/*.dat, made by data/Data.proj).
 public class ChartTests
