@@ -109,6 +109,9 @@ Public Class GmwbTests
             Next
             Pending.Clear()
             f.Dispose()
+            ' the fonts of the closed windows are freed now, while no window is drawn (tests/test.runsettings)
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
             RemoveHandler Application.ThreadException, onError
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
             For Each k As String In own.AllKeys

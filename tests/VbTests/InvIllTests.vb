@@ -77,6 +77,9 @@ Public Class InvIllTests
             f.Dispose()
         Finally
             guard.Stop()
+            ' the fonts of the closed windows are freed now, while no window is drawn (tests/test.runsettings)
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
         End Try
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
