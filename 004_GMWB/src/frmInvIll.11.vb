@@ -562,19 +562,6 @@ Partial Public Class frmInvIll
     End Function
 
     ''' <summary>
-    ''' Lists the invalid fields; Go To puts the focus on the one the user picked.
-    ''' </summary>
-    Private Sub CallSoftLanding()
-        Dim fSoftLanding As New frmSoftLanding(mainModule.Language, connectionString, TempFolder, MFSName, SoftLandingErrors)
-        fSoftLanding.ShowDialog(Me)
-        If fSoftLanding.aControl IsNot Nothing Then
-            Dim aControl As Control = fSoftLanding.aControl
-            If aControl.CanFocus Then aControl.Focus()
-        End If
-        fSoftLanding.Dispose()
-    End Sub
-
-    ''' <summary>
     ''' The payout twin of runfordeposit: the payout table is set to the payout years.
     ''' </summary>
     Private Sub runforaddhog()
@@ -812,19 +799,13 @@ Partial Public Class frmInvIll
         myBizRule.CheckACEAdHocPayout()
     End Sub
 
-    Private Sub cboPOFreq_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPOFreq.SelectedIndexChanged
+    Private Sub FrequencyOrPortfolio_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles cboPOFreq.SelectedIndexChanged, cboPortfolioAlloc.SelectedIndexChanged
         myBizRule.GeneralRule()
     End Sub
 
-    Private Sub cboPortfolioAlloc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPortfolioAlloc.SelectedIndexChanged
-        myBizRule.GeneralRule()
-    End Sub
-
-    Private Sub rdoDispToday_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoDispToday.CheckedChanged
-        myBizRule.TabControlRule(CalcFlag)
-    End Sub
-
-    Private Sub rdoShowTbl_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoShowTbl.CheckedChanged
+    Private Sub ShowOrDisplay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles rdoDispToday.CheckedChanged, rdoShowTbl.CheckedChanged
         myBizRule.TabControlRule(CalcFlag)
     End Sub
 

@@ -69,8 +69,13 @@ Partial Class frmInvIll
     Private Sub FillListArray()
         myUDT.FillControlList(Me)
         ControlList = myUDT.ControlList
+        ' Cleared first because SortedList.Add throws on a duplicate key, and the keys from
+        ' the last save would still be there.
         ListArray.Clear()
         ListArray.Add(Me.Name, ControlList)
+
+        ' The three sub-dialog lists are stored under fixed keys next to this form's name so
+        ' one quote carries every screen.
         ListArray.Add("frmProjSal", projSalUDT.ControlList)
         ListArray.Add("frmProjValue", projvalueudt.ControlList)
         ListArray.Add("fromSpecialProv", specialprov.ControlList)
@@ -139,6 +144,21 @@ Partial Class frmInvIll
     Private Sub ProductOrProvince_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles cboAccPrd.SelectedIndexChanged, cboClProv.SelectedIndexChanged, cboPOPrd.SelectedIndexChanged
         myBizRule.GeneralRule()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the invalid fields; Go To puts the focus on the one the user picked.
+    ''' </summary>
+    Private Sub CallSoftLanding()
+        Dim frmSoftLanding As New frmSoftLanding(mainModule.Language, connectionString, TempFolder, MFSName, SoftLandingErrors)
+        frmSoftLanding.ShowDialog(Me)
+        If frmSoftLanding.aControl IsNot Nothing Then
+            Dim aControl As Control = frmSoftLanding.aControl
+            If aControl.CanFocus Then aControl.Focus()
+        End If
+        ' A form shown with ShowDialog is not disposed on close. aControl is read first, then
+        ' the form is disposed here.
+        frmSoftLanding.Dispose()
     End Sub
 
 End Class

@@ -421,18 +421,6 @@ Partial Public Class frmInvIll
 
         End If
     End Sub
-
-    Private Sub CallSoftLanding()
-        Dim frmSoftLanding As New frmSoftLanding(mainModule.Language, connectionString, TempFolder, MFSName, SoftLandingErrors)
-        frmSoftLanding.ShowDialog(Me)
-        If frmSoftLanding.aControl IsNot Nothing Then
-            Dim aControl As Control = frmSoftLanding.aControl
-            If aControl.CanFocus Then aControl.Focus()
-        End If
-        ' A form shown with ShowDialog is not disposed on close. aControl is read first, then
-        ' the form is disposed here.
-        frmSoftLanding.Dispose()
-    End Sub
     '--------------------------------------------------------------------
     '---According to those codes which running at the loading of the form
     '--------------------------------------------------------------------

@@ -521,19 +521,7 @@ Partial Public Class frmInvIll
             QuoteName = "a"
             myQuote = New QuoteSave
 
-            myUDT.FillControlList(Me)
-            ControlList = myUDT.ControlList
-            ' Cleared first because SortedList.Add throws on a duplicate key, and the keys from
-            ' the last save would still be there.
-            ListArray.Clear()
-            ListArray.Add(Me.Name, ControlList)
-
-            ' The three sub-dialog lists are stored under fixed keys next to this form's name so
-            ' one quote carries every screen.
-            ListArray.Add("frmProjSal", projSalUDT.ControlList)
-            ListArray.Add("frmProjValue", projvalueudt.ControlList)
-            ListArray.Add("fromSpecialProv", specialprov.ControlList)
-
+            FillListArray()
             myQuote.ListArray = ListArray
 
             dob = GetYYYYMMDD_DOB()
@@ -566,13 +554,7 @@ Partial Public Class frmInvIll
 
                     QuoteName = myFrmSaveQuoteDB.Description.Trim()
                     myQuote = New QuoteSave
-                    myUDT.FillControlList(Me)
-                    ControlList = myUDT.ControlList
-                    ListArray.Clear()
-                    ListArray.Add(Me.Name, ControlList)
-                    ListArray.Add("frmProjSal", projSalUDT.ControlList)
-                    ListArray.Add("frmProjValue", projvalueudt.ControlList)
-                    ListArray.Add("fromSpecialProv", specialprov.ControlList)
+                    FillListArray()
                     myQuote.ListArray = ListArray
 
                     effectivedate = GetYYYYMMDD_DOB()
