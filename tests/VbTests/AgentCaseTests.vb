@@ -12,10 +12,6 @@ Public Class AgentCaseTests
         Directory.CreateDirectory(Tmp)
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
     ' The dialogs read appSettings of the program that opens them; here the test host's (tests/VbTests/App.config).
 
     Private Function CopyDb(ByVal name As String) As String

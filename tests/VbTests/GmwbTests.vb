@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports Xunit
 Imports GMWB
 
@@ -16,12 +15,6 @@ End Class
 <Collection("GMWB")>
 Public Class GmwbTests
     Private Shared ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
-
-    ' Mono's own call that sets the command line the runtime reports (Environment.GetCommandLineArgs, and so
-    ' Application.StartupPath): the form then finds its files beside GMWB.exe, as when a user starts it.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
-    End Function
 
     Private Shared Function AppSettingsOf(ByVal configFile As String) As Specialized.NameValueCollection
         Dim col As New Specialized.NameValueCollection()
@@ -155,33 +148,6 @@ Public Class GmwbTests
                             End Sub
         tm.Start()
     End Sub
-
-    ' Acts on the dialog of this name once it is shown, then closes it if the action left it open.
-    Private Shared ReadOnly Pending As New List(Of Timer)
-    Private Shared Function OnDialog(ByVal name As String, ByVal act As Action(Of Form)) As Timer
-        Dim tm As New Timer()
-        Pending.Add(tm)
-        tm.Interval = 100
-        AddHandler tm.Tick, Sub()
-                                Dim d As Form = Nothing
-                                For Each o As Form In Application.OpenForms
-                                    If o.Name = name AndAlso o.Visible Then d = o
-                                Next
-                                If d Is Nothing Then Return
-                                tm.Stop()
-                                Try
-                                    act(d)
-                                Finally
-                                    If Not d.IsDisposed AndAlso d.Visible Then d.Close()
-                                End Try
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
 
     Private Shared Function GridRows(ByVal f As frmInvIll) As DataView
         Return CType(f.dgvGMWB.DataSource, DataView)

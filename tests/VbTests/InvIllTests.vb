@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports Inv_Illustrator
 Imports Xunit
 
@@ -30,12 +29,6 @@ Public Class InvIllTests
         Directory.CreateDirectory(cases)
         File.Copy(Path.Combine(Bin, "Data", "SystemDefaultCase", "SystemDefault.sav"), Path.Combine(cases, "SystemDefault.sav"), True)
     End Sub
-
-    ' Mono's own call that sets the command line the runtime reports (Environment.GetCommandLineArgs, and so
-    ' Application.StartupPath): the form then finds its files beside InvIllustrator.exe, as when a user starts it.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
-    End Function
 
     ' Opens the form as mainModule.Main does when it is given an argument (minimized, then Load maximizes it) and runs
     ' the test on it once it is up; the form is closed afterwards.
@@ -94,27 +87,6 @@ Public Class InvIllTests
             Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
         End Try
     End Sub
-
-    ' Acts on the dialog of this name once it is shown, then closes it if the action left it open.
-    Private Shared Sub OnDialog(ByVal name As String, ByVal act As Action(Of Form))
-        Dim tm As New Timer()
-        tm.Interval = 200
-        AddHandler tm.Tick, Sub()
-                                Dim d As Form = Application.OpenForms(name)
-                                If d Is Nothing OrElse Not d.Visible Then Return
-                                tm.Stop()
-                                Try
-                                    act(d)
-                                Finally
-                                    If Not d.IsDisposed AndAlso d.Visible Then d.Close()
-                                End Try
-                            End Sub
-        tm.Start()
-    End Sub
-
-    Private Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
 
     ' The form's own fields and handlers that the tests reach by name.
     Private Shared Function Field(ByVal f As frmInvIll, ByVal name As String) As Object

@@ -1,0 +1,37 @@
+Imports System.Runtime.InteropServices
+
+' What the tests of windows share: the command line the program is started with, and the dialogs they answer.
+Friend Module TestWindows
+    ' Mono's own call that sets the command line the runtime reports (Environment.GetCommandLineArgs, and so
+    ' Application.StartupPath): the form then finds its files beside the program, as when a user starts it.
+    <DllImport("__Internal")>
+    Friend Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
+    End Function
+
+    ' Acts on the dialog of this name once it is shown, then closes it if the action left it open.
+    Friend ReadOnly Pending As New List(Of Timer)
+    Friend Function OnDialog(ByVal name As String, ByVal act As Action(Of Form)) As Timer
+        Dim tm As New Timer()
+        Pending.Add(tm)
+        tm.Interval = 100
+        AddHandler tm.Tick, Sub()
+                                Dim d As Form = Nothing
+                                For Each o As Form In Application.OpenForms
+                                    If o.Name = name AndAlso o.Visible Then d = o
+                                Next
+                                If d Is Nothing Then Return
+                                tm.Stop()
+                                Try
+                                    act(d)
+                                Finally
+                                    If Not d.IsDisposed AndAlso d.Visible Then d.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    Friend Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+End Module
