@@ -80,19 +80,7 @@ Public Class GmwbTests
                                 End Try
                             End Sub
         tm.Start()
-        ' A window nobody answers (a message box, a dialog) is closed after a minute, and the test fails with its name.
-        Dim guard As New Timer()
-        guard.Interval = 60000
-        AddHandler guard.Tick, Sub()
-                                   guard.Stop()
-                                   Dim open As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-                                   If failure Is Nothing Then failure = New TimeoutException("still open: " & String.Join(", ", open.Select(Function(o) o.Name)))
-                                   open.Reverse()
-                                   For Each d As Form In open
-                                       d.Close()
-                                   Next
-                               End Sub
-        guard.Start()
+        Dim guard As Timer = CloseWindowsAfterAMinute(Sub(ex) If failure Is Nothing Then failure = ex)
         Try
             f.ShowDialog()
         Finally
@@ -102,9 +90,7 @@ Public Class GmwbTests
             Next
             Pending.Clear()
             f.Dispose()
-            ' the fonts of the closed windows are freed now, while no window is drawn (tests/test.runsettings)
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
+            FreeClosedWindows()
             RemoveHandler Application.ThreadException, onError
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
             For Each k As String In own.AllKeys

@@ -53,26 +53,14 @@ Public Class InvIllTests
                                 End Try
                             End Sub
         tm.Start()
-        ' A window left open by a failing test (a message box, a dialog) is closed after a minute.
-        Dim guard As New Timer()
-        guard.Interval = 60000
-        AddHandler guard.Tick, Sub()
-                                   guard.Stop()
-                                   If failure Is Nothing Then failure = New TimeoutException("a window stayed open")
-                                   For Each d As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-                                       d.Close()
-                                   Next
-                               End Sub
-        guard.Start()
+        Dim guard As Timer = CloseWindowsAfterAMinute(Sub(ex) If failure Is Nothing Then failure = ex)
         f.WindowState = FormWindowState.Minimized
         Try
             f.ShowDialog()
             f.Dispose()
         Finally
             guard.Stop()
-            ' the fonts of the closed windows are freed now, while no window is drawn (tests/test.runsettings)
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
+            FreeClosedWindows()
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
         End Try
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()

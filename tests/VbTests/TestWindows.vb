@@ -31,6 +31,30 @@ Friend Module TestWindows
         Return tm
     End Function
 
+    ' A window nobody answers (a message box, a dialog) is closed after a minute, and fail is given the names of
+    ' the windows that were open.
+    Friend Function CloseWindowsAfterAMinute(ByVal fail As Action(Of Exception)) As Timer
+        Dim guard As New Timer()
+        guard.Interval = 60000
+        AddHandler guard.Tick, Sub()
+                                   guard.Stop()
+                                   Dim open As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                   fail(New TimeoutException("still open: " & String.Join(", ", open.Select(Function(o) o.Name))))
+                                   open.Reverse()
+                                   For Each d As Form In open
+                                       d.Close()
+                                   Next
+                               End Sub
+        guard.Start()
+        Return guard
+    End Function
+
+    ' The fonts of the closed windows are freed now, while no window is drawn (tests/test.runsettings).
+    Friend Sub FreeClosedWindows()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
     Friend Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
     End Function
