@@ -45,7 +45,8 @@
 '   col 22 lowest fund value, today's $  col 23 highest fund value, today's $
 '
 ' SAReadRate(age, table, class, duration, file, password, ByRef rates, length): Data\SOR.CSD is text, one line per
-' "class sequence rate1 rate2 ..." ('#' starts a comment). rates(1) = average of the line's rates, rates(2..length)
+' "class sequence rate1 rate2 ..." ('#' starts a comment); class = allocation index + 1, sequence = age + 1 (the
+' callers' 0-based indexes). rates(1) = average of the line's rates, rates(2..length)
 ' = the line's rates in order, repeated; a stored rate of 100 or more means a loss of (rate - 100) %, as frmSOR shows.
 Imports System.Globalization
 Imports System.IO
@@ -217,7 +218,7 @@ Public Class CalculationEngine
 
     Public Function SAReadRate(ByVal age As Integer, ByVal table As Integer, ByVal rateClass As Integer, ByVal duration As Integer,
                                ByVal fileName As String, ByVal filePassword As String, ByRef rates As Double(), ByVal length As Integer) As Integer
-        Dim line() As Double = ReadCsdLine(fileName, rateClass, age)
+        Dim line() As Double = ReadCsdLine(fileName, rateClass + 1, age + 1)
         If line Is Nothing Then Return 0
         Dim sum As Double = 0
         For Each v As Double In line
