@@ -750,10 +750,12 @@ Partial Public Class frmInvIll
 
     ''' <summary>
     ''' Closing validates only the field being left, as on Windows: Mono's close validates every
-    ''' field, and the rules behind them would change a case nobody edited.
+    ''' field, and the rules behind them would change a case nobody edited. The field is left for the
+    ''' calculate button, which no rule reads (Mono's Validate() does nothing; entering a field again would
+    ''' validate it once more and clear its change).
     ''' </summary>
     Public Overrides Function ValidateChildren() As Boolean
-        SwitchFocus()
+        btnF9.Focus()
         Return True
     End Function
 

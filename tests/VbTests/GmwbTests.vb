@@ -332,13 +332,17 @@ Public Class GmwbTests
                                                           f.mnuExit.PerformClick()
                                                           Return asked
                                                       End Function
-        Run({"1"}, Sub(f)
-                       f.txtClFName.Focus()
-                       f.txtClFName.Text = "Changed"
-                       Assert.True(exitAsks(f))
-                       Assert.False(f.IsDisposed)
-                       Assert.True(f.Visible)
-                   End Sub)
+        ' the first name changed, still in its box or left with Tab
+        For Each tabAway As Boolean In {False, True}
+            Run({"1"}, Sub(f)
+                           f.txtClFName.Focus()
+                           f.txtClFName.Text = "Changed"
+                           If tabAway Then f.SelectNextControl(f.txtClFName, True, True, True, True)
+                           Assert.True(exitAsks(f))
+                           Assert.False(f.IsDisposed)
+                           Assert.True(f.Visible)
+                       End Sub)
+        Next
         ' a case nobody edited closes without the question, and its chart images go with the window
         Dim chart As String = Path.Combine(Path.GetTempPath(), "s1fv.bmp")
         Run({"1"}, Sub(f)
