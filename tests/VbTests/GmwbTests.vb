@@ -574,13 +574,21 @@ Public Class GmwbTests
 
     <Fact>
     Public Sub HistoryShowsTheSequenceOfReturns()
+        ' the 60/40 portfolio's historical rates: the line "3 3 rate1 rate2 ..." of SOR.CSD; 100 or more is a loss
+        Dim line As String = Array.Find(File.ReadAllLines(Path.Combine(Bin, "Data", "SOR.CSD")), Function(l) l.StartsWith("3 3 "))
+        Dim rates() As Double = line.Split(" "c).Skip(2).Select(Function(r) Double.Parse(r, Globalization.CultureInfo.InvariantCulture)).ToArray()
         Run({"1"}, Sub(f)
-                       Dim shown As Boolean = False
-                       f.cboSqnsOfReturns.SelectedIndex = 1
+                       Dim year1 As Object = Nothing, average As String = Nothing
+                       f.cboPortfolioAlloc.SelectedChoiceID = "C_PA_60%Fixed"
+                       f.cboSqnsOfReturns.SelectedChoiceID = "C_SOR_Historical"
                        Assert.True(f.btnHistory.Enabled)
-                       OnDialog("frmSOR", Sub(d) shown = True)
+                       OnDialog("frmSOR", Sub(d)
+                                              year1 = CType(d, frmSOR).dgvSOR.Rows(0).Cells(1).Value
+                                              average = CType(d, frmSOR).lblSORAvgRate.Text
+                                          End Sub)
                        f.btnHistory.PerformClick()
-                       Assert.True(shown)
+                       Assert.Equal(rates(0), CDbl(year1))
+                       Assert.Equal(rates.Select(Function(r) If(r >= 100, 100 - r, r)).Average().ToString("0.00"), average)
                    End Sub)
     End Sub
 
