@@ -241,6 +241,7 @@ Partial Public Class frmInvIll
         myBizRule.isRuleOn = False
         Try
             shuffleLoad.LoadFile(TempFolder & "\sessionInv.tmp", SerializeFileType.Binary)
+            MapInvIllControls(CType(shuffleLoad.ListArray(Me.Name), SortedList))
             FillFromListArray(shuffleLoad.ListArray)
         Catch ex As Exception
             Debug.WriteLine("LoadShuffleData")
@@ -249,6 +250,21 @@ Partial Public Class frmInvIll
         myBizRule.GeneralRule()
         ResetChangeFlags()
         isNewedOne = False
+    End Sub
+
+    ''' <summary>
+    ''' The reverse of MapGMWBControls: InvIllustrator's future or immediate income gives the mode, and its
+    ''' deposit-end and income ages the deposits-end choice, its deposit amount the subsequent deposits. Its
+    ''' requested rate is a fixed rate: a case without a sequence of returns and portfolio gets those of the
+    ''' default case (fixed rate, 100% fixed).
+    ''' </summary>
+    Private Sub MapInvIllControls(ByVal list As SortedList)
+        list(rdoAccumPayout.Name) = (CStr(list(cboCalcWhat.Name)) = "C_FutureIncome").ToString
+        list(rdoPayoutOnly.Name) = (CStr(list(cboCalcWhat.Name)) = "C_ImmediateIncome").ToString
+        list(cboDpstEndAt.Name) = "C_Age"
+        If list(chkSbsqtDpsts.Name) Is Nothing Then list(chkSbsqtDpsts.Name) = (Val(list(txtSubDepAmt.Name)) > 0).ToString
+        If list(cboSqnsOfReturns.Name) Is Nothing Then list(cboSqnsOfReturns.Name) = "C_SOR_FixedRate"
+        If list(cboPortfolioAlloc.Name) Is Nothing Then list(cboPortfolioAlloc.Name) = "C_PA_100%Fixed"
     End Sub
 
     ''' <summary>

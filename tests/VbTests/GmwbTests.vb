@@ -299,14 +299,31 @@ Public Class GmwbTests
 
     <Fact>
     Public Sub StartsFromTheSessionFileInvIllustratorHandsOver()
+        Dim session As String = Path.Combine(Path.GetTempPath(), "sessionInv.tmp")
         Run({"1"}, Sub(f)
                        f.txtClFName.Value = "Sam"
                        f.txtCurrSav.Value = 55555
-                       Invoke(f, "SerializeShuffleData", Path.Combine(Path.GetTempPath(), "sessionInv.tmp"))
+                       f.txtIncAtAge.Value = 66
+                       Invoke(f, "SerializeShuffleData", session)
                    End Sub)
+        ' as InvIllustrator writes it: its cboCalcWhat, none of GMWB's own mode, deposits-end, portfolio and sequence
+        Dim qs As New MiteTix.Utilities.QuoteSave()
+        qs.LoadFile(session, MiteTix.SerializeFileType.Binary)
+        For Each k As String In {"rdoAccumPayout", "rdoPayoutOnly", "cboDpstEndAt", "chkSbsqtDpsts", "cboPortfolioAlloc", "cboSqnsOfReturns"}
+            CType(qs.ListArray("frmInvIll"), SortedList).Remove(k)
+        Next
+        qs.SaveToFile(session, MiteTix.SerializeFileType.Binary)
         Run({"sessionInv.tmp", "1"}, Sub(f)
                                          Assert.Equal("Sam", f.txtClFName.Text)
                                          Assert.Equal(55555.0, f.txtCurrSav.Value)
+                                         Assert.True(f.rdoAccumPayout.Checked)
+                                         Assert.Equal(66.0, f.txtIncAtAge.Value)
+                                         Assert.Equal("C_Monthly", f.cboPOFreq.SelectedChoiceID)
+                                         Dim listed As Boolean = False
+                                         OnDialog("frmSoftLanding", Sub(d) listed = True)
+                                         f.btnF9.PerformClick()
+                                         Assert.False(listed)
+                                         Assert.True(f.CalcFlag)
                                      End Sub)
     End Sub
 
