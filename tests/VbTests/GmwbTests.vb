@@ -299,14 +299,31 @@ Public Class GmwbTests
 
     <Fact>
     Public Sub StartsFromTheSessionFileInvIllustratorHandsOver()
+        Dim session As String = Path.Combine(Path.GetTempPath(), "sessionInv.tmp")
         Run({"1"}, Sub(f)
                        f.txtClFName.Value = "Sam"
                        f.txtCurrSav.Value = 55555
-                       Invoke(f, "SerializeShuffleData", Path.Combine(Path.GetTempPath(), "sessionInv.tmp"))
+                       f.txtIncAtAge.Value = 66
+                       Invoke(f, "SerializeShuffleData", session)
                    End Sub)
+        ' as InvIllustrator writes it: its cboCalcWhat, none of GMWB's own mode, deposits-end, portfolio and sequence
+        Dim qs As New MiteTix.Utilities.QuoteSave()
+        qs.LoadFile(session, MiteTix.SerializeFileType.Binary)
+        For Each k As String In {"rdoAccumPayout", "rdoPayoutOnly", "cboDpstEndAt", "chkSbsqtDpsts", "cboPortfolioAlloc", "cboSqnsOfReturns"}
+            CType(qs.ListArray("frmInvIll"), SortedList).Remove(k)
+        Next
+        qs.SaveToFile(session, MiteTix.SerializeFileType.Binary)
         Run({"sessionInv.tmp", "1"}, Sub(f)
                                          Assert.Equal("Sam", f.txtClFName.Text)
                                          Assert.Equal(55555.0, f.txtCurrSav.Value)
+                                         Assert.True(f.rdoAccumPayout.Checked)
+                                         Assert.Equal(66.0, f.txtIncAtAge.Value)
+                                         Assert.Equal("C_Monthly", f.cboPOFreq.SelectedChoiceID)
+                                         Dim listed As Boolean = False
+                                         OnDialog("frmSoftLanding", Sub(d) listed = True)
+                                         f.btnF9.PerformClick()
+                                         Assert.False(listed)
+                                         Assert.True(f.CalcFlag)
                                      End Sub)
     End Sub
 
@@ -332,13 +349,17 @@ Public Class GmwbTests
                                                           f.mnuExit.PerformClick()
                                                           Return asked
                                                       End Function
-        Run({"1"}, Sub(f)
-                       f.txtClFName.Focus()
-                       f.txtClFName.Text = "Changed"
-                       Assert.True(exitAsks(f))
-                       Assert.False(f.IsDisposed)
-                       Assert.True(f.Visible)
-                   End Sub)
+        ' the first name changed, still in its box or left with Tab
+        For Each tabAway As Boolean In {False, True}
+            Run({"1"}, Sub(f)
+                           f.txtClFName.Focus()
+                           f.txtClFName.Text = "Changed"
+                           If tabAway Then f.SelectNextControl(f.txtClFName, True, True, True, True)
+                           Assert.True(exitAsks(f))
+                           Assert.False(f.IsDisposed)
+                           Assert.True(f.Visible)
+                       End Sub)
+        Next
         ' a case nobody edited closes without the question, and its chart images go with the window
         Dim chart As String = Path.Combine(Path.GetTempPath(), "s1fv.bmp")
         Run({"1"}, Sub(f)
@@ -570,13 +591,21 @@ Public Class GmwbTests
 
     <Fact>
     Public Sub HistoryShowsTheSequenceOfReturns()
+        ' the 60/40 portfolio's historical rates: the line "3 3 rate1 rate2 ..." of SOR.CSD; 100 or more is a loss
+        Dim line As String = Array.Find(File.ReadAllLines(Path.Combine(Bin, "Data", "SOR.CSD")), Function(l) l.StartsWith("3 3 "))
+        Dim rates() As Double = line.Split(" "c).Skip(2).Select(Function(r) Double.Parse(r, Globalization.CultureInfo.InvariantCulture)).ToArray()
         Run({"1"}, Sub(f)
-                       Dim shown As Boolean = False
-                       f.cboSqnsOfReturns.SelectedIndex = 1
+                       Dim year1 As Object = Nothing, average As String = Nothing
+                       f.cboPortfolioAlloc.SelectedChoiceID = "C_PA_60%Fixed"
+                       f.cboSqnsOfReturns.SelectedChoiceID = "C_SOR_Historical"
                        Assert.True(f.btnHistory.Enabled)
-                       OnDialog("frmSOR", Sub(d) shown = True)
+                       OnDialog("frmSOR", Sub(d)
+                                              year1 = CType(d, frmSOR).dgvSOR.Rows(0).Cells(1).Value
+                                              average = CType(d, frmSOR).lblSORAvgRate.Text
+                                          End Sub)
                        f.btnHistory.PerformClick()
-                       Assert.True(shown)
+                       Assert.Equal(rates(0), CDbl(year1))
+                       Assert.Equal(rates.Select(Function(r) If(r >= 100, 100 - r, r)).Average().ToString("0.00"), average)
                    End Sub)
     End Sub
 
