@@ -36,7 +36,7 @@ Partial Class frmYesNoSwitch
       '
       Me.Label1.Caption = ""
       Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-      Me.Label1.Language = MiteTix.Controls.LanguageTypes.English_US
+      Me.Label1.Language = MiteTix.Controls.LanguageTypes.English
       Me.TitleEx1.SetLanguage(Me.Label1, True)
       Me.Label1.Location = New System.Drawing.Point(8, 8)
       Me.Label1.Name = "Label1"
@@ -50,7 +50,7 @@ Partial Class frmYesNoSwitch
       Me.btnYes.ControlType = MiteTix.Controls.ControlType.Button
       Me.btnYes.DialogResult = System.Windows.Forms.DialogResult.Yes
       Me.TitleEx1.SetLanguage(Me.btnYes, True)
-      Me.btnYes.Language = MiteTix.Controls.LanguageTypes.English_US
+      Me.btnYes.Language = MiteTix.Controls.LanguageTypes.English
       Me.btnYes.Location = New System.Drawing.Point(16, 64)
       Me.btnYes.Name = "btnYes"
       Me.btnYes.PromptValues = Nothing
@@ -65,7 +65,7 @@ Partial Class frmYesNoSwitch
       Me.btnNo.ControlType = MiteTix.Controls.ControlType.Button
       Me.btnNo.DialogResult = System.Windows.Forms.DialogResult.No
       Me.TitleEx1.SetLanguage(Me.btnNo, True)
-      Me.btnNo.Language = MiteTix.Controls.LanguageTypes.English_US
+      Me.btnNo.Language = MiteTix.Controls.LanguageTypes.English
       Me.btnNo.Location = New System.Drawing.Point(120, 64)
       Me.btnNo.Name = "btnNo"
       Me.btnNo.PromptValues = Nothing
@@ -80,7 +80,7 @@ Partial Class frmYesNoSwitch
       Me.btnCancel.ControlType = MiteTix.Controls.ControlType.Button
       Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
       Me.TitleEx1.SetLanguage(Me.btnCancel, True)
-      Me.btnCancel.Language = MiteTix.Controls.LanguageTypes.English_US
+      Me.btnCancel.Language = MiteTix.Controls.LanguageTypes.English
       Me.btnCancel.Location = New System.Drawing.Point(224, 64)
       Me.btnCancel.Name = "btnCancel"
       Me.btnCancel.PromptValues = Nothing
@@ -93,7 +93,7 @@ Partial Class frmYesNoSwitch
       '
       Me.TitleEx1.BehaviorOne = False
       Me.TitleEx1.ConnectionString = Nothing
-      Me.TitleEx1.Language = MiteTix.Controls.LanguageTypes.English_US
+      Me.TitleEx1.Language = MiteTix.Controls.LanguageTypes.English
       '
       'frmYesNoSwitch
       '

@@ -42,7 +42,7 @@ Partial Class frmZoomChart
         '
         Me.TitleEx1.BehaviorOne = False
         Me.TitleEx1.ConnectionString = Nothing
-        Me.TitleEx1.Language = MiteTix.Controls.LanguageTypes.English_US
+        Me.TitleEx1.Language = MiteTix.Controls.LanguageTypes.English
         '
         'frmZoomChart
         '

@@ -13,7 +13,7 @@ Public Class frmZoomChart
 
 #Region "Variable and Constants "
 
-    Private Language As LanguageTypes = LanguageTypes.English_US
+    Private Language As LanguageTypes = LanguageTypes.English
 
     Private connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Application.StartupPath.ToString _
                                          & "\mfs.tmp; Jet OLEDB:database Password=DB_PASSWORD_PLACEHOLDER;"

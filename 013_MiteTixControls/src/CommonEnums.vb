@@ -82,7 +82,6 @@ End Enum
 Public Enum LanguageTypes
     English
     French
-    English_US = English
 End Enum
 
 Public Enum LastEventType

@@ -208,6 +208,8 @@ Public Class GmwbTests
                        f.mnuProcess.PerformClick()
                        Assert.True(File.Exists(pdf), pdf)
                        Assert.StartsWith("%PDF", File.ReadAllText(pdf))
+                       ' English dates in an English session (the default case's date of birth)
+                       Assert.Contains("Jul. 1, 1966", File.ReadAllText(pdf))
                    End Sub)
     End Sub
 
