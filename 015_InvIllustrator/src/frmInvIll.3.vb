@@ -756,7 +756,7 @@ Partial Public Class frmInvIll
         ' mandatory checks, closes the progress form with no message.
         status = CalculationII()       ' you must call it in the routine.
         If status = -1 Or status = -2 Or status = -5 Then
-            If iscalc Then ShowRule5Error()
+            If status = -5 And iscalc Then ShowRule5Error()
             prgs.CheckBox2.Checked = True
             prgs.Refresh()
             ' Images are created and copied before CallReport, which uses them.

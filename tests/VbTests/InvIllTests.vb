@@ -191,12 +191,17 @@ Public Class InvIllTests
                      f.txtClFName.Value = "Anne"
                      f.txtClLName.Value = "Roy"
                      File.Delete(Path.Combine(Path.GetTempPath(), "rffv.jpg"))
-                     ' After the calculation the form shows its "amount" notice (rule 5), which is closed.
-                     OnDialog("frmOK", Sub(d) Find(Of Button)(d, "btnOK").PerformClick())
+                     ' A good case: no error notice (rule 5's "amount" one) comes before the report.
+                     Dim notice As String = Nothing
+                     Dim watch As Timer = OnDialog("frmOK", Sub(d) notice = d.Text)
                      Raise(f, "mnuProcess_Click")
+                     watch.Stop()
+                     Assert.Null(notice)
                      Assert.True(File.Exists(pdf))
                      Dim text As String = File.ReadAllText(pdf)
                      Assert.Contains("Client: Anne Roy", text)
+                     ' An English session's report: English dates (the default case's date of birth).
+                     Assert.Contains("Jun. 15, 1981", text)
                      Assert.Contains("16,960", text)
                      ' The chart images of the report.
                      Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "rffv.jpg")))
