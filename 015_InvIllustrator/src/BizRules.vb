@@ -1655,7 +1655,8 @@ Public Class BizRules
 
             File.Copy(picName, newDest)
 
-            BitMap1 = New Bitmap(newDest.Replace("\", "/"))
+            ' Drawn into a 32-bit copy: Mono's PictureBox paints no 24-bit (JPEG) image.
+            BitMap1 = New Bitmap(New Bitmap(newDest.Replace("\", "/")))
             pictureBox1.Image = BitMap1
             pictureBox1.Tag = newDest
         Else

@@ -23,7 +23,7 @@ Partial Public Class frmInvIll
     Private ReportList As New SortedList
     Private projvalueudt As UDTSortedList
     Private specialprov As UDTSortedList
-    Private GridDataTable As New DataTable
+    Private GridDataTable As New DataTable("ResultGrid")
 
     Private m_wndRep As Integer
     Private objReportInstance As Object

@@ -184,6 +184,47 @@ Public Class InvIllTests
     End Sub
 
     <Fact>
+    Public Sub TheGridShowsFormattedMoneyPlainAgesAndFrenchHeadersInBothViews()
+        WithForm(Sub(f)
+                     f.btnF9.PerformClick()
+                     For Each view As RadioButton In {f.rdoDispFuture, f.rdoDispToday}
+                         view.Checked = True
+                         ' The column styles the grid draws with (Mono's DataGrid.CurrentTableStyle) and their text of row 1.
+                         Dim style As DataGridTableStyle = CType(GetType(DataGrid).GetProperty("CurrentTableStyle", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.Datagrid1), DataGridTableStyle)
+                         Dim text As Func(Of Integer, String) = Function(c) CStr(GetType(DataGridTextBoxColumn).GetMethod("GetFormattedValue", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Object)}, Nothing).Invoke(style.GridColumnStyles(c), {f.Datagrid1(0, c)}))
+                         Assert.Equal("Valeur du fonds", style.GridColumnStyles(4).HeaderText)
+                         Assert.Equal("16 960", text(4).Replace(ChrW(160), " "))
+                         Assert.Equal(CStr(f.Datagrid1(0, 1)), text(1))
+                     Next
+                 End Sub, "French")
+    End Sub
+
+    <Fact>
+    Public Sub ShowChartPaintsBothChartsOnTheScreen()
+        WithForm(Sub(f)
+                     f.btnF9.PerformClick()
+                     f.rdoShowChart.Checked = True
+                     Application.DoEvents()
+                     For Each p As PictureBox In {f.pctChartFV, f.pctChartDW}
+                         ' The screen under the picture box shows the chart's pixels.
+                         Dim shot As New Bitmap(p.Width, p.Height)
+                         Using g As Graphics = Graphics.FromImage(shot)
+                             g.CopyFromScreen(p.PointToScreen(Point.Empty), Point.Empty, p.Size)
+                         End Using
+                         Dim chart As Bitmap = CType(p.Image, Bitmap)
+                         Dim same As Integer = 0, all As Integer = 0
+                         For x As Integer = 0 To p.Width - 1 Step 10
+                             For y As Integer = 0 To p.Height - 1 Step 10
+                                 all += 1
+                                 If shot.GetPixel(x, y).ToArgb() = chart.GetPixel(x, y).ToArgb() Then same += 1
+                             Next
+                         Next
+                         Assert.True(same > all * 0.9, p.Name & ": " & same & " of " & all)
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ProcessWritesTheReportOfTheCase()
         WithForm(Sub(f)
                      Dim pdf As String = Path.Combine(UserFolder("PDF"), "Report.pdf")
