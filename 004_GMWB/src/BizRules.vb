@@ -2052,6 +2052,7 @@ Public Class BizRules
                         f.tpAlternateTabPage.Controls.Add(f.dgvGMWB)
                         f.dgvGMWB.DataSource = f.GetDataGridDataSourceGMWB(frmInvIll.SenarioType.Alternate_Today)
                 End Select
+                f.SetDataGridColumStyles()
             End If
             ' The grid is resumed and refreshed so the new data source is drawn at once.
             f.dgvGMWB.ResumeLayout() 'Layout Resumed so that the chart and grid can be displayed

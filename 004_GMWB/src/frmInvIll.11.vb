@@ -709,7 +709,8 @@ Partial Public Class frmInvIll
                     dgvGMWB.Columns(i).HeaderText = headersF(i)
                 End If
             End If
-            dgvGMWB.Columns(i).DefaultCellStyle.Format = "#,##0"
+            ' money with thousands; duration, age and year (columns 0, 1, 5) plain
+            dgvGMWB.Columns(i).DefaultCellStyle.Format = If(i < 2 Or i = 5, "##0", "#,##0")
             dgvGMWB.Columns(i).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dgvGMWB.Columns(i).SortMode = DataGridViewColumnSortMode.NotSortable
         Next

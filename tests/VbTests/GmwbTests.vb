@@ -543,6 +543,21 @@ Public Class GmwbTests
     End Sub
 
     <Fact>
+    Public Sub TheTableShowsFormattedMoneyPlainYearsAndFrenchHeadersInBothViews()
+        Run({"2"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       f.rdoShowTbl.Checked = True
+                       For Each view As RadioButton In {f.rdoDispFuture, f.rdoDispToday}
+                           view.Checked = True
+                           Dim row As DataGridViewRow = f.dgvGMWB.Rows(0)
+                           Assert.Equal("Valeur du fonds", f.dgvGMWB.Columns(4).HeaderText)
+                           Assert.Matches("^\d{1,3}( \d{3})+$", CStr(row.Cells(4).FormattedValue).Replace(ChrW(160), " "))
+                           Assert.Equal(CStr(row.Cells(5).Value), CStr(row.Cells(5).FormattedValue))
+                       Next
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ATabChangeShowsThatScenariosTable()
         Run({"1"}, Sub(f)
                        f.btnF9.PerformClick()
