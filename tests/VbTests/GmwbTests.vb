@@ -208,6 +208,8 @@ Public Class GmwbTests
                        f.mnuProcess.PerformClick()
                        Assert.True(File.Exists(pdf), pdf)
                        Assert.StartsWith("%PDF", File.ReadAllText(pdf))
+                       ' English dates in an English session (the default case's date of birth)
+                       Assert.Contains("Jul. 1, 1966", File.ReadAllText(pdf))
                    End Sub)
     End Sub
 
@@ -558,6 +560,21 @@ Public Class GmwbTests
                        OnDialog("frmZoomChart", Sub(d) zoomed = Find(Of PictureBox)(d, "PictureBox1").Image)
                        Invoke(f, "pctChartFV_DoubleClick", f.pctChartFV, EventArgs.Empty)
                        Assert.NotNull(zoomed)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheTableShowsFormattedMoneyPlainYearsAndFrenchHeadersInBothViews()
+        Run({"2"}, Sub(f)
+                       f.btnF9.PerformClick()
+                       f.rdoShowTbl.Checked = True
+                       For Each view As RadioButton In {f.rdoDispFuture, f.rdoDispToday}
+                           view.Checked = True
+                           Dim row As DataGridViewRow = f.dgvGMWB.Rows(0)
+                           Assert.Equal("Valeur du fonds", f.dgvGMWB.Columns(4).HeaderText)
+                           Assert.Matches("^\d{1,3}( \d{3})+$", CStr(row.Cells(4).FormattedValue).Replace(ChrW(160), " "))
+                           Assert.Equal(CStr(row.Cells(5).Value), CStr(row.Cells(5).FormattedValue))
+                       Next
                    End Sub)
     End Sub
 
