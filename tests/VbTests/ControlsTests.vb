@@ -92,15 +92,14 @@ End Class
 Public Class F1HelpWindowTests
     <Fact>
     Public Sub HelpWindowShowsTheMessageAndClosesOnAKey()
-        Dim owner As New Form
-        owner.Show()
-        Dim w As New F1HelpWindow With {.F1HelpMessage = "Enter the amount of the first deposit."}
+        Dim w As New F1HelpWindow With {.F1HelpMessage = "Enter the amount of the first deposit.|Limits apply."}
         w.Show()
-        w.Focus()
-        owner.Focus()
         Application.DoEvents()
-        w.Close()
-        Assert.True(w.IsDisposed OrElse Not w.Visible)
-        owner.Close()
+        Dim box As RichTextBox = Find(Of RichTextBox)(w, "RichTextBox1")
+        ' each "|" part on its own line
+        Assert.Equal({"Enter the amount of the first deposit.", "Limits apply.", ""}, box.Lines)
+        ' a key pressed in the window: its text box gets the key-down message (under Xvfb no window is active for SendKeys)
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {Message.Create(box.Handle, &H100, New IntPtr(Keys.A), IntPtr.Zero)})
+        Assert.True(w.IsDisposed)
     End Sub
 End Class
