@@ -150,16 +150,6 @@ Public Class GmwbTests
                    End Sub)
     End Sub
 
-    <Fact>
-    Public Sub StartsInFrenchWithArgument2()
-        Run({"2"}, Sub(f)
-                       Assert.StartsWith("Illustrateur de placements", f.Text)
-                       Assert.Equal("Prénom", f.lblClFName.Text)
-                       Assert.Equal("&Fichier", f.mnuFile.Text)
-                       Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
-                   End Sub)
-    End Sub
-
 
     <Fact>
     Public Sub F9CalculatesTheTableAndADepositChangesIt()
@@ -249,15 +239,15 @@ Public Class GmwbTests
 
                        f.txtClFName.Value = "Other"
                        f.txtCurrSav.Value = 5
-                       OnDialog("FrmOpenCase", Sub(d) f.OpenCase2.OK_Click(id, 1, 0))
+                       OnDialog("FrmOpenCase", Sub(d) PickCase(d, id, "cmdOK"))
                        f.mnuOpen.PerformClick()
                        Assert.Equal("Ben", f.txtClFName.Text)
                        Assert.Equal(123456.0, f.txtCurrSav.Value)
                        Assert.Equal("C_WM_LifeTimeAmt", f.cboInitInc.SelectedChoiceID)
 
                        OnDialog("FrmOpenCase", Sub(d)
-                                                   f.OpenCase2.Delete_Click(id)
-                                                   f.OpenCase2.Exit_Click()
+                                                   PickCase(d, id, "cmdDelete")
+                                                   Find(Of Button)(d, "cmdExit").PerformClick()
                                                End Sub)
                        f.mnuOpen.PerformClick()
                        Assert.Empty(f.OpenCase2.CaseData.Select("QuoteID = " & id.ToString))
@@ -312,11 +302,13 @@ Public Class GmwbTests
 
     <Fact>
     Public Sub ChangeLanguageRedrawsCaptionsAndMenus()
-        Run({"1"}, Sub(f)
-                       f.mnuLangauge.PerformClick()
+        ' started in French with argument 2, changed to English
+        Run({"2"}, Sub(f)
                        Assert.Equal("Prénom", f.lblClFName.Text)
-                       Assert.Equal("&Fichier", f.mnuFile.Text)
-                       Assert.StartsWith("Illustrateur de placements", f.Text)
+                       f.mnuLangauge.PerformClick()
+                       Assert.Equal("First Name", f.lblClFName.Text)
+                       Assert.Equal("&File", f.mnuFile.Text)
+                       Assert.StartsWith("Investment Illustrator", f.Text)
                        Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
                    End Sub)
     End Sub
@@ -521,49 +513,66 @@ Public Class GmwbTests
                                                 line2 = Find(Of Control)(d, "line2").Text
                                             End Sub)
                        f.mnuHelpAbout.PerformClick()
-                       Assert.Contains(" " & CStr(Field(f, "version")) & " ", line1)
-                       Assert.Matches(" \d{4}$", line2)
+                       ' the program's own version and build
+                       Dim v As Version = GetType(frmInvIll).Assembly.GetName().Version
+                       Assert.Equal("Version " & v.Major & "." & v.Minor & " - calculation engine " & v.Major & "." & v.Minor, line1)
+                       Assert.Equal("Build " & v.Build.ToString("0000"), line2)
                    End Sub)
     End Sub
+
+    ' Pixels of a chart's series (coloured, unlike its background, grid and text) in the upper half, left of the legend.
+    Private Shared Function SeriesPixelsAboveTheMiddle(ByVal img As Image) As Integer
+        Dim b As New Bitmap(img)
+        Dim n As Integer = 0
+        For y As Integer = 0 To b.Height \ 2
+            For x As Integer = 0 To b.Width * 3 \ 4
+                Dim c As Color = b.GetPixel(x, y)
+                If Math.Max(c.R, Math.Max(c.G, c.B)) - Math.Min(c.R, Math.Min(c.G, c.B)) > 60 Then n += 1
+            Next
+        Next
+        Return n
+    End Function
 
     <Fact>
     Public Sub ChartsAreDrawnAndADoubleClickZoomsOne()
         Run({"1"}, Sub(f)
                        f.btnF9.PerformClick()
                        f.rdoShowChart.Checked = True
-                       Assert.NotNull(f.pctChartFV.Image)
-                       Assert.NotNull(f.pctChartDW.Image)
-                       Dim zoomed As Image = Nothing
-                       OnDialog("frmZoomChart", Sub(d) zoomed = Find(Of PictureBox)(d, "PictureBox1").Image)
-                       Invoke(f, "pctChartFV_DoubleClick", f.pctChartFV, EventArgs.Empty)
-                       Assert.NotNull(zoomed)
-                   End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub ATabChangeShowsThatScenariosTable()
-        Run({"1"}, Sub(f)
-                       f.btnF9.PerformClick()
-                       f.rdoShowTbl.Checked = True
-                       f.TabControl1.SelectedIndex = 1
-                       Assert.Same(f.tpPrimaryTabPage, f.dgvGMWB.Parent)
-                       Assert.True(GridRows(f).Count > 10)
+                       ' the fund value line and the withdrawal bars rise into the upper half of their charts
+                       Assert.True(SeriesPixelsAboveTheMiddle(f.pctChartFV.Image) > 50)
+                       Assert.True(SeriesPixelsAboveTheMiddle(f.pctChartDW.Image) > 50)
+                       ' a double-click shows the fund value chart larger in the zoom window
+                       Dim width As Integer = 0, pixels As Integer = 0
+                       OnDialog("frmZoomChart", Sub(d)
+                                                    width = Find(Of PictureBox)(d, "PictureBox1").Image.Width
+                                                    pixels = SeriesPixelsAboveTheMiddle(Find(Of PictureBox)(d, "PictureBox1").Image)
+                                                End Sub)
+                       GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.pctChartFV, New Object() {EventArgs.Empty})
+                       Assert.True(width > f.pctChartFV.Image.Width)
+                       Assert.True(pixels > 50)
                    End Sub)
     End Sub
 
     <Fact>
     Public Sub TheToolbarIllustrationButtonCalculates()
         Run({"1"}, Sub(f)
-                       Invoke(f, "tbMainTB_ButtonClick", f.tbMainTB, New ToolBarButtonClickEventArgs(f.tbCalculate))
-                       Assert.True(f.CalcFlag)
+                       Press(f.tbCalculate)
+                       f.rdoShowTbl.Checked = True
+                       ' the default 100,000 after a year at the requested scenario's 6 %
+                       Assert.Equal(106000.0, CDbl(GridRows(f)(0)("Fund Value")))
+                       ' a tab change shows that scenario's table: the primary one's 4 %
+                       f.TabControl1.SelectedIndex = 1
+                       Assert.Same(f.tpPrimaryTabPage, f.dgvGMWB.Parent)
+                       Assert.Equal(104000.0, CDbl(GridRows(f)(0)("Fund Value")))
                    End Sub)
     End Sub
 
     <Fact>
     Public Sub DepositEndAgeSetsTheDepositEndYear()
         Run({"1"}, Sub(f)
-                       f.txtSubDepEndAge.Value = 70
-                       Invoke(f, "txtSubDepEndAge_Validated", f.txtSubDepEndAge, EventArgs.Empty)
+                       f.txtSubDepEndAge.Focus()
+                       f.txtSubDepEndAge.Text = "70"
+                       f.txtClFName.Focus()
                        Assert.Equal(70 - (f.dpIPDDpstStartDate.Value.Year - f.txtClAge.Value.Year) + 1, CInt(f.txtSubDepEndYear.Value))
                    End Sub)
     End Sub
@@ -599,7 +608,7 @@ Public Class GmwbTests
                                                       question = CType(d, frmYesNoSwitch).Label1.Text
                                                       AnswerNo(d)
                                                   End Sub)
-                       Invoke(f, "tbMainTB_ButtonClick", f.tbMainTB, New ToolBarButtonClickEventArgs(f.tbInvIll))
+                       Press(f.tbInvIll)
                    End Sub)
         ' the program the button started, with the session file and the language: ended here by its id
         Dim started As String = Nothing

@@ -58,4 +58,24 @@ Friend Module TestWindows
     Friend Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
     End Function
+
+    ' A click on a toolbar button, as its toolbar reports it (Mono's ToolBarButton has no PerformClick).
+    Friend Sub Press(ByVal b As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b.Parent, New Object() {New ToolBarButtonClickEventArgs(b)})
+    End Sub
+
+    ' In the open-case dialog: picks the client that holds this case, then the case, and presses the button.
+    Friend Sub PickCase(ByVal d As Form, ByVal caseID As Integer, ByVal button As String)
+        Dim tree As TreeView = Find(Of TreeView)(d, "trCaseTree")
+        For Each client As ListViewItem In Find(Of ListView)(d, "listClient").Items
+            client.Selected = True
+            For Each n As TreeNode In tree.Nodes
+                If CInt(n.Tag) = caseID Then
+                    tree.SelectedNode = n
+                    Find(Of Button)(d, button).PerformClick()
+                    Return
+                End If
+            Next
+        Next
+    End Sub
 End Module
