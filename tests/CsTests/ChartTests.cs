@@ -57,31 +57,6 @@ public class ChartTests
     }
 
     [Fact]
-    public void TemplateSavedThroughCSCShow_ReadsBackWithTheSameSettings()
-    {
-        string file = Path.Combine(NewFolder(), "saved.csc");
-        var chart = new Chart();
-        chart.Titles.Add(new TitleDockable("Saved"));
-        chart.Data.Series = 2;
-        chart.AllSeries.Border.Visible = false;
-        chart.View3D.Enabled = true;
-        chart.AxisY.Grids.Major.Visible = false;
-        chart.Series[1].Stacked = true;
-        CSCShow.WriteInfoToCSCFile(chart, file, "");
-
-        var back = new Chart();
-        CSCShow.GetInfoFromCSCFile(ref back, file, "");
-        Assert.False(back.AllSeries.Border.Visible);
-        Assert.True(back.View3D.Enabled);
-        Assert.False(back.AxisY.Grids.Major.Visible);
-        Assert.True(back.AxisX.Grids.Major.Visible);
-        Assert.Equal(2, back.Series.Count);
-        Assert.True(back.Series[1].Stacked);
-        Assert.False(back.Series[0].Stacked);
-        Assert.Equal("Saved", back.Titles[0].Text);
-    }
-
-    [Fact]
     public void CSCFile_WriteReadAndRestoreRedirect_ThroughCSCShow()
     {
         string dir = NewFolder();

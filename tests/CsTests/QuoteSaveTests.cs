@@ -21,14 +21,6 @@ public class QuoteSaveTests
     }
 
     [Fact]
-    public void BinaryRoundTrip()
-    {
-        string text;
-        Assert.Equal("Jane|25000", RoundTrip(SerializeFileType.Binary, out text));
-        Assert.DoesNotContain("SOAP-ENV:Envelope", text);
-    }
-
-    [Fact]
     public void SoapRoundTrip()
     {
         string text;

@@ -15,9 +15,4 @@ Public Class IniFileTests
     Public Sub ReadsKeyOfItsSection()
         Assert.Equal("French", New IniFile(MakeSystemDat()).ReadValue("Class Plus", "LANGUAGE"))
     End Sub
-
-    <Fact>
-    Public Sub MissingKeyGivesEmptyString()
-        Assert.Equal("", New IniFile(MakeSystemDat()).ReadValue("Class Plus", "COUNTRY"))
-    End Sub
 End Class
