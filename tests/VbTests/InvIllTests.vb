@@ -32,10 +32,11 @@ Public Class InvIllTests
 
     ' Opens the form as mainModule.Main does when it is given an argument (minimized, then Load maximizes it) and runs
     ' the test on it once it is up; the form is closed afterwards.
-    Private Sub WithForm(ByVal test As Action(Of frmInvIll), Optional ByVal language As String = "English")
+    Private Sub WithForm(ByVal test As Action(Of frmInvIll), Optional ByVal language As String = "English", Optional ByVal session As Boolean = False)
         Install()
         Dim oldArgs() As String = Environment.GetCommandLineArgs()
         Dim args() As String = {Path.Combine(Bin, "InvIllustrator.exe"), If(language = "French", "2", "1")}
+        If session Then args = {args(0), "sessionCP.tmp", args(1)}
         mono_runtime_set_main_args(args.Length, args)
         mainModule.ConfigSetting = New MiteTix.Utilities.Config()
         Dim f As New frmInvIll()
@@ -66,20 +67,17 @@ Public Class InvIllTests
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
-    ' Calls one of the form's own (private) handlers as its control would.
-    Private Shared Sub Raise(ByVal f As frmInvIll, ByVal handler As String, Optional ByVal e As EventArgs = Nothing)
-        Dim m As MethodInfo = GetType(frmInvIll).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance)
-        Try
-            m.Invoke(f, If(m.GetParameters().Length = 0, Nothing, New Object() {f, If(e, EventArgs.Empty)}))
-        Catch ex As TargetInvocationException
-            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
-        End Try
-    End Sub
-
-    ' The form's own fields and handlers that the tests reach by name.
+    ' The form's own fields that the tests reach by name.
     Private Shared Function Field(ByVal f As frmInvIll, ByVal name As String) As Object
         Return GetType(frmInvIll).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
+
+    ' Types a date into the picker's box and leaves it.
+    Private Shared Sub TypeDate(ByVal dp As MiteTix.Controls.DatePicker2, ByVal d As Date)
+        Dim box As Control = Find(Of Control)(dp, "txtDate")
+        box.Text = d.ToString("dd\/MM\/yyyy")
+        ControlsTests.Leave(box)
+    End Sub
 
     Private Shared Function UserFolder(ByVal name As String) As String
         Return Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, GetType(frmInvIll).Namespace, GetType(frmInvIll).Namespace, name)
@@ -123,15 +121,6 @@ Public Class InvIllTests
                      Assert.Equal("C_Ontario", f.cboClProv.SelectedChoiceID)
                      Assert.Equal(10000.0, f.txtCurrSav.Value)
                  End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub StartsInFrenchWithArgument2()
-        WithForm(Sub(f)
-                     Assert.StartsWith("Illustrateur de placements", f.Text)
-                     Assert.Equal("Nom", f.Label2.Text)
-                     Assert.Equal("Nouveau", f.tbNew.Text)
-                 End Sub, "French")
     End Sub
 
     <Fact>
@@ -193,7 +182,7 @@ Public Class InvIllTests
                      File.Delete(Path.Combine(Path.GetTempPath(), "rffv.jpg"))
                      ' After the calculation the form shows its "amount" notice (rule 5), which is closed.
                      OnDialog("frmOK", Sub(d) Find(Of Button)(d, "btnOK").PerformClick())
-                     Raise(f, "mnuProcess_Click")
+                     f.mnuProcess.PerformClick()
                      Assert.True(File.Exists(pdf))
                      Dim text As String = File.ReadAllText(pdf)
                      Assert.Contains("Client: Anne Roy", text)
@@ -208,13 +197,13 @@ Public Class InvIllTests
         WithForm(Sub(f)
                      f.txtCurrSav.Value = 12345
                      OnSaveName("Saved case")
-                     Raise(f, "mnuSave_Click")
+                     f.mnuSave.PerformClick()
                      Dim id As Integer = f.QuoteID
                      Assert.True(id > 0)
-                     Raise(f, "mnuNew_Click")
+                     f.mnuNew.PerformClick()
                      Assert.Equal(10000.0, f.txtCurrSav.Value)
-                     ' What the open-case dialog reports when the case is picked: quote, agent, client.
-                     GetType(frmInvIll).GetMethod("OpenCase2_OnOKCase", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, id, 1, 0})
+                     OnDialog("FrmOpenCase", Sub(d) PickCase(d, id, "cmdOK"))
+                     f.mnuOpen.PerformClick()
                      Assert.Equal(12345.0, f.txtCurrSav.Value)
                  End Sub)
     End Sub
@@ -226,11 +215,11 @@ Public Class InvIllTests
                      Dim sav As String = Path.Combine(Tmp, "case.sav")
                      f.txtCurrSav.Value = 23456
                      OnFileDialog(sav)
-                     Raise(f, "mnuExport_Click")
+                     f.mnuExport.PerformClick()
                      Assert.Contains("txtCurrSav", File.ReadAllText(sav))
-                     Raise(f, "mnuNew_Click")
+                     f.mnuNew.PerformClick()
                      OnFileDialog(sav)
-                     Raise(f, "mnuImport_Click")
+                     f.mnuImport.PerformClick()
                      Assert.Equal(23456.0, f.txtCurrSav.Value)
                      Assert.True(f.CalcFlag)
                  End Sub)
@@ -239,14 +228,14 @@ Public Class InvIllTests
     <Fact>
     Public Sub SavesDefaultOneAndOpensIt()
         WithForm(Sub(f)
-                     Raise(f, "mnuDefaults_Select")
+                     f.mnuDefaults.PerformSelect()
                      Assert.False(f.mnuDefaultOpen1.Enabled)
                      f.txtCurrSav.Value = 34567
-                     Raise(f, "mnuDefaultSave1_Click")
-                     Raise(f, "mnuDefaults_Select")
+                     f.mnuDefaultSave1.PerformClick()
+                     f.mnuDefaults.PerformSelect()
                      Assert.True(f.mnuDefaultOpen1.Enabled)
-                     Raise(f, "mnuNew_Click")
-                     Raise(f, "mnuDefaultOpen1_Click")
+                     f.mnuNew.PerformClick()
+                     f.mnuDefaultOpen1.PerformClick()
                      Assert.Equal(34567.0, f.txtCurrSav.Value)
                      Assert.True(f.CalcFlag)
                  End Sub)
@@ -265,23 +254,26 @@ Public Class InvIllTests
                                                       Find(Of MiteTix.Controls.TextboxMasked)(d, "AgentBusPhNo").Value = "(613)555-0100"
                                                       Find(Of Button)(d, "btnOK").PerformClick()
                                                   End Sub)
-                     Raise(f, "mnuAgentInfo_Click")
+                     f.mnuAgentInfo.PerformClick()
                      Assert.EndsWith(" - Marie Roy", f.Text)
                  End Sub)
     End Sub
 
     <Fact>
     Public Sub ChangesLanguageAndShowsAbout()
+        ' started in French with argument 2, changed to English
         WithForm(Sub(f)
-                     Raise(f, "mnuLangauge_Click")
-                     Assert.StartsWith("Illustrateur de placements", f.Text)
                      Assert.Equal("Nom", f.Label2.Text)
-                     Assert.Equal("10000,00$", Text.RegularExpressions.Regex.Replace(f.txtCurrSav.Text, "[\s\u00A0\u202F]", ""))
+                     f.mnuLangauge.PerformClick()
+                     Assert.StartsWith("Investment Illustrator", f.Text)
+                     Assert.Equal("Last Name", f.Label2.Text)
+                     Assert.Equal("New", f.tbNew.Text)
+                     Assert.Equal("$10,000.00", f.txtCurrSav.Text.Replace(" ", ""))
                      Dim about As String = Nothing
                      OnDialog("frmAbout", Sub(d) about = d.Text)
-                     Raise(f, "mnuHelpAbout_Click")
-                     Assert.Equal("À propos", about)
-                 End Sub)
+                     f.mnuHelpAbout.PerformClick()
+                     Assert.Equal("About", about)
+                 End Sub, "French")
     End Sub
 
     <Fact>
@@ -291,17 +283,17 @@ Public Class InvIllTests
                                                      CType(d, frmAdHocDeposit).dv(0)(1) = 5000
                                                      Find(Of Button)(d, "btnOK").PerformClick()
                                                  End Sub)
-                     Raise(f, "btnCustDep_Click")
+                     f.btnCustDep.PerformClick()
                      Assert.Equal(5000.0, CDbl(f.ACEAdHocPremium.dt.Rows(1)(1)))
 
                      f.cboCalcWhat.SelectedChoiceID = "C_ImmediateIncome"
                      f.txtEndFdAtAge.Value = 90
-                     Raise(f, "txtEndFdAtAge_Validated")
+                     ControlsTests.Leave(f.txtEndFdAtAge)
                      OnDialog("frmAdHocPayout", Sub(d)
                                                     CType(d, frmAdHocPayout).dv(0)(1) = 2000
                                                     Find(Of Button)(d, "btnOK").PerformClick()
                                                 End Sub)
-                     Raise(f, "btnCustPayout_Click")
+                     f.btnCustPayout.PerformClick()
                      Assert.Equal(2000.0, CDbl(f.ACEAdHocPayout.dt.Rows(1)(1)))
                  End Sub)
     End Sub
@@ -310,20 +302,9 @@ Public Class InvIllTests
     Public Sub TaxRateProjectedValueAndSalaryDialogsFillTheCase()
         WithForm(Sub(f)
                      OnDialog("frmMTR", Sub(d) Find(Of Button)(d, "btnOK").PerformClick())
-                     Raise(f, "btnMTR_Click")
+                     f.btnMTR.PerformClick()
                      ' The first row of the rate list (Alberta).
                      Assert.Equal(39.0, f.txtClMTR.Value)
-
-                     OnDialog("frmProjValue", Sub(d)
-                                                  Dim pv As frmProjValue = CType(d, frmProjValue)
-                                                  pv.dpPurchasedDate.Value = f.IllustrationDate.AddYears(-2)
-                                                  pv.txtPOReqRt.Value = 5
-                                                  pv.btnOK.PerformClick()
-                                              End Sub)
-                     Raise(f, "btnProjValue_Click")
-                     ' 10,000 bought two years ago at 5 %.
-                     Assert.InRange(f.txtCurrSav.Value, 11020.0, 11030.0)
-                     Assert.Equal(5.0, f.txtPOReqRt.Value)
 
                      OnDialog("frmProjSal", Sub(d)
                                                 Dim ps As frmProjSal = CType(d, frmProjSal)
@@ -332,8 +313,22 @@ Public Class InvIllTests
                                                 ps.txtClRetAge.Value = 65
                                                 ps.ProjectedSalary()
                                             End Sub)
-                     Raise(f, "btnProjsalary_Click")
+                     f.btnProjsalary.PerformClick()
                      Assert.Equal("90306", CStr(CType(Field(f, "projSalUDT"), MiteTix.Utilities.UDTSortedList).ControlList("txtClProjSal")))
+
+                     ' an income with a purchase date other than today shows the projected value button
+                     f.cboCalcWhat.SelectedChoiceID = "C_ImmediateIncome"
+                     TypeDate(f.dpPurchaseDate, f.IllustrationDate.AddMonths(1))
+                     OnDialog("frmProjValue", Sub(d)
+                                                  Dim pv As frmProjValue = CType(d, frmProjValue)
+                                                  pv.dpPurchasedDate.Value = f.IllustrationDate.AddYears(-2)
+                                                  pv.txtPOReqRt.Value = 5
+                                                  pv.btnOK.PerformClick()
+                                              End Sub)
+                     f.btnProjValue.PerformClick()
+                     ' 10,000 bought two years ago at 5 %.
+                     Assert.InRange(f.txtCurrSav.Value, 11020.0, 11030.0)
+                     Assert.Equal(5.0, f.txtPOReqRt.Value)
                  End Sub)
     End Sub
 
@@ -350,7 +345,7 @@ Public Class InvIllTests
                                                     amount = Find(Of MiteTix.Controls.TextBoxNumber)(d, "txtUnlockAmount").Value
                                                     Find(Of Button)(d, "btnSPOk").PerformClick()
                                                 End Sub)
-                     Raise(f, "btnSpecialProv_Click")
+                     f.btnSpecialProv.PerformClick()
                      ' Half of the current savings may be unlocked in Alberta when the income starts now.
                      Assert.Equal(5000.0, amount)
                      Assert.Equal("5000", CStr(CType(Field(f, "specialprov"), MiteTix.Utilities.UDTSortedList)("txtUnlockAmount")))
@@ -361,32 +356,30 @@ Public Class InvIllTests
     Public Sub IncomeStartDateBeforeTheDepositsAsksWhichToKeep()
         WithForm(Sub(f)
                      f.cboCalcWhat.SelectedChoiceID = "C_ImmediateIncome"
-                     f.dpIncomeStartDate.Value = f.dpIncomeStartDate.MinDate
-                     Assert.True(f.dpIncomeStartDate.Value < f.dpDepositStartDate.Value)
                      OnDialog("frmIncomeStartDate", Sub(d)
                                                         CType(d, frmIncomeStartDate).rdoChoice2.Checked = True
                                                         Find(Of Button)(d, "btnOK").PerformClick()
                                                     End Sub)
-                     Raise(f, "dpIncomeStartDate_ValidationSucceeded")
+                     ' the earliest income start date, before the deposit start date
+                     TypeDate(f.dpIncomeStartDate, f.dpIncomeStartDate.MinDate)
                      Assert.Equal(f.dpDepositStartDate.Value, f.dpIncomeStartDate.Value)
                  End Sub)
     End Sub
 
     <Fact>
     Public Sub StartsFromTheSessionOfGmwbAndHandsItsCaseBack()
+        Dim qs As New MiteTix.Utilities.QuoteSave()
+        Dim l As New SortedList()
+        l.Add("txtCurrSav", "54321")
+        l.Add("cboClProv", "C_Quebec")
+        qs.ListArray.Add("frmInvIll", l)
+        qs.SaveToFile(Path.Combine(Path.GetTempPath(), "sessionCP.tmp"), MiteTix.SerializeFileType.Binary)
         WithForm(Sub(f)
-                     Dim qs As New MiteTix.Utilities.QuoteSave()
-                     Dim l As New SortedList()
-                     l.Add("txtCurrSav", "54321")
-                     l.Add("cboClProv", "C_Quebec")
-                     qs.ListArray.Add("frmInvIll", l)
-                     qs.SaveToFile(Path.Combine(Path.GetTempPath(), "sessionCP.tmp"), MiteTix.SerializeFileType.Binary)
-                     Raise(f, "LoadShuffleData")
                      Assert.Equal(54321.0, f.txtCurrSav.Value)
                      Assert.Equal("C_Quebec", f.cboClProv.SelectedChoiceID)
 
                      Dim started As New List(Of Integer)(Children())
-                     Raise(f, "tbMainTB_ButtonClick", New ToolBarButtonClickEventArgs(f.tbGMWB))
+                     Press(f.tbGMWB)
                      For Each pid As Integer In Children()
                          If Not started.Contains(pid) Then Process.GetProcessById(pid).Kill()
                      Next
@@ -394,7 +387,7 @@ Public Class InvIllTests
                      back.LoadFile(Path.Combine(Path.GetTempPath(), "sessionInv.tmp"), MiteTix.SerializeFileType.Binary)
                      Assert.Equal("54321", CStr(CType(back.ListArray("frmInvIll"), SortedList)("txtCurrSav")))
                      Assert.False(f.Visible)
-                 End Sub)
+                 End Sub, session:=True)
     End Sub
 
     ' The processes this test host started (Linux: the parent id is the 4th field of /proc/<pid>/stat).
@@ -418,7 +411,7 @@ Public Class InvIllTests
     Public Sub ExitClosesTheFormAndDropsTheSessionFile()
         WithForm(Sub(f)
                      File.WriteAllText(Path.Combine(Path.GetTempPath(), "sessionCP.tmp"), "")
-                     Raise(f, "mnuExit_Click")
+                     f.mnuExit.PerformClick()
                      Assert.False(f.Visible)
                      Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), "sessionCP.tmp")))
                  End Sub)
