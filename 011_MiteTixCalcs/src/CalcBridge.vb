@@ -806,8 +806,8 @@ Public Class CalcBridge
     End Enum
 
     ''' <summary>
-    ''' LOAN_AMOUNT matches the literal 11 written to the SolveTypeScenario slots; GetSolveType can
-    ''' also return 14, which has no member here.
+    ''' LOAN_AMOUNT (11) goes to the SolveTypeScenario slots where GetSolveType returns 0; GetSolveType
+    ''' can also return 14, which has no member here.
     ''' </summary>
     Private Enum SolveType
         LOAN_AMOUNT = 11
@@ -852,7 +852,7 @@ Public Class CalcBridge
     ''' </summary>
     Public Function DoCalc1(ByVal DebugFlag As Integer, ByVal strCSJPath As String, ByRef arrGeneralOut(,) As Double, ByVal illustrationDate As Date) As Double(,,)
         Dim _MAX_calc As Integer
-        Dim r As Integer = 6 : Dim X As Object
+        Dim r As Integer = GetSolveType() : Dim X As Object
 
         Dim arrGeneral(48) As Double
         Dim arrProducts(216, 1) As Double
@@ -1071,7 +1071,8 @@ Public Class CalcBridge
 
         ' CType from String throws InvalidCastException when versionNumber is not numeric.
         arrGeneral(GENERAL.VersionNumber) = CType(Me.versionNumber, Double) '//Version Number (used in S1pen).
-        arrGeneral(GENERAL.InflationRate) = 0 '//Inflation Rate = 0 for this calc.
+        ' A form without txtInflationRate (004) reads 0.
+        arrGeneral(GENERAL.InflationRate) = Me.GetUDTValue_Double("txtInflationRate")
         arrGeneral(GENERAL.Frequency) = 12
         arrGeneral(GENERAL.PPP) = 0
         ' The WithdrawalType slot carries the txtAccReqRt rate only for the fixed-rate sequence, or
@@ -1091,6 +1092,13 @@ Public Class CalcBridge
         If Me.GetUDTValue("cboClProv") = "C_Newfoundland" And _
             GetUDTValue("cboPOPrd") = "C_LIF" Then
             arrGeneral(GENERAL.TargetAge) = 80
+        End If
+        ' The value the user knows: a savings goal at its age, or a target income.
+        If GetUDTValue("cboCalcKnow") = "C_SavingsGoal" Then
+            arrGeneral(GENERAL.TargetValue) = GetUDTValue_Double("txtSavGoal")
+            arrGeneral(GENERAL.TargetAge) = GetUDTValue_Double("txtSavGoalAge")
+        ElseIf GetUDTValue("cboCalcKnow") = "C_TargetIncome" Then
+            arrGeneral(GENERAL.TargetValue) = GetUDTValue_Double("txtIncAmt")
         End If
 
         ' GetUDTValue returns Object, so this late-bound call picks the Date or String overload of
@@ -1196,10 +1204,11 @@ Public Class CalcBridge
         arrGeneral(GENERAL.NumberOfScenarios) = 2 '/*//put 2 only for best and worst case scenarios
         arrGeneral(GENERAL.SolveScenario) = 1   '/*this is the scenario used to solve the loan amount or payment amount*/
 
-        ' 11 is the value of SolveType.LOAN_AMOUNT.
-        arrGeneral(GENERAL.SolveTypeScenario1) = 11 '/*this is the type of calculation which is being performed in scenario 1*/
-        arrGeneral(GENERAL.SolveTypeScenario2) = 11 '/*this is the type of calculation which is being performed in scenario 2*/
-        arrGeneral(GENERAL.SolveTypeScenario3) = 11 '/*this is the type of calculation which is being performed in scenario 3*/
+        ' 11 is the value of SolveType.LOAN_AMOUNT, kept where GetSolveType finds no choice (004).
+        If iSolveType = 0 Then iSolveType = SolveType.LOAN_AMOUNT
+        arrGeneral(GENERAL.SolveTypeScenario1) = iSolveType '/*this is the type of calculation which is being performed in scenario 1*/
+        arrGeneral(GENERAL.SolveTypeScenario2) = iSolveType '/*this is the type of calculation which is being performed in scenario 2*/
+        arrGeneral(GENERAL.SolveTypeScenario3) = iSolveType '/*this is the type of calculation which is being performed in scenario 3*/
         ' This slot carries today's date as a YYYYMMDD number, not IllustrationDate.
         arrGeneral(GENERAL.NumberOfGeneralStrings) = Me.GetYYYYMMDD(Today())
 

@@ -177,7 +177,7 @@ Public Class InvIllTests
                      Assert.True(f.PrimaryTabPage.Controls.Contains(f.Datagrid1))
                      Assert.NotEqual(fund1, CDbl(CType(f.Datagrid1.DataSource, DataView)(0)("Fund Value")))
 
-                     ' Today's dollars: the calculation bridge runs with no inflation, so the amounts stay.
+                     ' Today's dollars: the same years.
                      f.rdoDispToday.Checked = True
                      Assert.Equal(future.Count, CType(f.Datagrid1.DataSource, DataView).Count)
                  End Sub)
@@ -303,6 +303,54 @@ Public Class InvIllTests
                                                 End Sub)
                      Raise(f, "btnCustPayout_Click")
                      Assert.Equal(2000.0, CDbl(f.ACEAdHocPayout.dt.Rows(1)(1)))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalculatesTheDepositsTheirEndAgeOrTheIncomeThatMeetTheTarget()
+        WithForm(Sub(f)
+                     Dim last As Func(Of DataRowView) = Function() CType(f.Datagrid1.DataSource, DataView).Cast(Of DataRowView)().Last()
+                     f.cboCalcWhat.SelectedChoiceID = "C_DepositsRequired"
+                     f.cboCalcKnow.SelectedChoiceID = "C_SavingsGoal"
+                     f.cboAccPrd.SelectedChoiceID = "C_RRSP"
+                     f.cboSubDepFreq.SelectedChoiceID = "C_Monthly"
+                     f.txtSavGoal.Value = 500000
+                     f.txtSubDepEndAge.Value = 65
+                     f.btnF9.PerformClick()
+                     Assert.Equal(65.0, CDbl(last()("Age")))
+                     Assert.InRange(CDbl(last()("Fund Value")), 499999.0, 500001.0)
+
+                     ' 3,000 a month reach the goal with deposits that end before 65
+                     f.cboCalcWhat.SelectedChoiceID = "C_DepositEndAge"
+                     f.txtSubDepAmt.Value = 3000
+                     f.btnF9.PerformClick()
+                     Assert.Equal(0.0, CDbl(last()("Deposits")))
+                     Assert.True(CDbl(last()("Fund Value")) >= 500000)
+
+                     ' the income the fund pays from 65 until it is spent at 90
+                     f.cboCalcWhat.SelectedChoiceID = "C_FutureIncome"
+                     f.cboPOPrd.SelectedChoiceID = "C_RRIF"
+                     f.cboInitInc.SelectedChoiceID = "C_Calculate"
+                     f.cboPOFreq.SelectedChoiceID = "C_Monthly"
+                     f.txtIncAtAge.Value = 65
+                     Raise(f, "txtIncAtAge_Validated")
+                     f.txtEndFdAtAge.Value = 90
+                     f.txtSubDepEndAge.Value = 64
+                     f.btnF9.PerformClick()
+                     Dim at90 As DataRowView = CType(f.Datagrid1.DataSource, DataView).Cast(Of DataRowView)().First(Function(r) CDbl(r("Age")) = 90)
+                     Assert.True(CDbl(at90("Withdrawals")) > 0)
+                     Assert.InRange(CDbl(at90("Fund Value")), -1.0, 1.0)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TodaysDollarsAreFutureDollarsLessInflation()
+        WithForm(Sub(f)
+                     f.txtInflationRate.Value = 2
+                     f.btnF9.PerformClick()
+                     Dim future As Double = CDbl(CType(f.Datagrid1.DataSource, DataView)(9)("Fund Value"))
+                     f.rdoDispToday.Checked = True
+                     Assert.Equal(future / 1.02 ^ 10, CDbl(CType(f.Datagrid1.DataSource, DataView)(9)("Fund Value")), 6)
                  End Sub)
     End Sub
 
