@@ -2237,17 +2237,18 @@ Public Class BizRules
         If Company = "COOP" Then
             hSV = Year(f.dpPurchaseDate.Value)
         Else
-            hSV = Year(f.IllustrationDate)
+            ' Counted from the policy issue year, year 1 of the calculation, as the deposit table is.
+            hSV = Year(f.dpIPDDpstStartDate.Value)
         End If
 
 
         ' With the income start date shown, payout starts with the purchase year, or the year
-        ' after the illustration year. Otherwise it starts with the income start age.
+        ' after the policy issue year. Otherwise it starts with the income start age.
         If f.dpIncomeStartDate.Visible Then
             If Company = "COOP" Then
                 startValue = Year(f.dpPurchaseDate.Value)
             Else
-                startValue = Year(f.IllustrationDate) + 1
+                startValue = hSV + 1
             End If
         Else
 
@@ -2258,7 +2259,7 @@ Public Class BizRules
                 startValue = Math.Max(Year(f.IllustrationDate) + 1, startValue)
             Else
                 startValue = Year(f.txtClAge.Value) + f.txtIncAtAge.Value + 1
-                startValue = Math.Max(Year(f.IllustrationDate) + 1, startValue)
+                startValue = Math.Max(hSV + 1, startValue)
             End If
         End If
 

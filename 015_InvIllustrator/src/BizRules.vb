@@ -1933,7 +1933,7 @@ Public Class BizRules
 
     ''' <summary>
     ''' Calendar-year range for custom deposits. The start is the year after the purchase date
-    ''' (COOP) or the illustration date. The end is birth year + deposit-end age, plus 1 outside
+    ''' (COOP) or the deposit start date. The end is birth year + deposit-end age, plus 1 outside
     ''' COOP, plus 1 more when the birthday month is later than the illustration month. Birth year
     ''' B, end age 65, an October birthday and a March illustration give B + 67.
     ''' </summary>
@@ -1942,8 +1942,9 @@ Public Class BizRules
             hSV = Year(f.dpPurchaseDate.Value)
             startValue = Year(f.dpPurchaseDate.Value) + 1
         Else
-            hSV = Year(f.IllustrationDate)
-            startValue = Year(f.IllustrationDate) + 1
+            ' Counted from the deposit start year, year 1 of the calculation.
+            hSV = Year(f.dpDepositStartDate.Value)
+            startValue = hSV + 1
         End If
 
         If Company = "COOP" Then
@@ -1965,23 +1966,24 @@ Public Class BizRules
 
     ''' <summary>
     ''' Payout year range. With the date picker shown, the start is the purchase year (COOP) or the
-    ''' year after the illustration. Otherwise it is birth year + income age, plus 1 outside COOP,
-    ''' and never before next year. COOP skips the birthday-month shift while the date picker is
-    ''' shown.
+    ''' year after the deposit start. Otherwise it is birth year + income age, plus 1 outside COOP,
+    ''' and never before the year after the deposit start (COOP: next year). COOP skips the
+    ''' birthday-month shift while the date picker is shown.
     ''' </summary>
     Public Sub GetStartEndValuesOfPayout(ByRef hSV As Integer, ByRef startValue As Integer, ByRef endValue As Integer)
 
         If Company = "COOP" Then
             hSV = Year(f.dpPurchaseDate.Value)
         Else
-            hSV = Year(f.IllustrationDate)
+            ' Counted from the deposit start year, year 1 of the calculation.
+            hSV = Year(f.dpDepositStartDate.Value)
         End If
 
         If f.dpIncomeStartDate.Visible Then
             If Company = "COOP" Then
                 startValue = Year(f.dpPurchaseDate.Value)
             Else
-                startValue = Year(f.IllustrationDate) + 1
+                startValue = hSV + 1
             End If
         Else
             If Company = "COOP" Then
@@ -1989,7 +1991,7 @@ Public Class BizRules
                 startValue = Math.Max(Year(f.IllustrationDate) + 1, startValue)
             Else
                 startValue = CInt(Year(f.txtClAge.Value) + f.txtIncAtAge.Value + 1)
-                startValue = Math.Max(Year(f.IllustrationDate) + 1, startValue)
+                startValue = Math.Max(hSV + 1, startValue)
             End If
 
         End If

@@ -355,6 +355,25 @@ Public Class InvIllTests
     End Sub
 
     <Fact>
+    Public Sub ACustomDepositShowsInTheRowOfItsYear()
+        WithForm(Sub(f)
+                     ' deposits start next year, the first year of the calculation
+                     f.dpDepositStartDate.Value = New Date(f.IllustrationDate.Year + 1, 6, 28)
+                     Dim year As Integer
+                     OnDialog("frmAdHocDeposit", Sub(d)
+                                                     Dim dv As DataView = CType(d, frmAdHocDeposit).dv
+                                                     year = CInt(dv(2)(0))
+                                                     dv(2)(1) = 5000
+                                                     Find(Of Button)(d, "btnOK").PerformClick()
+                                                 End Sub)
+                     f.btnCustDep.PerformClick()
+                     f.btnF9.PerformClick()
+                     Dim rows As DataTable = CType(f.Datagrid1.DataSource, DataView).Table
+                     Assert.Equal(5000.0, CDbl(rows.Select("Years = " & year)(0)("Deposits")) - CDbl(rows.Select("Years = " & (year + 1))(0)("Deposits")))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TaxRateProjectedValueAndSalaryDialogsFillTheCase()
         WithForm(Sub(f)
                      OnDialog("frmMTR", Sub(d) Find(Of Button)(d, "btnOK").PerformClick())
