@@ -566,7 +566,7 @@ Partial Public Class frmInvIll
     ''' </summary>
     Private Sub runforaddhog()
         CollectGarbage()
-        Dim airframe As New frmAdHocDeposit(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        Dim airframe As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
         Dim ImaginaryStartYear As Integer
         Dim VisibleStartYear As Integer
         Dim EndYear As Integer
@@ -576,8 +576,8 @@ Partial Public Class frmInvIll
         ACEAdHocPayout.dt.TableName = "LumpSumXXX"
         airframe.dt = ACEAdHocPayout.dt
         airframe.VisibleStartYear = VisibleStartYear
-        airframe.ShowLumpSumDepositMonth = False
-        airframe.LumpSumDepositMonth = 0
+        airframe.ShowLumpSumPayoutMonth = False
+        airframe.LumpSumPayoutMonth = 0
         Call airframe.makedv()
 
         ACEAdHocPayout.dt = airframe.dt
@@ -795,7 +795,13 @@ Partial Public Class frmInvIll
         Dim ImaginaryStartYear, VisibleStartYear, EndYear As Integer
         runforaddhog()
         myBizRule.GetStartEndValuesOfPayout(ImaginaryStartYear, VisibleStartYear, EndYear)
-        ShowLumpSumDialog(ACEAdHocPayout, VisibleStartYear, txtLumpSumPayoutMonth)
+        Dim airframe As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        airframe.dt = ACEAdHocPayout.dt
+        airframe.VisibleStartYear = VisibleStartYear
+        airframe.ShowLumpSumPayoutMonth = ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE"
+        If airframe.ShowLumpSumPayoutMonth And IsNumeric(txtLumpSumPayoutMonth.Text.Trim) Then airframe.LumpSumPayoutMonth = Convert.ToInt32(txtLumpSumPayoutMonth.Text)
+        airframe.ShowDialog(Me)
+        airframe.Dispose()
         myBizRule.CheckACEAdHocPayout()
     End Sub
 

@@ -354,25 +354,29 @@ Public Class GmwbTests
     <Fact>
     Public Sub LumpSumDepositsAndPayoutsAreEnteredInTheirDialogs()
         Run({"1"}, Sub(f)
-                       OnDialog("frmAdHocDeposit", Sub(d)
-                                                       f.ACEAdHocPremium.dt.Rows(2)("Value1") = 5000.0
-                                                       Find(Of Button)(d, "btnOK").PerformClick()
-                                                   End Sub)
-                       f.btnLumpSumDpst.PerformClick()
-                       Assert.Equal(5000.0, CDbl(f.ACEAdHocPremium.dt.Rows(2)("Value1")))
-                       Assert.NotNull(f.btnLumpSumDpst.Image)
-
-                       ' the payout table runs over the payout years, from the income start age
-                       Dim firstPayoutYear As Integer = -1
-                       OnDialog("frmAdHocDeposit", Sub(d)
-                                                       firstPayoutYear = CInt(f.ACEAdHocPayout.dt.Rows(0)("Year"))
-                                                       f.ACEAdHocPayout.dt.Rows(1)("Value1") = 2500.0
-                                                       Find(Of Button)(d, "btnOK").PerformClick()
-                                                   End Sub)
-                       f.btnLumpSumPayout.PerformClick()
-                       Assert.True(firstPayoutYear > 1)
-                       Assert.Equal(2500.0, CDbl(f.ACEAdHocPayout.dt.Rows(1)("Value1")))
-                       Assert.NotNull(f.btnLumpSumPayout.Image)
+                       ' the policy is issued next year, the first year of the calculation
+                       f.dpIPDDpstStartDate.Value = New Date(f.IllustrationDate.Year + 1, 6, 28)
+                       f.dpDepositStartDate.Value = f.dpIPDDpstStartDate.Value
+                       ' enters an amount for the third year a dialog offers and calculates; gives what the amount added
+                       ' to the column in the row of its year, and in the row of the year before
+                       Dim enter As Func(Of String, String, Double()) =
+                           Function(dialog, column)
+                               f.btnF9.PerformClick()
+                               Dim before As DataTable = GridRows(f).Table.Copy()
+                               Dim year As Integer
+                               OnDialog(dialog, Sub(d)
+                                                    If dialog = "frmAdHocPayout" Then Assert.Equal("Lump Sum Payouts", d.Text)
+                                                    Dim dv As DataView = CType(d.GetType().GetField("dv", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), DataView)
+                                                    year = CInt(dv(2)(0))
+                                                    dv(2)(1) = 5000
+                                                    Find(Of Button)(d, "btnOK").PerformClick()
+                                                End Sub)
+                               If dialog = "frmAdHocDeposit" Then f.btnLumpSumDpst.PerformClick() Else f.btnLumpSumPayout.PerformClick()
+                               f.btnF9.PerformClick()
+                               Return {year, year - 1}.Select(Function(y) Math.Round(CDbl(GridRows(f).Table.Select("Years = " & y)(0)(column)) - CDbl(before.Select("Years = " & y)(0)(column)), 2)).ToArray()
+                           End Function
+                       Assert.Equal({5000.0, 0.0}, enter("frmAdHocDeposit", "Deposits"))
+                       Assert.Equal({5000.0, 0.0}, enter("frmAdHocPayout", "Withdrawals"))
                    End Sub)
     End Sub
 
