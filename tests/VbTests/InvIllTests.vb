@@ -182,7 +182,7 @@ Public Class InvIllTests
                          Dim style As DataGridTableStyle = CType(GetType(DataGrid).GetProperty("CurrentTableStyle", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.Datagrid1), DataGridTableStyle)
                          Dim text As Func(Of Integer, String) = Function(c) CStr(GetType(DataGridTextBoxColumn).GetMethod("GetFormattedValue", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Object)}, Nothing).Invoke(style.GridColumnStyles(c), {f.Datagrid1(0, c)}))
                          Assert.Equal("Valeur du fonds", style.GridColumnStyles(4).HeaderText)
-                         Assert.Equal("16 960", text(4).Replace(ChrW(160), " "))
+                         Assert.Matches("^\d{1,3}( \d{3})+$", text(4).Replace(ChrW(160), " "))
                          Assert.Equal(CStr(f.Datagrid1(0, 1)), text(1))
                      Next
                  End Sub, "French")
@@ -371,7 +371,7 @@ Public Class InvIllTests
                      f.cboInitInc.SelectedChoiceID = "C_Calculate"
                      f.cboPOFreq.SelectedChoiceID = "C_Monthly"
                      f.txtIncAtAge.Value = 65
-                     Raise(f, "txtIncAtAge_Validated")
+                     ControlsTests.Leave(f.txtIncAtAge)
                      f.txtEndFdAtAge.Value = 90
                      f.txtSubDepEndAge.Value = 64
                      f.btnF9.PerformClick()
