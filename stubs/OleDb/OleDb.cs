@@ -117,18 +117,28 @@ namespace System.Data.OleDb
         public void Dispose() { Inner.Dispose(); }
     }
 
+    // Jet lets another connection write while a reader is open; an open SQLite reader keeps the file
+    // locked, so the rows are read when the reader opens and the SQLite reader is closed at once.
     internal class OleDbDataReader
     {
-        private SqliteDataReader inner;
+        private string[] names;
+        private Collections.Generic.List<object[]> rows = new Collections.Generic.List<object[]>();
+        private int row = -1;
 
-        internal OleDbDataReader(SqliteDataReader inner) { this.inner = inner; }
+        internal OleDbDataReader(SqliteDataReader inner)
+        {
+            names = new string[inner.FieldCount];
+            for (int i = 0; i < names.Length; i++) names[i] = inner.GetName(i);
+            while (inner.Read()) { object[] values = new object[names.Length]; inner.GetValues(values); rows.Add(values); }
+            inner.Close();
+        }
 
-        public object this[string name] { get { return inner[name]; } }
-        public bool HasRows { get { return inner.HasRows; } }
-        public bool Read() { return inner.Read(); }
-        public string GetString(int i) { return inner.GetString(i); }
-        public short GetInt16(int i) { return inner.GetInt16(i); }
-        public void Close() { inner.Close(); }
+        public object this[string name] { get { return rows[row][Array.FindIndex(names, n => string.Equals(n, name, StringComparison.OrdinalIgnoreCase))]; } }
+        public bool HasRows { get { return rows.Count > 0; } }
+        public bool Read() { return ++row < rows.Count; }
+        public string GetString(int i) { return (string)rows[row][i]; }
+        public short GetInt16(int i) { return Convert.ToInt16(rows[row][i]); }
+        public void Close() { }
     }
 
     internal class OleDbDataAdapter

@@ -150,49 +150,62 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
+    ' Jet lets another connection write while a reader is open; an open SQLite reader keeps the file
+    ' locked, so the rows are read when the reader opens and the SQLite reader is closed at once.
     Friend Class OleDbDataReader
-        Private inner As SqliteDataReader
+        Private names() As String
+        Private rows As New Collections.Generic.List(Of Object())
+        Private row As Integer = -1
 
         Friend Sub New(ByVal inner As SqliteDataReader)
-            Me.inner = inner
+            ReDim names(inner.FieldCount - 1)
+            For i As Integer = 0 To names.Length - 1
+                names(i) = inner.GetName(i)
+            Next
+            While inner.Read()
+                Dim values(names.Length - 1) As Object
+                inner.GetValues(values)
+                rows.Add(values)
+            End While
+            inner.Close()
         End Sub
 
         Default Public ReadOnly Property Item(ByVal name As String) As Object
             Get
-                Return inner(name)
+                Return rows(row)(GetOrdinal(name))
             End Get
         End Property
 
         Public ReadOnly Property HasRows() As Boolean
             Get
-                Return inner.HasRows
+                Return rows.Count > 0
             End Get
         End Property
 
         Public ReadOnly Property FieldCount() As Integer
             Get
-                Return inner.FieldCount
+                Return names.Length
             End Get
         End Property
 
         Public Function Read() As Boolean
-            Return inner.Read()
+            row += 1
+            Return row < rows.Count
         End Function
 
         Public Function GetName(ByVal i As Integer) As String
-            Return inner.GetName(i)
+            Return names(i)
         End Function
 
         Public Function GetOrdinal(ByVal name As String) As Integer
-            Return inner.GetOrdinal(name)
+            Return Array.FindIndex(names, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
         End Function
 
         Public Function GetValue(ByVal i As Integer) As Object
-            Return inner.GetValue(i)
+            Return rows(row)(i)
         End Function
 
         Public Sub Close()
-            inner.Close()
         End Sub
     End Class
 

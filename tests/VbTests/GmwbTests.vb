@@ -235,17 +235,24 @@ Public Class GmwbTests
     <Fact>
     Public Sub SavedToTheDatabaseOpensAgainAndDeleteRemovesIt()
         Run({"1"}, Sub(f)
-                       f.txtClFName.Value = "Ben"
-                       f.txtClLName.Value = "Roy"
-                       f.txtCurrSav.Value = 123456
+                       ' two new clients' cases saved one after the other
+                       Dim save As Func(Of String, String, Double, Integer) = Function(first, last, amount)
+                                                                                   f.txtClFName.Value = first
+                                                                                   f.txtClLName.Value = last
+                                                                                   f.txtCurrSav.Value = amount
+                                                                                   OnDialog("frmSaveQuoteDB", Sub(d)
+                                                                                                                  Find(Of TextBox)(d, "TextBoxString1").Text = last & " case"
+                                                                                                                  Find(Of Button)(d, "btnOK").PerformClick()
+                                                                                                              End Sub)
+                                                                                   f.mnuSave.PerformClick()
+                                                                                   Return f.QuoteID
+                                                                               End Function
                        f.cboInitInc.SelectedChoiceID = "C_WM_LifeTimeAmt"
-                       OnDialog("frmSaveQuoteDB", Sub(d)
-                                                      Find(Of TextBox)(d, "TextBoxString1").Text = "Roy case"
-                                                      Find(Of Button)(d, "btnOK").PerformClick()
-                                                  End Sub)
-                       f.mnuSave.PerformClick()
-                       Dim id As Integer = f.QuoteID
+                       Dim id As Integer = save("Ben", "Roy", 123456)
                        Assert.True(id > 0)
+                       f.mnuNew.PerformClick()
+                       Dim id2 As Integer = save("Bob", "Chen", 275000)
+                       Assert.True(id2 > id)
 
                        f.txtClFName.Value = "Other"
                        f.txtCurrSav.Value = 5
@@ -254,6 +261,13 @@ Public Class GmwbTests
                        Assert.Equal("Ben", f.txtClFName.Text)
                        Assert.Equal(123456.0, f.txtCurrSav.Value)
                        Assert.Equal("C_WM_LifeTimeAmt", f.cboInitInc.SelectedChoiceID)
+                       ' both are listed, each with its client
+                       Assert.Equal("Roy", f.OpenCase2.CaseData.Select("QuoteID = " & id.ToString)(0)("LastName"))
+                       Assert.Equal("Chen", f.OpenCase2.CaseData.Select("QuoteID = " & id2.ToString)(0)("LastName"))
+                       OnDialog("FrmOpenCase", Sub(d) f.OpenCase2.OK_Click(id2, 1, 0))
+                       f.mnuOpen.PerformClick()
+                       Assert.Equal("Bob", f.txtClFName.Text)
+                       Assert.Equal(275000.0, f.txtCurrSav.Value)
 
                        OnDialog("FrmOpenCase", Sub(d)
                                                    f.OpenCase2.Delete_Click(id)

@@ -213,9 +213,20 @@ Public Class InvIllTests
                      Assert.True(id > 0)
                      Raise(f, "mnuNew_Click")
                      Assert.Equal(10000.0, f.txtCurrSav.Value)
+                     ' a second new client's case after it
+                     f.txtClFName.Value = "Bob"
+                     f.txtClLName.Value = "Baker"
+                     f.txtCurrSav.Value = 80000
+                     OnSaveName("Baker case")
+                     Raise(f, "mnuSave_Click")
+                     Dim id2 As Integer = f.QuoteID
+                     Assert.True(id2 > id)
                      ' What the open-case dialog reports when the case is picked: quote, agent, client.
                      GetType(frmInvIll).GetMethod("OpenCase2_OnOKCase", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, id, 1, 0})
                      Assert.Equal(12345.0, f.txtCurrSav.Value)
+                     GetType(frmInvIll).GetMethod("OpenCase2_OnOKCase", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, id2, 1, 0})
+                     Assert.Equal("Baker", f.txtClLName.Text)
+                     Assert.Equal(80000.0, f.txtCurrSav.Value)
                  End Sub)
     End Sub
 
