@@ -54,7 +54,8 @@ Public Class TextBoxString
         End Get
         Set(ByVal Value As String)
             If Value Is Nothing Then Exit Property
-            If ValidateString(Value) Then
+            ' An empty value set by code clears the box; typed input is checked in Validating.
+            If Value.Length = 0 OrElse ValidateString(Value) Then
                 PreviousValueValue = ValueValue
                 ValueValue = Value
             End If

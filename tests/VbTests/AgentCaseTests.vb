@@ -95,7 +95,12 @@ Public Class AgentCaseTests
         ' 004 GetAgentUDT (DB mode): GetAgentID from LastCase, then the Agent row of that ID
         Dim id As String = Query("agentclient.csm", "SELECT MyValue FROM LastCase WHERE MyKey='AgentID'")
         Assert.Equal("2", id)
-        Assert.Equal("020345|Marie|Roy", Query("agentclient.csm", "SELECT AgentCode, AgentFName, AgentLName FROM Agent WHERE AgentID=" & id))
+        ' only what was entered: nothing of the agent shown before New
+        Assert.Equal("020345|Marie|Roy||||", Query("agentclient.csm", "SELECT AgentCode, AgentFName, AgentLName, Title, AgencyName, Address1, City FROM Agent WHERE AgentID=" & id))
+        Dim again As New MiteTix.AgentInfoDB.AgentInfoDBForm2(MiteTix.Controls.LanguageTypes.English, conn, False, 7)
+        again.Show()
+        Assert.Equal("Marie|", Find(Of MiteTix.Controls.TextBoxString)(again, "AgentFName").Value & "|" & Find(Of MiteTix.Controls.TextBoxString)(again, "AgentCity").Value)
+        again.Close()
     End Sub
 
     <Fact>
