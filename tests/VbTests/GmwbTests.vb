@@ -39,6 +39,13 @@ Public Class GmwbTests
         Dim settings As Configuration.KeyValueConfigurationCollection = CType(sys.GetType().GetField("cfg", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(sys), Configuration.Configuration).AppSettings.Settings
         Dim own As Specialized.NameValueCollection = AppSettingsOf(Path.Combine(Bin, "GMWB.exe.config"))
         Dim saved As New Dictionary(Of String, String)
+        ' a key of the test host's config that GMWB.exe.config lacks is missing for the run as well
+        Dim hostOnly As New Dictionary(Of String, String)
+        For Each k As String In settings.AllKeys
+            If own(k) IsNot Nothing Then Continue For
+            hostOnly(k) = settings(k).Value
+            settings.Remove(k)
+        Next
         For Each k As String In own.AllKeys
             If settings(k) Is Nothing Then
                 saved(k) = Nothing
@@ -95,6 +102,9 @@ Public Class GmwbTests
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
             For Each k As String In own.AllKeys
                 If saved(k) Is Nothing Then settings.Remove(k) Else settings(k).Value = saved(k)
+            Next
+            For Each k As String In hostOnly.Keys
+                settings.Add(k, hostOnly(k))
             Next
         End Try
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
@@ -522,6 +532,14 @@ Public Class GmwbTests
                                                 End Sub)
                        f.mnuAgentPref.PerformClick()
                        Assert.Equal("True", pref())
+                       ' shown again on reopening
+                       Dim shown As Boolean = False
+                       OnDialog("frmAgentPref", Sub(d)
+                                                    shown = Find(Of MiteTix.Controls.CheckBox)(d, "chkGoToPDF").Checked
+                                                    Find(Of Button)(d, "btnCancel").PerformClick()
+                                                End Sub)
+                       f.mnuAgentPref.PerformClick()
+                       Assert.True(shown)
                    End Sub)
     End Sub
 
