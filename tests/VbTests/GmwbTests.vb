@@ -39,6 +39,13 @@ Public Class GmwbTests
         Dim settings As Configuration.KeyValueConfigurationCollection = CType(sys.GetType().GetField("cfg", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(sys), Configuration.Configuration).AppSettings.Settings
         Dim own As Specialized.NameValueCollection = AppSettingsOf(Path.Combine(Bin, "GMWB.exe.config"))
         Dim saved As New Dictionary(Of String, String)
+        ' a key of the test host's config that GMWB.exe.config lacks is missing for the run as well
+        Dim hostOnly As New Dictionary(Of String, String)
+        For Each k As String In settings.AllKeys
+            If own(k) IsNot Nothing Then Continue For
+            hostOnly(k) = settings(k).Value
+            settings.Remove(k)
+        Next
         For Each k As String In own.AllKeys
             If settings(k) Is Nothing Then
                 saved(k) = Nothing
@@ -95,6 +102,9 @@ Public Class GmwbTests
             mono_runtime_set_main_args(oldArgs.Length, oldArgs)
             For Each k As String In own.AllKeys
                 If saved(k) Is Nothing Then settings.Remove(k) Else settings(k).Value = saved(k)
+            Next
+            For Each k As String In hostOnly.Keys
+                settings.Add(k, hostOnly(k))
             Next
         End Try
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
@@ -227,17 +237,24 @@ Public Class GmwbTests
     <Fact>
     Public Sub SavedToTheDatabaseOpensAgainAndDeleteRemovesIt()
         Run({"1"}, Sub(f)
-                       f.txtClFName.Value = "Ben"
-                       f.txtClLName.Value = "Roy"
-                       f.txtCurrSav.Value = 123456
+                       ' two new clients' cases saved one after the other
+                       Dim save As Func(Of String, String, Double, Integer) = Function(first, last, amount)
+                                                                                   f.txtClFName.Value = first
+                                                                                   f.txtClLName.Value = last
+                                                                                   f.txtCurrSav.Value = amount
+                                                                                   OnDialog("frmSaveQuoteDB", Sub(d)
+                                                                                                                  Find(Of TextBox)(d, "TextBoxString1").Text = last & " case"
+                                                                                                                  Find(Of Button)(d, "btnOK").PerformClick()
+                                                                                                              End Sub)
+                                                                                   f.mnuSave.PerformClick()
+                                                                                   Return f.QuoteID
+                                                                               End Function
                        f.cboInitInc.SelectedChoiceID = "C_WM_LifeTimeAmt"
-                       OnDialog("frmSaveQuoteDB", Sub(d)
-                                                      Find(Of TextBox)(d, "TextBoxString1").Text = "Roy case"
-                                                      Find(Of Button)(d, "btnOK").PerformClick()
-                                                  End Sub)
-                       f.mnuSave.PerformClick()
-                       Dim id As Integer = f.QuoteID
+                       Dim id As Integer = save("Ben", "Roy", 123456)
                        Assert.True(id > 0)
+                       f.mnuNew.PerformClick()
+                       Dim id2 As Integer = save("Bob", "Chen", 275000)
+                       Assert.True(id2 > id)
 
                        f.txtClFName.Value = "Other"
                        f.txtCurrSav.Value = 5
@@ -246,6 +263,13 @@ Public Class GmwbTests
                        Assert.Equal("Ben", f.txtClFName.Text)
                        Assert.Equal(123456.0, f.txtCurrSav.Value)
                        Assert.Equal("C_WM_LifeTimeAmt", f.cboInitInc.SelectedChoiceID)
+                       ' both are listed, each with its client
+                       Assert.Equal("Roy", f.OpenCase2.CaseData.Select("QuoteID = " & id.ToString)(0)("LastName"))
+                       Assert.Equal("Chen", f.OpenCase2.CaseData.Select("QuoteID = " & id2.ToString)(0)("LastName"))
+                       OnDialog("FrmOpenCase", Sub(d) PickCase(d, id2, "cmdOK"))
+                       f.mnuOpen.PerformClick()
+                       Assert.Equal("Bob", f.txtClFName.Text)
+                       Assert.Equal(275000.0, f.txtCurrSav.Value)
 
                        OnDialog("FrmOpenCase", Sub(d)
                                                    PickCase(d, id, "cmdDelete")
@@ -527,6 +551,14 @@ Public Class GmwbTests
                                                 End Sub)
                        f.mnuAgentPref.PerformClick()
                        Assert.Equal("True", pref())
+                       ' shown again on reopening
+                       Dim shown As Boolean = False
+                       OnDialog("frmAgentPref", Sub(d)
+                                                    shown = Find(Of MiteTix.Controls.CheckBox)(d, "chkGoToPDF").Checked
+                                                    Find(Of Button)(d, "btnCancel").PerformClick()
+                                                End Sub)
+                       f.mnuAgentPref.PerformClick()
+                       Assert.True(shown)
                    End Sub)
     End Sub
 

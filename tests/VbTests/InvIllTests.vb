@@ -248,9 +248,21 @@ Public Class InvIllTests
                      Assert.True(id > 0)
                      f.mnuNew.PerformClick()
                      Assert.Equal(10000.0, f.txtCurrSav.Value)
+                     ' a second new client's case after it
+                     f.txtClFName.Value = "Bob"
+                     f.txtClLName.Value = "Baker"
+                     f.txtCurrSav.Value = 80000
+                     OnSaveName("Baker case")
+                     f.mnuSave.PerformClick()
+                     Dim id2 As Integer = f.QuoteID
+                     Assert.True(id2 > id)
                      OnDialog("FrmOpenCase", Sub(d) PickCase(d, id, "cmdOK"))
                      f.mnuOpen.PerformClick()
                      Assert.Equal(12345.0, f.txtCurrSav.Value)
+                     OnDialog("FrmOpenCase", Sub(d) PickCase(d, id2, "cmdOK"))
+                     f.mnuOpen.PerformClick()
+                     Assert.Equal("Baker", f.txtClLName.Text)
+                     Assert.Equal(80000.0, f.txtCurrSav.Value)
                  End Sub)
     End Sub
 
