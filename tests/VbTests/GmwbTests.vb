@@ -86,7 +86,8 @@ Public Class GmwbTests
                                     f.Close()
                                 End Try
                             End Sub
-        tm.Start()
+        ' once the window is up: a tick in Load's DoEvents would run the test on a form still loading
+        AddHandler f.Shown, Sub() tm.Start()
         Dim guard As Timer = CloseWindowsAfterAMinute(Sub(ex) If failure Is Nothing Then failure = ex)
         Try
             f.ShowDialog()
