@@ -165,11 +165,15 @@ Public Class InvIllTests
                      ' The primary tab shows another scenario of the same calculation.
                      f.TabControl1.SelectedIndex = 1
                      Assert.True(f.PrimaryTabPage.Controls.Contains(f.Datagrid1))
-                     Assert.NotEqual(fund1, CDbl(CType(f.Datagrid1.DataSource, DataView)(0)("Fund Value")))
+                     Dim primary As DataView = CType(f.Datagrid1.DataSource, DataView)
+                     Assert.NotEqual(fund1, CDbl(primary(0)("Fund Value")))
+                     Dim primary10 As Double = CDbl(primary(9)("Fund Value"))
 
-                     ' Today's dollars: the same years.
+                     ' Today's dollars: the same years, less the case's 2 % inflation a year.
                      f.rdoDispToday.Checked = True
-                     Assert.Equal(future.Count, CType(f.Datagrid1.DataSource, DataView).Count)
+                     Dim today As DataView = CType(f.Datagrid1.DataSource, DataView)
+                     Assert.Equal(future.Count, today.Count)
+                     Assert.Equal(primary10 / 1.02 ^ 10, CDbl(today(9)("Fund Value")), 6)
                  End Sub)
     End Sub
 
@@ -391,17 +395,6 @@ Public Class InvIllTests
                      Dim at90 As DataRowView = CType(f.Datagrid1.DataSource, DataView).Cast(Of DataRowView)().First(Function(r) CDbl(r("Age")) = 90)
                      Assert.True(CDbl(at90("Withdrawals")) > 0)
                      Assert.InRange(CDbl(at90("Fund Value")), -1.0, 1.0)
-                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub TodaysDollarsAreFutureDollarsLessInflation()
-        WithForm(Sub(f)
-                     f.txtInflationRate.Value = 2
-                     f.btnF9.PerformClick()
-                     Dim future As Double = CDbl(CType(f.Datagrid1.DataSource, DataView)(9)("Fund Value"))
-                     f.rdoDispToday.Checked = True
-                     Assert.Equal(future / 1.02 ^ 10, CDbl(CType(f.Datagrid1.DataSource, DataView)(9)("Fund Value")), 6)
                  End Sub)
     End Sub
 
