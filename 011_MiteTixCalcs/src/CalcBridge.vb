@@ -1099,6 +1099,8 @@ Public Class CalcBridge
             arrGeneral(GENERAL.TargetAge) = GetUDTValue_Double("txtSavGoalAge")
         ElseIf GetUDTValue("cboCalcKnow") = "C_TargetIncome" Then
             arrGeneral(GENERAL.TargetValue) = GetUDTValue_Double("txtIncAmt")
+        ElseIf iSolveType = SolveType.SPECIFY Then
+            arrGeneral(GENERAL.TargetValue) = GetUDTValue_Double("txtEndFdVal")
         End If
 
         ' GetUDTValue returns Object, so this late-bound call picks the Date or String overload of

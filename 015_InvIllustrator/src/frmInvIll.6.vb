@@ -480,6 +480,11 @@ Partial Public Class frmInvIll
         myBizRule.GetStartEndValuesOfPayout(StartYear, EndYear, VisibleStartYear)
         ACEAdHocPayout.ResetArray(StartYear, EndYear, VisibleStartYear)
         ACEAdHocPayout.dt.TableName = "LumpSumXXX"
+        Dim frm As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        frm.dt = ACEAdHocPayout.dt
+        frm.makedv()
+        ACEAdHocPayout.dt = frm.dt
+        frm.Dispose()
         myBizRule.CheckACEAdHocPayout()
     End Sub
 

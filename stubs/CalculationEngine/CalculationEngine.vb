@@ -5,14 +5,15 @@
 '
 ' INPUTS (SetArrays(array, slot); arrays start at index 1, index 0 unused, as CalcBridge fills them):
 '   slot 1  arrGeneral(48), CalcBridge's GENERAL enum: 2 inflation rate %, 5 fixed rate of return % (the
-'           WithdrawalType slot, sent for the fixed-rate sequence), 6 target value (a savings goal, or a target
-'           income), 7 target age (the last year projected; the age of a savings goal), 8 deposit start date,
-'           10 income start date, 13 policy issue date, 14 date of birth (dates as YYYYMMDD numbers),
-'           16 withholding tax rate %, 18 deposit product (2 = non-registered), 19 deposit frequency,
-'           20 deposit amount, 21 deposit index %, 23 deposit end age, 25 payout frequency, 26 payout amount
-'           (-1 minimum, -2 maximum, -5 lifetime withdrawal amount), 27 payout index %, 29 payout start age,
-'           30 payout end age, 33/34/35 solve type of scenario 1/2/3 (11 project the inputs; 12 level deposit,
-'           14 deposit end age, 13 level income: see SOLVING), 36 today's date,
+'           WithdrawalType slot, sent for the fixed-rate sequence), 6 target value (a savings goal, a target
+'           income, or the ending fund value of a solved income), 7 target age (the last year projected; the age
+'           of a savings goal), 8 deposit start date, 10 income start date, 13 policy issue date, 14 date of birth
+'           (dates as YYYYMMDD numbers), 16 withholding tax rate %, 18 deposit product (2 = non-registered),
+'           19 deposit frequency, 20 deposit amount, 21 deposit index %, 23 deposit end age, 25 payout frequency,
+'           26 payout amount (-1 minimum, -2 maximum, -5 lifetime withdrawal amount), 27 payout index %,
+'           29 payout start age, 30 payout end age, 32 solve scenario, 33/34/35 solve type of scenario 1/2/3
+'           (11 project the inputs; 12 level deposit, 14 deposit end age, 13 level income: see SOLVING),
+'           36 today's date,
 '           39 portfolio allocation (1 = 100% fixed .. 6 = 20% fixed),
 '           40 sequence of returns (1 = fixed rate), 47 LWA type (1 = single tier)
 '   slot 3  modal premium by year        slot 4  added premium by year (year 1 = current savings)
@@ -31,12 +32,14 @@
 ' Scenario 1 (best) = rate + spread, 2 (worst) = rate - spread, 3 (expected) = rate; spread = 1 + 3 x equity
 ' share of the allocation (percentage points; 1 with no allocation).
 '
-' SOLVING: for solve type 12, 14 or 13 a scenario searches its own projection for the deposit amount (row 20),
-' the deposit end age (row 23) or the payout amount (row 26) that meets the target, and projects with it: the
-' least deposit or earliest end age, or the most income, with which the fund value of the last year, less any
-' withdrawal the fund could not pay, reaches the target. The target is the target value (row 6) at the target age
-' for a case without payouts (a savings goal); a case with a payout amount takes the target value as that amount
-' (a target income) and must pay it in full, as must a solved income (target 0).
+' SOLVING: for solve type 12, 14 or 13 the solve scenario (row 32; 1 = best) searches its own projection for the
+' deposit amount (row 20), the deposit end age (row 23) or the payout amount (row 26) that meets the target, and
+' all three scenarios are projected with the value found: the least deposit or earliest end age, or the most
+' income, with which the fund value of the last year, less any withdrawal the fund could not pay, reaches the
+' target. The target is the target value (row 6) at the target age for a case without payouts (a savings goal); a
+' case with a payout amount takes the target value as that amount (a target income) and must pay it in full. A
+' solved income must pay in full too, and leave the target value (the ending fund value; 0 spends the fund) at the
+' payout end age (row 30) instead of the last year.
 '
 ' OUTPUT (Get3DOutput(arr, scenario 1..3, 0) hands back Double(110, 23); row = projection year 1..N, row 0 and rows
 ' after N are zero; today's dollars are future dollars discounted by the inflation rate):
@@ -98,11 +101,12 @@ Public Class CalculationEngine
         Dim spread As Double = 1 + 3 * EquityShare(CInt(g(39)))
         Dim totalDeposit As Double = 0
         Dim noBalance As Boolean = False
+        Dim shifts() As Double = {spread, -spread, 0}
+        Dim solveIn As Integer = CInt(g(32)) - 1
+        Dim gs() As Double = Solved(g, CInt(g(33 + solveIn)), n, startYear, age0, base, shifts(solveIn))
         For s As Integer = 0 To 2
             output(s) = New Double(MAX_YEAR, MAX_COL) {}
-            Dim shift As Double = If(s = 0, spread, If(s = 1, -spread, 0))
-            Dim gs() As Double = Solved(g, CInt(g(33 + s)), n, startYear, age0, base, shift)
-            totalDeposit = Project(gs, output(s), n, startYear, age0, base, shift, noBalance)
+            totalDeposit = Project(gs, output(s), n, startYear, age0, base, shifts(s), noBalance)
         Next
 
         For y As Integer = 1 To n
@@ -128,11 +132,16 @@ Public Class CalculationEngine
         If unknown = 0 OrElse n = 0 Then Return g
         Dim t() As Double = CType(g.Clone(), Double())
         Dim target As Double = g(6)
-        If g(26) > 0 Then t(26) = g(6) : target = 0
+        Dim last As Integer = n
+        If unknown = 26 Then
+            If g(30) > 0 Then last = Math.Min(n, CInt(g(30)) - age0 + 1)
+        ElseIf g(26) > 0 Then
+            t(26) = g(6) : target = 0
+        End If
         If unknown = 23 Then
             For age As Integer = age0 To CInt(g(7))
                 t(23) = age
-                If Reached(t, n, startYear, age0, rates, shift) >= target Then Exit For
+                If Reached(t, last, n, startYear, age0, rates, shift) >= target Then Exit For
             Next
             Return t
         End If
@@ -141,23 +150,23 @@ Public Class CalculationEngine
         Dim lo As Double = 0, hi As Double = 1000
         t(unknown) = hi
         For i As Integer = 1 To 60
-            If sign * (Reached(t, n, startYear, age0, rates, shift) - target) >= 0 Then Exit For
+            If sign * (Reached(t, last, n, startYear, age0, rates, shift) - target) >= 0 Then Exit For
             lo = hi : hi *= 2 : t(unknown) = hi
         Next
         For i As Integer = 1 To 100
             t(unknown) = (lo + hi) / 2
-            If sign * (Reached(t, n, startYear, age0, rates, shift) - target) >= 0 Then hi = t(unknown) Else lo = t(unknown)
+            If sign * (Reached(t, last, n, startYear, age0, rates, shift) - target) >= 0 Then hi = t(unknown) Else lo = t(unknown)
         Next
         t(unknown) = If(unknown = 26, lo, hi)
         Return t
     End Function
 
-    ' The fund value of the last year less the withdrawals the fund could not pay.
-    Private Function Reached(ByVal t() As Double, ByVal n As Integer, ByVal startYear As Integer, ByVal age0 As Integer,
+    ' The fund value of year last less the withdrawals the fund could not pay.
+    Private Function Reached(ByVal t() As Double, ByVal last As Integer, ByVal n As Integer, ByVal startYear As Integer, ByVal age0 As Integer,
                              ByVal rates() As Double, ByVal shift As Double) As Double
         Dim o(MAX_YEAR, MAX_COL) As Double
         Project(t, o, n, startYear, age0, rates, shift, False)
-        Return o(n, 6) - unpaid
+        Return o(last, 6) - unpaid
     End Function
 
     ' One scenario; returns the total deposited.

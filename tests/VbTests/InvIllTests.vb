@@ -374,6 +374,13 @@ Public Class InvIllTests
                      f.btnF9.PerformClick()
                      Assert.Equal(65.0, CDbl(last()("Age")))
                      Assert.InRange(CDbl(last()("Fund Value")), 499999.0, 500001.0)
+                     ' the deposit solved in the requested scenario is the deposit of the other two
+                     Dim deposit As Double = CDbl(CType(f.Datagrid1.DataSource, DataView)(1)("Deposits"))
+                     For Each tab As Integer In {1, 2}
+                         f.TabControl1.SelectedIndex = tab
+                         Assert.Equal(deposit, CDbl(CType(f.Datagrid1.DataSource, DataView)(1)("Deposits")))
+                     Next
+                     f.TabControl1.SelectedIndex = 0
 
                      ' 3,000 a month reach the goal with deposits that end before 65
                      f.cboCalcWhat.SelectedChoiceID = "C_DepositEndAge"
@@ -392,28 +399,61 @@ Public Class InvIllTests
                      f.txtEndFdAtAge.Value = 90
                      f.txtSubDepEndAge.Value = 64
                      f.btnF9.PerformClick()
-                     Dim at90 As DataRowView = CType(f.Datagrid1.DataSource, DataView).Cast(Of DataRowView)().First(Function(r) CDbl(r("Age")) = 90)
-                     Assert.True(CDbl(at90("Withdrawals")) > 0)
-                     Assert.InRange(CDbl(at90("Fund Value")), -1.0, 1.0)
+                     Dim at90 As Func(Of DataRowView) = Function() CType(f.Datagrid1.DataSource, DataView).Cast(Of DataRowView)().First(Function(r) CDbl(r("Age")) = 90)
+                     Dim income As Double = CDbl(at90()("Withdrawals"))
+                     Assert.True(income > 0)
+                     Assert.InRange(CDbl(at90()("Fund Value")), -1.0, 1.0)
+
+                     ' an ending fund value of 100,000 at 90 leaves less to pay out
+                     f.txtEndFdVal.Value = 100000
+                     ControlsTests.Leave(f.txtEndFdVal)
+                     f.btnF9.PerformClick()
+                     Assert.True(CDbl(at90()("Withdrawals")) < income)
+                     Assert.InRange(CDbl(at90()("Fund Value")), 99999.0, 100001.0)
                  End Sub)
     End Sub
 
     <Fact>
-    Public Sub ACustomDepositShowsInTheRowOfItsYear()
+    Public Sub CustomAmountsShowInTheRowsOfTheirYears()
         WithForm(Sub(f)
+                     ' Enters the amount for the third year of the button's dialog; returns that year.
+                     Dim enter As Func(Of Button, Double, Integer) =
+                         Function(button, amount)
+                             Dim year As Integer
+                             OnDialog(If(button Is f.btnCustDep, "frmAdHocDeposit", "frmAdHocPayout"),
+                                      Sub(d)
+                                          Dim dv As DataView = If(TypeOf d Is frmAdHocDeposit, CType(d, frmAdHocDeposit).dv, CType(d, frmAdHocPayout).dv)
+                                          year = CInt(dv(2)(0))
+                                          dv(2)(1) = amount
+                                          Find(Of Button)(d, "btnOK").PerformClick()
+                                      End Sub)
+                             button.PerformClick()
+                             Return year
+                         End Function
+                     ' After F9: the column's amount in the year less the next year's.
+                     Dim extra As Func(Of Integer, String, Double) =
+                         Function(year, column)
+                             f.btnF9.PerformClick()
+                             Dim rows As DataTable = CType(f.Datagrid1.DataSource, DataView).Table
+                             Return CDbl(rows.Select("Years = " & year)(0)(column)) - CDbl(rows.Select("Years = " & (year + 1))(0)(column))
+                         End Function
+
                      ' deposits start next year, the first year of the calculation
                      f.dpDepositStartDate.Value = New Date(f.IllustrationDate.Year + 1, 6, 28)
-                     Dim year As Integer
-                     OnDialog("frmAdHocDeposit", Sub(d)
-                                                     Dim dv As DataView = CType(d, frmAdHocDeposit).dv
-                                                     year = CInt(dv(2)(0))
-                                                     dv(2)(1) = 5000
-                                                     Find(Of Button)(d, "btnOK").PerformClick()
-                                                 End Sub)
-                     f.btnCustDep.PerformClick()
-                     f.btnF9.PerformClick()
-                     Dim rows As DataTable = CType(f.Datagrid1.DataSource, DataView).Table
-                     Assert.Equal(5000.0, CDbl(rows.Select("Years = " & year)(0)("Deposits")) - CDbl(rows.Select("Years = " & (year + 1))(0)("Deposits")))
+                     Assert.Equal(5000.0, extra(enter(f.btnCustDep, 5000), "Deposits"))
+
+                     ' a payout entered then stays in its year when the deposits start a year earlier
+                     f.cboCalcWhat.SelectedChoiceID = "C_FutureIncome"
+                     f.cboPOPrd.SelectedChoiceID = "C_RRIF"
+                     f.cboInitInc.SelectedChoiceID = "C_Specify"
+                     f.cboPOFreq.SelectedChoiceID = "C_Annually"
+                     f.txtIncAmt.Value = 4000
+                     f.txtIncIndRt.Value = 0
+                     f.txtIncAtAge.Value = 65
+                     ControlsTests.Leave(f.txtIncAtAge)
+                     Dim payoutYear As Integer = enter(f.btnCustPayout, 2000)
+                     TypeDate(f.dpDepositStartDate, f.IllustrationDate)
+                     Assert.Equal(2000.0, extra(payoutYear, "Withdrawals"))
                  End Sub)
     End Sub
 
