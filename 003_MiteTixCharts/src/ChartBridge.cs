@@ -1622,9 +1622,10 @@ namespace MiteTix.Charts
 				{
 					iCopyLen = iEnd - iStart;
 					
-					// The name is not '\0'-terminated here; readers take its length from the first
+					// The name is '\0'-terminated here; readers take its length from the first
 					// '\0' in strFile.
 					CopyChars(ref strFile, 0, ref strSource, iStart, iCopyLen);
+					strFile[iCopyLen] = (char)0;
 					
 					return 1;
 				}
