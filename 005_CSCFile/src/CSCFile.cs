@@ -259,9 +259,9 @@ namespace CSCFile
             bool bRet = true;
             XmlDocument myXMLDOM = new XmlDocument();
             myXMLDOM.XmlResolver = null;
-            myXMLDOM.Load(CSCFileName);
             try
             {
+                myXMLDOM.Load(CSCFileName);
                 if (Parse_iiChartRedirect( myXMLDOM )) 
                 {
                     myXMLDOM.Load(strRedirectCSCFile);
@@ -309,7 +309,7 @@ namespace CSCFile
             if (nIndex > 0) 
             {
                 m_bMixedSeries = true;
-                return strChartGallary = strChartGallary.Substring(0, nIndex + 1);
+                return strChartGallary = strChartGallary.Substring(0, nIndex);
             }
             return null;
         }
@@ -845,9 +845,17 @@ namespace CSCFile
                 return false;
             }
 
-            RemoveCSCRedirectSection(CSCFileName);
+            bool bRet = true;
+            try
+            {
+                RemoveCSCRedirectSection(CSCFileName);
+            }
+            catch
+            {
+                bRet = false;
+            }
 
-            return true;
+            return bRet;
         }
 
         private void RemoveCSCRedirectSection(string CSCFileName)

@@ -61,7 +61,7 @@ public class ChartTests
     {
         string dir = NewFolder();
         string main = Path.Combine(dir, "main.csc"), session = Path.Combine(dir, "main_s.csc");
-        var csc = new CSCFile.CSCFile(main) { strChartTitle = "Main", m_Series = new[] { new CSCFile.CSeries { strSeriesGallery = "Line" } } };
+        var csc = new CSCFile.CSCFile(main) { strChartTitle = "Main", strChartGallery = "Bar|Line", m_Series = new[] { new CSCFile.CSeries { strSeriesGallery = "Line" } } };
         Assert.True(csc.WriteCSCFile());
         csc.strChartTitle = "Session";
         csc.strRedirectAlias = "Scenario";
@@ -73,6 +73,8 @@ public class ChartTests
         Assert.True(read.IsRedirected);
         Assert.Equal("Session", read.strChartTitle);
         Assert.Equal("Line", read.m_Series[0].strSeriesGallery);
+        // A mixed chart's gallery is read without its "|" marker and what follows it.
+        Assert.Equal("Bar", read.strChartGallery);
 
         Assert.Equal(1, new CSCShow().RestoreCSCFile(main));
         Assert.False(File.Exists(session));
