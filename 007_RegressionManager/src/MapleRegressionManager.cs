@@ -125,7 +125,7 @@ namespace RegressionManager
                     // iLoc is the length of the text before ">", so sWhatToDo keeps the command
                     // name as typed, in its original case.
                     iLoc = Strings.InStr(sCmdLine, ">", Microsoft.VisualBasic.CompareMethod.Binary) - 1;
-                    sWhatToDo = Strings.Left(sCmdLine, iLoc);
+                    sWhatToDo = iLoc < 0 ? sCmdLine : Strings.Left(sCmdLine, iLoc);
                     sCmdLine = GetParam(sParameter);
                     iNext = Strings.InStr(sCmdLine, ">", Microsoft.VisualBasic.CompareMethod.Binary) + 1;
                     iLoc = Strings.InStr(iNext, sCmdLine, "|", Microsoft.VisualBasic.CompareMethod.Binary);
@@ -258,7 +258,7 @@ namespace RegressionManager
                 xtw.WriteElementString("Name", Operators.AddObject(Operators.AddObject(agentData.ListArray["AgentFName"], " "), agentData.ListArray["AgentLName"]).ToString());
                 xtw.WriteEndElement();
                 // Cases are taken from the files sitting in the same folder as the case list.
-                fileEntries = Directory.GetFiles(tempPath);
+                fileEntries = Directory.GetFiles(tempPath == "" ? "." : tempPath);
                 foreach (var fileName_loopVariable in fileEntries)
                 {
                     fileName = fileName_loopVariable;

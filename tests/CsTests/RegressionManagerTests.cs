@@ -19,5 +19,12 @@ public class RegressionManagerTests
         Assert.Equal("out", mgr.sOutputFolder);
         Assert.Equal("list.xml", mgr.sCaseListFileName);
         File.Delete(param);
+
+        // A case list named without a folder lists the cases of the current folder.
+        File.WriteAllText("a.sav", "");
+        mgr.RegressionExecution();
+        Assert.Contains("a.sav</Name>", File.ReadAllText("list.xml"));
+        File.Delete("a.sav");
+        File.Delete("list.xml");
     }
 }
