@@ -75,6 +75,7 @@ namespace MiteTix.Utilities
 				try
 				{
 					SoapFormatter formatter = new SoapFormatter();
+					formatter.Binder = new QuoteFileBinder();
 					ListArray = (SortedList) formatter.Deserialize(stream);
 				}
 				catch(SerializationException e)
@@ -94,6 +95,7 @@ namespace MiteTix.Utilities
 				try
 				{
 					BinaryFormatter formatter = new BinaryFormatter();
+					formatter.Binder = new QuoteFileBinder();
 					ListArray = (SortedList) formatter.Deserialize(stream);}
 					catch(SerializationException e)
 				{
@@ -117,6 +119,27 @@ namespace MiteTix.Utilities
 				object v = list.GetByIndex(i);
 				if (v is DateTime) list.SetByIndex(i, ((DateTime)v).ToString("s"));
 				else if (v is SortedList) DatesAsText((SortedList)v);
+			}
+		}
+
+		private sealed class QuoteFileBinder : SerializationBinder
+		{
+			private static readonly string[] AllowedTypes = new string[] {
+				"System.Collections.SortedList", "System.Collections.CaseInsensitiveComparer",
+				"System.Collections.Comparer", "System.Globalization.CompareInfo",
+				"System.Globalization.CultureInfo", "System.Globalization.SortVersion",
+				"System.String", "System.String[]", "System.Object[]", "System.Int32",
+				"System.Double", "System.Boolean", "System.DateTime", "System.Decimal",
+				"System.Version", "System.Data.DataTable" };
+
+			public override Type BindToType(string assemblyName, string typeName)
+			{
+				if (Array.IndexOf(AllowedTypes, typeName) < 0)
+					throw new SerializationException("Type not permitted in quote file: " + typeName);
+				Type t = Type.GetType(typeName + ", " + assemblyName, false);
+				if (t == null || (t.Assembly != typeof(object).Assembly && t.Assembly != typeof(DataTable).Assembly))
+					throw new SerializationException("Type not permitted in quote file: " + typeName);
+				return t;
 			}
 		}
 
