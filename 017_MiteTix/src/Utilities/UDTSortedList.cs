@@ -59,8 +59,8 @@ namespace MiteTix.Utilities
         }
 
         /// <summary>
-        /// Compares values with reference equality on object. Two separately boxed or separately
-        /// built equal strings therefore count as different. Keys that are only in cL are never
+        /// Compares values with object.Equals, so equal strings and boxed values match even when
+        /// built separately. Keys that are only in cL are never
         /// checked, so a superset of this list still returns true.
         /// </summary>
         public Boolean Equals(SortedList cL)
@@ -71,7 +71,7 @@ namespace MiteTix.Utilities
                 if (!cL.ContainsKey(ControlList.GetKey(i))) flag = false;
                 // This runs even after the ContainsKey check fails. A missing key reads as null,
                 // which differs from any non-null stored value.
-                if (cL[ControlList.GetKey(i)] != ControlList[ControlList.GetKey(i)]) flag = false;
+                if (!object.Equals(cL[ControlList.GetKey(i)], ControlList[ControlList.GetKey(i)])) flag = false;
             }
             return flag;
         }
@@ -95,7 +95,7 @@ namespace MiteTix.Utilities
 	/// </summary>
 	public void FillControl(Control aControl)
         {
-        	if(aControl.Controls.Count > 0)
+        	if(aControl.Controls.Count > 0 && !(aControl is UserControl))
                 {
 	                foreach(Control control in aControl.Controls)
 	                {
@@ -268,7 +268,7 @@ namespace MiteTix.Utilities
         /// </summary>
         public void AddItem(Control aControl)
         {
-            if (aControl.Controls.Count > 0)
+            if (aControl.Controls.Count > 0 && !(aControl is UserControl))
             {
                 foreach (Control control in aControl.Controls)
                 {
