@@ -53,7 +53,7 @@
 '   col 18 status cells only: (28, 18) = 1 calculated, -1 failed (no deposit at all, or no year to project);
 '          (37, 18) = 14 when a payout to be computed (-1, -2, -5) finds no balance when payouts start
 '   col 19 withholding tax on withdrawals                col 20 withdrawals after withholding tax
-'   col 21 fund value at year end, as col 6: 004's GetChartArray (frmInvIll.6.vb:284) flips col 6's sign in its
+'   col 21 fund value at year end, as col 6: 004's GetChartArray (frmInvIll.Calculation.vb) flips col 6's sign in its
 '          chart copy, so 004's fund value charts take col 21 (015 flips cols 5 and 10 only)
 '   col 22 lowest fund value, today's $  col 23 highest fund value, today's $
 '

@@ -22,7 +22,7 @@ Public Class ExtenderTests
         Return dir
     End Function
 
-    ''' <summary>The connection string as 004 frmInvIll.5.vb InitGui0 builds it.</summary>
+    ''' <summary>The connection string as 004 frmInvIll.Startup.vb InitGui0 builds it.</summary>
     Private Shared Function MfsConnection(ByVal TempFolder As String) As String
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;"
         connectionString = connectionString + "Data Source=" + TempFolder + "\mfs.tmp; "
