@@ -261,30 +261,30 @@ namespace MiteTix.Utilities
 			cnQuote.Open();
 			
 			OleDbCommand cmQuote = new OleDbCommand("select * from DefaultQuote", cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			DataTable dtAuthors = new DataTable();
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			DataTable dtQuote = new DataTable();
+			daQuote.Fill(dtQuote);
 
-			DataRow drAuthors = dtAuthors.NewRow();
+			DataRow drQuote = dtQuote.NewRow();
 			
 			int agentID = GetAgentID(agentClientConnectionString);
 			int clientID=0;
 			
-			drAuthors["AgentID"] = agentID;
-			drAuthors["QuoteID"] = quoteID;
-			drAuthors["ClientID"] = clientID;
-			drAuthors["DescriptionE"] = descritpion;
-			drAuthors["DescriptionF"] = descritpion;
-			drAuthors["TV"] = GetTV();
-			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
-			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+			drQuote["AgentID"] = agentID;
+			drQuote["QuoteID"] = quoteID;
+			drQuote["ClientID"] = clientID;
+			drQuote["DescriptionE"] = descritpion;
+			drQuote["DescriptionF"] = descritpion;
+			drQuote["TV"] = GetTV();
+			drQuote["CDate"] = DateTime.Now.ToLongDateString();
+			drQuote["EDate"] = DateTime.Now.ToLongDateString();
 
-			dtAuthors.Rows.Add(drAuthors);
+			dtQuote.Rows.Add(drQuote);
 
 			//Auto Generate the VALUES for the insert and delete commands
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
 			//Commit changes to the DB.
-			daAuthors.Update(dtAuthors);
+			daQuote.Update(dtQuote);
 			//Close the DB conncetion.
 			cnQuote.Close();
 		}
@@ -295,29 +295,29 @@ namespace MiteTix.Utilities
 			cnQuote.Open();
 			
 			OleDbCommand cmQuote = new OleDbCommand("select * from Quote", cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			DataTable dtAuthors = new DataTable();
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			DataTable dtQuote = new DataTable();
+			daQuote.Fill(dtQuote);
 
-			DataRow drAuthors = dtAuthors.NewRow();
+			DataRow drQuote = dtQuote.NewRow();
 			
 			int agentID = GetAgentID(agentClientConnectionString);
 			int clientID = GetClientID(agentClientConnectionString, ClFName, ClLName, DOB, agentID);
 			
-			drAuthors["AgentID"] = agentID;
-			drAuthors["QuoteID"] = quoteID;
-			drAuthors["ClientID"] = clientID;
-			drAuthors["Description"] = descritpion;
-			drAuthors["TV"] = GetTV();
-			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
-			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+			drQuote["AgentID"] = agentID;
+			drQuote["QuoteID"] = quoteID;
+			drQuote["ClientID"] = clientID;
+			drQuote["Description"] = descritpion;
+			drQuote["TV"] = GetTV();
+			drQuote["CDate"] = DateTime.Now.ToLongDateString();
+			drQuote["EDate"] = DateTime.Now.ToLongDateString();
 
-			dtAuthors.Rows.Add(drAuthors);
+			dtQuote.Rows.Add(drQuote);
 
 			//Auto Generate the VALUES for the insert and delete commands
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
 			//Commit changes to the DB.
-			daAuthors.Update(dtAuthors);
+			daQuote.Update(dtQuote);
 			//Close the DB conncetion.
 			cnQuote.Close();
 		}
@@ -327,30 +327,30 @@ namespace MiteTix.Utilities
 			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
 			cnQuote.Open();
 			
-			DataTable dtAuthors = new DataTable();
+			DataTable dtQuote = new DataTable();
 			string query = "select * from DefaultQuote where quoteId=" + quoteID.ToString();
 			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			daAuthors.Fill(dtAuthors);
-			DataRow drAuthors = dtAuthors.Rows[0];
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			daQuote.Fill(dtQuote);
+			DataRow drQuote = dtQuote.Rows[0];
 
 			int agentID = GetAgentID(agentClientConnectionString);
 			int clientID = 0;
 
-			drAuthors["AgentID"] = agentID;
-			drAuthors["ClientID"] = clientID;
+			drQuote["AgentID"] = agentID;
+			drQuote["ClientID"] = clientID;
 			if (descritpion!="a") 
 			{
-				drAuthors["DescriptionE"] = descritpion;
-				drAuthors["DescriptionF"] = descritpion;
+				drQuote["DescriptionE"] = descritpion;
+				drQuote["DescriptionF"] = descritpion;
 			}
-			drAuthors["TV"] = GetTV();
-			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+			drQuote["TV"] = GetTV();
+			drQuote["EDate"] = DateTime.Now.ToLongDateString();
 
 			//Auto Generate the VALUES for the insert and delete commands
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
 			//Commit changes to the DB.
-			daAuthors.Update(dtAuthors);
+			daQuote.Update(dtQuote);
 			//Close the DB conncetion.
 			cnQuote.Close();
 		}
@@ -360,26 +360,26 @@ namespace MiteTix.Utilities
 			OleDbConnection cnQuote = new OleDbConnection(quoteConnectionString);
 			cnQuote.Open();
 			
-			DataTable dtAuthors = new DataTable();
+			DataTable dtQuote = new DataTable();
 			string query = "select * from Quote where quoteId=" + quoteID.ToString();
 			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			daAuthors.Fill(dtAuthors);
-			DataRow drAuthors = dtAuthors.Rows[0];
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			daQuote.Fill(dtQuote);
+			DataRow drQuote = dtQuote.Rows[0];
 
 			int agentID = GetAgentID(agentClientConnectionString);
 			int clientID = GetClientID(agentClientConnectionString, ClFName, ClLName, DOB, agentID);
 
-			drAuthors["AgentID"] = agentID;
-			drAuthors["ClientID"] = clientID;
-			drAuthors["Description"] = descritpion;
-			drAuthors["TV"] = GetTV();
-			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+			drQuote["AgentID"] = agentID;
+			drQuote["ClientID"] = clientID;
+			drQuote["Description"] = descritpion;
+			drQuote["TV"] = GetTV();
+			drQuote["EDate"] = DateTime.Now.ToLongDateString();
 
 			//Auto Generate the VALUES for the insert and delete commands
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
 			//Commit changes to the DB.
-			daAuthors.Update(dtAuthors);
+			daQuote.Update(dtQuote);
 			//Close the DB conncetion.
 			cnQuote.Close();
 		}
@@ -394,30 +394,30 @@ namespace MiteTix.Utilities
 			cnQuote.Open();
 			
 			OleDbCommand cmQuote = new OleDbCommand("select * from DefaultQuote", cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			DataTable dtAuthors = new DataTable();
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			DataTable dtQuote = new DataTable();
+			daQuote.Fill(dtQuote);
 
-			DataRow drAuthors = dtAuthors.NewRow();
+			DataRow drQuote = dtQuote.NewRow();
 			
 			int agentID = GetAgentID(agentClientConnectionString);
 			int clientID=0;
 			
-			drAuthors["AgentID"] = agentID;
-			drAuthors["QuoteID"] = quoteID+1;
-			drAuthors["ClientID"] = clientID;
-			drAuthors["DescriptionE"] = descritpion;
-			drAuthors["DescriptionF"] = descritpion;
-			drAuthors["TV"] = GetTV();
-			drAuthors["CDate"] = DateTime.Now.ToLongDateString();
-			drAuthors["EDate"] = DateTime.Now.ToLongDateString();
+			drQuote["AgentID"] = agentID;
+			drQuote["QuoteID"] = quoteID+1;
+			drQuote["ClientID"] = clientID;
+			drQuote["DescriptionE"] = descritpion;
+			drQuote["DescriptionF"] = descritpion;
+			drQuote["TV"] = GetTV();
+			drQuote["CDate"] = DateTime.Now.ToLongDateString();
+			drQuote["EDate"] = DateTime.Now.ToLongDateString();
 
-			dtAuthors.Rows.Add(drAuthors);
+			dtQuote.Rows.Add(drQuote);
 
 			//Auto Generate the VALUES for the insert and delete commands
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
 			//Commit changes to the DB.
-			daAuthors.Update(dtAuthors);
+			daQuote.Update(dtQuote);
 			//Close the DB conncetion.
 			cnQuote.Close();
 		}
@@ -541,23 +541,23 @@ namespace MiteTix.Utilities
 			OleDbConnection cnQuote = new OleDbConnection(agentClientConnectionString);
 			cnQuote.Open();
 
-			DataTable dtAuthors = new DataTable();
+			DataTable dtQuote = new DataTable();
 			OleDbCommand cmQuote = new OleDbCommand("select * from Client", cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			daQuote.Fill(dtQuote);
 
-			DataRow drAuthors = dtAuthors.NewRow();
+			DataRow drQuote = dtQuote.NewRow();
 			
-			drAuthors["ClientID"] = clientID;
-			drAuthors["FirstName"] = ClFName;
-			drAuthors["LastName"] = ClLName;
-			drAuthors["DateOfBirth"] = DOB;
-			drAuthors["AgentID"] = agentID;
+			drQuote["ClientID"] = clientID;
+			drQuote["FirstName"] = ClFName;
+			drQuote["LastName"] = ClLName;
+			drQuote["DateOfBirth"] = DOB;
+			drQuote["AgentID"] = agentID;
 
-			dtAuthors.Rows.Add(drAuthors);
+			dtQuote.Rows.Add(drQuote);
 
-			OleDbCommandBuilder cb = new OleDbCommandBuilder(daAuthors);
-			daAuthors.Update(dtAuthors);
+			OleDbCommandBuilder cb = new OleDbCommandBuilder(daQuote);
+			daQuote.Update(dtQuote);
 			cnQuote.Close();
 		}
 
@@ -621,14 +621,14 @@ namespace MiteTix.Utilities
 			string query;
 			query = "select * from Quote WHERE QUOTEID = " + quoteID.ToString();  
 			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			DataTable dtAuthors = new DataTable(); 
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			DataTable dtQuote = new DataTable(); 
+			daQuote.Fill(dtQuote);
 
 
-			DataRow drAuthors = dtAuthors.Rows[0];
-			descritpion = drAuthors["Description"].ToString();
-			ListArray = LoadTV(tempFolder, drAuthors["TV"].ToString()); 
+			DataRow drQuote = dtQuote.Rows[0];
+			descritpion = drQuote["Description"].ToString();
+			ListArray = LoadTV(tempFolder, drQuote["TV"].ToString()); 
 			cnQuote.Close();
 
 		}
@@ -647,14 +647,14 @@ namespace MiteTix.Utilities
 			string query;
 			query = "select * from DefaultQuote WHERE QUOTEID = " + quoteID.ToString();  
 			OleDbCommand cmQuote = new OleDbCommand(query, cnQuote);
-			OleDbDataAdapter daAuthors = new OleDbDataAdapter(cmQuote);
-			DataTable dtAuthors = new DataTable(); 
-			daAuthors.Fill(dtAuthors);
+			OleDbDataAdapter daQuote = new OleDbDataAdapter(cmQuote);
+			DataTable dtQuote = new DataTable(); 
+			daQuote.Fill(dtQuote);
 
 
-			DataRow drAuthors = dtAuthors.Rows[0];
-			descritpion = drAuthors["DescriptionE"].ToString();
-			ListArray = LoadTV(tempFolder, drAuthors["TV"].ToString()); 
+			DataRow drQuote = dtQuote.Rows[0];
+			descritpion = drQuote["DescriptionE"].ToString();
+			ListArray = LoadTV(tempFolder, drQuote["TV"].ToString()); 
 			cnQuote.Close();
 
 		}
