@@ -25,13 +25,13 @@ namespace MiteTix.Utilities
 
         public static void DoCompress(string sourceFile, string destFile)
         {
-            FileStream stream = new FileStream(sourceFile, FileMode.Open, FileAccess.Read);
+            FileStream sourceStream = new FileStream(sourceFile, FileMode.Open, FileAccess.Read);
             // FileMode.Create truncates an existing destination file.
-            FileStream stream2 = new FileStream(destFile, FileMode.Create, FileAccess.Write);
+            FileStream destStream = new FileStream(destFile, FileMode.Create, FileAccess.Write);
             // Wrapping the output makes compression happen on write: plain bytes from the source
             // go in, compressed bytes reach the file.
-            CompressedStream sourceStream = new CompressedStream(stream2);
-            StreamCopy(stream, sourceStream);
+            CompressedStream compressedStream = new CompressedStream(destStream);
+            StreamCopy(sourceStream, compressedStream);
         }
 
         public static void DoDecompress(string sourceFile, string destFile)
@@ -40,8 +40,8 @@ namespace MiteTix.Utilities
             FileStream destStream = new FileStream(destFile, FileMode.Create, FileAccess.Write);
             // Wrapping the input makes decompression happen on read, so the copy writes restored
             // bytes.
-            CompressedStream stream3 = new CompressedStream(sourceStream);
-            StreamCopy(stream3, destStream);
+            CompressedStream compressedStream = new CompressedStream(sourceStream);
+            StreamCopy(compressedStream, destStream);
         }
 
         private static void StreamCopy(Stream sourceStream, Stream destStream)
