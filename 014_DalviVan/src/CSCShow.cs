@@ -491,14 +491,14 @@ namespace DalviVan
 				objSeria.strSeriesFillScheme = ((int)(colSeries[i].FillMode)).ToString();
 				objSeria.strSeriesBorder = colSeries[i].Border.Visible.ToString();
 				objSeria.strSeriesBorderEffect = ((int)(colSeries[i].Border.Effect)).ToString();
-				objSeria.strSeriesBorderColor = Convert.ToString(Convert.ToInt32(colSeries[i].Border.Color.ToArgb()));
+				objSeria.strSeriesBorderColor = Convert.ToString(colSeries[i].Border.Color.ToArgb());
 				objSeria.strSeriesBorderStyle = ((int)(colSeries[i].Line.Style)).ToString();
 				objSeria.strSeriesBorderWeight = colSeries[i].Line.Width.ToString();
 			objSeria.strSeriesBarGapWidth = colSeries[i].Volume.ToString();
 			objSeria.strSeriesBarShape = ((int)(colSeries[i].BarShape)).ToString();
 			objSeria.strSeriesLineMarkerShape = ((int)(colSeries[i].MarkerShape)).ToString();
 			objSeria.strSeriesLineMarkerSize = colSeries[i].MarkerSize.ToString();
-				objSeria.strSeriesFillColor = Convert.ToInt32(colSeries[i].Color.ToArgb()).ToString();
+				objSeria.strSeriesFillColor = colSeries[i].Color.ToArgb().ToString();
 				objSeria.strSeriesStacked = colSeries[i].Stacked.ToString();
 				myCSC.m_Series[i] = objSeria;
 			}
@@ -535,7 +535,7 @@ namespace DalviVan
 			myCSC.strChartFillScheme = ((int)(chart1.AllSeries.FillMode)).ToString();
 			myCSC.strChartBorder = chart1.AllSeries.Border.Visible.ToString();
 			myCSC.strChartBorderEffect = ((int)(chart1.AllSeries.Border.Effect)).ToString();
-			myCSC.strChartBorderColor = Convert.ToString(Convert.ToInt32(chart1.AllSeries.Border.Color.ToArgb()));
+			myCSC.strChartBorderColor = Convert.ToString(chart1.AllSeries.Border.Color.ToArgb());
 			myCSC.strChartBorderStyle = ((int)(chart1.AllSeries.Line.Style)).ToString();
 			myCSC.strChartBorderWeight = chart1.AllSeries.Line.Width.ToString();
 			myCSC.strChartBarGapWidth = chart1.AllSeries.Volume.ToString();
@@ -543,8 +543,8 @@ namespace DalviVan
 			myCSC.strChartLineMarkerShape = ((int)(chart1.AllSeries.MarkerShape)).ToString();
 			myCSC.strChartLineMarkerSize = chart1.AllSeries.MarkerSize.ToString();
 			myCSC.strChartColorsPalette = chart1.Palette.ToString();
-			myCSC.strChartColorsBackground = Convert.ToString(Convert.ToInt32(chart1.BackColor.ToArgb()));
-			myCSC.strChartColorsChartBox = Convert.ToString(Convert.ToInt32(chart1.PlotAreaColor.ToArgb()));
+			myCSC.strChartColorsBackground = Convert.ToString(chart1.BackColor.ToArgb());
+			myCSC.strChartColorsChartBox = Convert.ToString(chart1.PlotAreaColor.ToArgb());
 			// Stacked is stored as its integer value.
 			myCSC.strChartEffectsStacked = ((int)chart1.AllSeries.Stacked).ToString();
 			myCSC.strChartEffectsAxes = ((int)(chart1.AxesStyle)).ToString();
@@ -572,7 +572,7 @@ namespace DalviVan
 			myCSC.strLegendBoxFontStyle = Convert.ToInt16(chart1.LegendBox.Font.Style).ToString();
 			myCSC.strAxesYGrid = chart1.AxisY.Grids.Major.Visible.ToString();
 			myCSC.strAxesYTickMark = ((int)(chart1.AxisY.Grids.Major.TickMark)).ToString();
-			myCSC.strAxesYColor = Convert.ToInt32(chart1.AxisY.Grids.Major.Line.Color.ToArgb()).ToString();
+			myCSC.strAxesYColor = chart1.AxisY.Grids.Major.Line.Color.ToArgb().ToString();
 			myCSC.strAxesYStyle = ((int)(chart1.AxisY.Grids.Major.Line.Style)).ToString();
 			myCSC.strAxesYWeight = chart1.AxisY.Grids.Major.Line.Width.ToString();
 			myCSC.strAxesYInterLanced = chart1.AxisY.Grids.Interlaced.ToString();

@@ -151,7 +151,7 @@ namespace DalviVan
 		{
 			// Only the chart is written, under the key "chart1". The public fields are not
 			// serialized.
-			info.AddValue("chart1",(ChartFX.WinForms.Chart)m_chart1,typeof(ChartFX.WinForms.Chart));
+			info.AddValue("chart1",m_chart1,typeof(ChartFX.WinForms.Chart));
 		}
 		private bool IsNewCSCFile()
 		{
