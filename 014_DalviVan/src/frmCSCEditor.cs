@@ -285,12 +285,11 @@ namespace DalviVan
 				// A new file can be opened but not saved for the session. An existing file cannot
 				// be replaced by opening another one.
 				if (IsInSession==false){
-					// These indexes are the II_COMMAND values, so renumbering the enum changes
-					// which commands are enabled here.
-					this.m_chart1.ToolBar.Commands[2].Enabled=false; //SAVE_FOR_THIS_SESSION_ONLY = 2
-					this.m_chart1.ToolBar.Commands[0].Enabled=true;  //OPEN_CSC_FILE = 0
+					// Commands are looked up by the II_COMMAND value each was added under.
+					this.m_chart1.ToolBar.Commands[(int)II_COMMAND.SAVE_FOR_THIS_SESSION_ONLY].Enabled=false; //SAVE_FOR_THIS_SESSION_ONLY = 2
+					this.m_chart1.ToolBar.Commands[(int)II_COMMAND.OPEN_CSC_FILE].Enabled=true;  //OPEN_CSC_FILE = 0
 				}else{
-					this.m_chart1.ToolBar.Commands[0].Enabled=false; //OPEN_CSC_FILE = 0
+					this.m_chart1.ToolBar.Commands[(int)II_COMMAND.OPEN_CSC_FILE].Enabled=false; //OPEN_CSC_FILE = 0
 				}
 
 			}
