@@ -485,8 +485,7 @@ namespace DalviVan
 
 			for (int i = 0; i < intNumberSeries; i++) {
 				CSCFile.CSeries objSeria = new CSCFile.CSeries();
-				string strTemp = GetGalaryStr(colSeries[i].Gallery);
-				objSeria.strSeriesGallery = strTemp;
+				objSeria.strSeriesGallery = GetGalaryStr(colSeries[i].Gallery);
 				objSeria.strSeriesPointLabels = colSeries[i].PointLabels.Visible.ToString();
 				objSeria.strSeriesFillScheme = ((int)(colSeries[i].FillMode)).ToString();
 				objSeria.strSeriesBorder = colSeries[i].Border.Visible.ToString();
