@@ -1421,9 +1421,7 @@ namespace MiteTix.Charts
 		//-------------------------------------------------------------
 		{
 			// Needs the 3D array; the value is formatted with the current culture's number format.
-			double dItem = m_dArr3[iTable, iRow, iCol];
-			
-			return dItem.ToString().ToCharArray();
+			return m_dArr3[iTable, iRow, iCol].ToString().ToCharArray();
 		}// end of GetMainArrayItem(iTable, iRow, iCol)
 		//-------------------------------------------------------------
 
@@ -1592,7 +1590,7 @@ namespace MiteTix.Charts
 			{
 				// Counts control chars and space (codes 1 to 32); a '\0' stops the count like any
 				// other char.
-				if (strSource[iPos] <= (char) ' ' && strSource[iPos] > (char)0 )
+				if (strSource[iPos] <= ' ' && strSource[iPos] > (char)0 )
 					iCount++;
 				else	
 					bFind = false;
