@@ -141,8 +141,7 @@ namespace RegressionManager
             private object generateDebugfile(string filename, string mystring)
             {
                 System.IO.File.AppendAllText(filename, mystring);
-                object result = null;
-                return result;
+                return null;
             }
             public string RegressionExecution()
             {
@@ -337,8 +336,7 @@ namespace RegressionManager
             }
             public object RetrieveQuote(object sCaseName)
             {
-                object result = null;
-                return result;
+                return null;
             }
         }
     }
