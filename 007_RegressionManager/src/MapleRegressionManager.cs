@@ -229,7 +229,6 @@ namespace RegressionManager
             private void GenerateCaseList()
             {
                 string[] fileEntries;
-                string fileName;
                 int iCount;
                 // The folder is the case list path up to and including its last backslash. With no
                 // backslash LastIndexOf gives -1, so the length is 0 and tempPath is empty.
@@ -258,9 +257,8 @@ namespace RegressionManager
                 xtw.WriteEndElement();
                 // Cases are taken from the files sitting in the same folder as the case list.
                 fileEntries = Directory.GetFiles(tempPath == "" ? "." : tempPath);
-                foreach (var fileName_loopVariable in fileEntries)
+                foreach (var fileName in fileEntries)
                 {
-                    fileName = fileName_loopVariable;
                     // Matches ".sav" anywhere in the name and case-sensitively, so "a.sav.bak" is
                     // included and "A.SAV" is not.
                     if (Strings.InStr(fileName, ".sav", Microsoft.VisualBasic.CompareMethod.Binary) != 0)
