@@ -75,11 +75,11 @@ namespace RegressionManager
 
                 // Only the first seven characters pick the command, compared in lower case, so
                 // anything after them on the command line is ignored.
-                string firstHalf_Str = Strings.LCase(Strings.Left(sCmdLine, 7));
+                string sCmdPrefix = Strings.LCase(Strings.Left(sCmdLine, 7));
 
                 // Left(...,7) of the template gives "getagen", so any command starting with those
                 // seven letters counts as GetAgent.
-                if (Operators.CompareString(firstHalf_Str, Strings.LCase(Strings.Left("GetAgent>CaseDB|", 7)), false) == 0)
+                if (Operators.CompareString(sCmdPrefix, Strings.LCase(Strings.Left("GetAgent>CaseDB|", 7)), false) == 0)
                 {
                     IsRegression = true;
                     sWhatToDo = "GetAgent";
@@ -97,7 +97,7 @@ namespace RegressionManager
                 }
                 else
                 // "GetCase>CaseDB|sAgentID|txtFolderB|GetListFileName|"
-                if (Operators.CompareString(firstHalf_Str, Strings.LCase(Strings.Left("GetCase>CaseDB|sAgentID|txtFolderB|GetListFileName|", 7)), false) == 0)
+                if (Operators.CompareString(sCmdPrefix, Strings.LCase(Strings.Left("GetCase>CaseDB|sAgentID|txtFolderB|GetListFileName|", 7)), false) == 0)
                 {
                     IsRegression = true;
                     sWhatToDo = "GetCase";
@@ -118,8 +118,8 @@ namespace RegressionManager
                     sCaseListFileName = Strings.Mid(sCmdLine, iNext, iLoc - iNext);
                 }
                 else
-                if (Operators.CompareString(firstHalf_Str, Strings.LCase(Strings.Left("DoBenchmark>CaseDB|txtFolderB|GetListFileName|", 7)), false) == 0
-                 || Operators.CompareString(firstHalf_Str, Strings.LCase(Strings.Left("DoTestRun>CaseDB|txtFolderT|GetListFileName|", 7)), false) == 0)
+                if (Operators.CompareString(sCmdPrefix, Strings.LCase(Strings.Left("DoBenchmark>CaseDB|txtFolderB|GetListFileName|", 7)), false) == 0
+                 || Operators.CompareString(sCmdPrefix, Strings.LCase(Strings.Left("DoTestRun>CaseDB|txtFolderT|GetListFileName|", 7)), false) == 0)
                 {
                     IsRegression = true;
                     // iLoc is the length of the text before ">", so sWhatToDo keeps the command
