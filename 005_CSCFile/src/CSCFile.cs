@@ -872,9 +872,9 @@ namespace CSCFile
                 // Remove all the csc files named in Redirect section first
                 foreach(XmlNode xmlNode in xmlNodeList[0].ChildNodes ) 
                 {
-                    if (File.Exists(xmlNode.ChildNodes.Item(0).InnerText))
+                    if (File.Exists(xmlNode.ChildNodes.Item((int)REDIRECTALIAS.CSCFILE).InnerText))
                     {
-                        File.Delete(xmlNode.ChildNodes.Item(0).InnerText);
+                        File.Delete(xmlNode.ChildNodes.Item((int)REDIRECTALIAS.CSCFILE).InnerText);
                     }
                 }
                 xmlNodeList1[0].RemoveChild(xmlNodeList[0]);
