@@ -889,29 +889,29 @@ namespace CSCFile
             xmlDoc.Load(CSCFileName);
             XmlNodeList xmlNodeList = xmlDoc.DocumentElement.SelectNodes("/iiChart/Redirect");
 
-            XmlElement child;
-            XmlElement childChild = xmlDoc.CreateElement(strRedirectAlias);
-            XmlElement childChildChild = xmlDoc.CreateElement("CSCFILE");
-            childChildChild.InnerText = strRedirectCSCFile;
-            childChild.AppendChild(childChildChild);
+            XmlElement xmlRedirect;
+            XmlElement xmlAlias = xmlDoc.CreateElement(strRedirectAlias);
+            XmlElement xmlCSCFile = xmlDoc.CreateElement("CSCFILE");
+            xmlCSCFile.InnerText = strRedirectCSCFile;
+            xmlAlias.AppendChild(xmlCSCFile);
 
             if (xmlNodeList.Count == 0)
             {
-                child = xmlDoc.CreateElement("Redirect");
-                xmlDoc.DocumentElement.PrependChild(child);
-                child.AppendChild(childChild);
+                xmlRedirect = xmlDoc.CreateElement("Redirect");
+                xmlDoc.DocumentElement.PrependChild(xmlRedirect);
+                xmlRedirect.AppendChild(xmlAlias);
             }
             else
             {
                 XmlNodeList xmlNodeList1 = xmlDoc.DocumentElement.SelectNodes("/iiChart/Redirect/" + strRedirectAlias);
                 if (xmlNodeList1.Count == 0)
                 { 
-                    xmlNodeList[0].AppendChild(childChild);
+                    xmlNodeList[0].AppendChild(xmlAlias);
                 }
                 else
                 {
                     // Replace it
-                    xmlNodeList[0].ReplaceChild(childChild, xmlNodeList1[0]);
+                    xmlNodeList[0].ReplaceChild(xmlAlias, xmlNodeList1[0]);
                 }
             }            
                         
