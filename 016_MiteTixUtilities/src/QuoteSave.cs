@@ -189,21 +189,21 @@ namespace MiteTix.Utilities
 		}
 		private string DotNetComapareFix(string s) 
 		{
-			string str, str2;
-			str = "<m_compareInfo xsi:null=\"1\"/>";
-			str2 = "</a1:Comparer>";
+			string nullCompareInfo, comparerEnd;
+			nullCompareInfo = "<m_compareInfo xsi:null=\"1\"/>";
+			comparerEnd = "</a1:Comparer>";
 
-			int i1, i2, i3;
-			i1 = s.IndexOf(str);
-			if (i1==-1)
+			int compareInfoPos, i2, comparerEndPos;
+			compareInfoPos = s.IndexOf(nullCompareInfo);
+			if (compareInfoPos==-1)
 			{
-				i3 = s.IndexOf(str2);
-				s = s.Insert(i3, str);
-				i1 = s.IndexOf(str, i3+(str.Length)+(str2.Length));
-				if (i1==-1)
+				comparerEndPos = s.IndexOf(comparerEnd);
+				s = s.Insert(comparerEndPos, nullCompareInfo);
+				compareInfoPos = s.IndexOf(nullCompareInfo, comparerEndPos+(nullCompareInfo.Length)+(comparerEnd.Length));
+				if (compareInfoPos==-1)
 				{
-					i3 = s.IndexOf(str2, i3+(str.Length)+(str2.Length));
-					s = s.Insert(i3, str);
+					comparerEndPos = s.IndexOf(comparerEnd, comparerEndPos+(nullCompareInfo.Length)+(comparerEnd.Length));
+					s = s.Insert(comparerEndPos, nullCompareInfo);
 				}
 			}
 
