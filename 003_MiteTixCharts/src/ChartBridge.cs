@@ -73,8 +73,8 @@ namespace MiteTix.Charts
 									+ "Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
 									+ "Data Source=" + strDBPath;
 			
-			OleDbConnection m_dbConnectionConcept = new OleDbConnection(connectString);
-			m_dbConnectionConcept.Open();
+			OleDbConnection dbConnectionConcept = new OleDbConnection(connectString);
+			dbConnectionConcept.Open();
 			
 			// initialize
 			bool			bFoundCSC 			= false;
@@ -91,24 +91,24 @@ namespace MiteTix.Charts
 			int				iResult				= 0;
 
 			// get qurey string
-			string m_dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
-			m_dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
-			m_dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
+			string dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
+			dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
+			dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
 			// OLE DB binds ? by position, so the parameter name below has no effect on the match.
-			m_dbQueryString  		+=		" ?";
+			dbQueryString  		+=		" ?";
 
 			// create db command
-			OleDbCommand m_dbConceptDBCommand = new OleDbCommand
-														(	m_dbQueryString,
-															m_dbConnectionConcept
+			OleDbCommand dbConceptDBCommand = new OleDbCommand
+														(	dbQueryString,
+															dbConnectionConcept
 														);
-			m_dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName);
+			dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName);
 			// open cmd
-			OleDbDataReader m_dbConceptDBReader = m_dbConceptDBCommand.ExecuteReader();
+			OleDbDataReader dbConceptDBReader = dbConceptDBCommand.ExecuteReader();
 
 			// read db items consists of graph elements 
 			while(	iGraphItemsArrayIndex < MAX_NUM_OF_GRAPH_ITEMS 
-					&&	m_dbConceptDBReader.Read()
+					&&	dbConceptDBReader.Read()
 				)
 			{
 				// get img file name
@@ -117,31 +117,31 @@ namespace MiteTix.Charts
 					// Only the first joined row supplies the template file, height and width;
 					// every row adds one series. GetInt16 requires these columns to be 16-bit
 					// integers.
-					strCSCFilename = m_dbConceptDBReader.GetString(0);
-					iHeight = m_dbConceptDBReader.GetInt16(1);
-					iWidth = m_dbConceptDBReader.GetInt16(2);
+					strCSCFilename = dbConceptDBReader.GetString(0);
+					iHeight = dbConceptDBReader.GetInt16(1);
+					iWidth = dbConceptDBReader.GetInt16(2);
 					
 					bFoundCSC = true;
 				}
 				// store item for further graph
-				GraphItems[iGraphItemsArrayIndex].iTable = m_dbConceptDBReader.GetInt16(3);
-				GraphItems[iGraphItemsArrayIndex].iCol = m_dbConceptDBReader.GetInt16(4);
-				GraphItems[iGraphItemsArrayIndex].strLegend = m_dbConceptDBReader.GetString(5);
+				GraphItems[iGraphItemsArrayIndex].iTable = dbConceptDBReader.GetInt16(3);
+				GraphItems[iGraphItemsArrayIndex].iCol = dbConceptDBReader.GetInt16(4);
+				GraphItems[iGraphItemsArrayIndex].strLegend = dbConceptDBReader.GetString(5);
 
 				iGraphItemsArrayIndex++;
-			}// end of while(m_dbConceptDBReader.Read())
+			}// end of while(dbConceptDBReader.Read())
 			
 			// close all db conn
-			m_dbConceptDBReader.Close();
-			m_dbConceptDBCommand.Dispose();
+			dbConceptDBReader.Close();
+			dbConceptDBCommand.Dispose();
 			
-			m_dbConnectionConcept.Close();
-			m_dbConnectionConcept.Dispose();
+			dbConnectionConcept.Close();
+			dbConnectionConcept.Dispose();
 			
 			// clean
-			m_dbConceptDBReader	= null;
-			m_dbConceptDBCommand = null;
-			m_dbConnectionConcept = null;
+			dbConceptDBReader	= null;
+			dbConceptDBCommand = null;
+			dbConnectionConcept = null;
 			
 			// Forces finalizers of the released OLE DB objects to run before the chart is built.
 			System.GC.Collect();			
@@ -269,8 +269,8 @@ namespace MiteTix.Charts
 										+ "Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
 										+ "Data Source=" + strDBPath;
 			
-			OleDbConnection m_dbConnectionConcept = new OleDbConnection(connectString);
-			m_dbConnectionConcept.Open();
+			OleDbConnection dbConnectionConcept = new OleDbConnection(connectString);
+			dbConnectionConcept.Open();
 			
 			// initialize
 			bool			bFoundCSC 			= false;
@@ -285,53 +285,53 @@ namespace MiteTix.Charts
 			int				iResult				= 0;
 
 			// get qurey string
-			string m_dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
-			m_dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
-			m_dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
-			m_dbQueryString  		+=		" ?";
+			string dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
+			dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
+			dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
+			dbQueryString  		+=		" ?";
 
 			// create db command
-			OleDbCommand m_dbConceptDBCommand = new OleDbCommand
-														(	m_dbQueryString,
-															m_dbConnectionConcept
+			OleDbCommand dbConceptDBCommand = new OleDbCommand
+														(	dbQueryString,
+															dbConnectionConcept
 														);
-			m_dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName);
+			dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName);
 			// open cmd
-			OleDbDataReader m_dbConceptDBReader = m_dbConceptDBCommand.ExecuteReader();
+			OleDbDataReader dbConceptDBReader = dbConceptDBCommand.ExecuteReader();
 
 			// read db items consists of graph elements 
 			while(	iGraphItemsArrayIndex < MAX_NUM_OF_GRAPH_ITEMS 
-					&&	m_dbConceptDBReader.Read()
+					&&	dbConceptDBReader.Read()
 				)
 			{
 				// get img file name
 				if (bFoundCSC == false)
 				{
-					strCSCFilename = m_dbConceptDBReader.GetString(0);
-					iHeight = m_dbConceptDBReader.GetInt16(1);
-					iWidth = m_dbConceptDBReader.GetInt16(2);
+					strCSCFilename = dbConceptDBReader.GetString(0);
+					iHeight = dbConceptDBReader.GetInt16(1);
+					iWidth = dbConceptDBReader.GetInt16(2);
 					
 					bFoundCSC = true;
 				}
 				// store item for further graph
-				GraphItems[iGraphItemsArrayIndex].iTable = m_dbConceptDBReader.GetInt16(3);
-				GraphItems[iGraphItemsArrayIndex].iCol = m_dbConceptDBReader.GetInt16(4);
-				GraphItems[iGraphItemsArrayIndex].strLegend = m_dbConceptDBReader.GetString(5);
+				GraphItems[iGraphItemsArrayIndex].iTable = dbConceptDBReader.GetInt16(3);
+				GraphItems[iGraphItemsArrayIndex].iCol = dbConceptDBReader.GetInt16(4);
+				GraphItems[iGraphItemsArrayIndex].strLegend = dbConceptDBReader.GetString(5);
 
 				iGraphItemsArrayIndex++;
-			}// end of while(m_dbConceptDBReader.Read())
+			}// end of while(dbConceptDBReader.Read())
 			
 			// close all db conn
-			m_dbConceptDBReader.Close();
-			m_dbConceptDBCommand.Dispose();
+			dbConceptDBReader.Close();
+			dbConceptDBCommand.Dispose();
 			
-			m_dbConnectionConcept.Close();
-			m_dbConnectionConcept.Dispose();
+			dbConnectionConcept.Close();
+			dbConnectionConcept.Dispose();
 			
 			// clean
-			m_dbConceptDBReader	= null;
-			m_dbConceptDBCommand = null;
-			m_dbConnectionConcept = null;
+			dbConceptDBReader	= null;
+			dbConceptDBCommand = null;
+			dbConnectionConcept = null;
 			
 			System.GC.Collect();			
 			System.GC.WaitForPendingFinalizers();
@@ -957,12 +957,12 @@ namespace MiteTix.Charts
 														iLength
 													);
 		// get qurey string
-		string m_dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
-		m_dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
-		m_dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
-		m_dbQueryString  		+=		" ?";
+		string dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
+		dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
+		dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
+		dbQueryString  		+=		" ?";
 
-		m_dbConceptDBCommand.CommandText	= m_dbQueryString;
+		m_dbConceptDBCommand.CommandText	= dbQueryString;
 		m_dbConceptDBCommand.Parameters.Clear();
 		m_dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName2);
 
@@ -1116,12 +1116,12 @@ namespace MiteTix.Charts
 													);
 
 		// get qurey string
-		string m_dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
-		m_dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
-		m_dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
-		m_dbQueryString  		+=		" ?";
+		string dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
+		dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
+		dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
+		dbQueryString  		+=		" ?";
 		
-		m_dbConceptDBCommand.CommandText	= m_dbQueryString;
+		m_dbConceptDBCommand.CommandText	= dbQueryString;
 		m_dbConceptDBCommand.Parameters.Clear();
 		m_dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName2);
 
@@ -1268,12 +1268,12 @@ namespace MiteTix.Charts
 		int				iResult				= 0;
 
 		// get qurey string
-		string m_dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
-		m_dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
-		m_dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
-		m_dbQueryString  		+=		" ?";
+		string dbQueryString  =      "Select CSC,Height,Width,[Table],[Col],Legend "; 
+		dbQueryString			+=		" from GraphProperties GP inner join GraphItems GI";
+		dbQueryString			+=		" on GP.GraphID = GI.GraphID where GP.GraphName=";
+		dbQueryString  		+=		" ?";
 		
-		m_dbConceptDBCommand.CommandText	= m_dbQueryString;
+		m_dbConceptDBCommand.CommandText	= dbQueryString;
 		m_dbConceptDBCommand.Parameters.Clear();
 		m_dbConceptDBCommand.Parameters.AddWithValue("@GraphName", strNetFileName);
 
