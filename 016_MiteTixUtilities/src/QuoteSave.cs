@@ -437,26 +437,26 @@ namespace MiteTix.Utilities
 			
 			OleDbConnection oCn = new OleDbConnection(agentClientConnectionString);
 			//Create the command object
-			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			OleDbCommand cmd = new OleDbCommand("", oCn);
 			
 			//Open the database
 			oCn.Open();
 
 			//Set the type of command on the server
-			m_Cmd.CommandType = CommandType.Text;
+			cmd.CommandType = CommandType.Text;
 
 			OleDbDataReader sqlReader;
 
-			string m_CmdText = " SELECT TOP 1 myKey, myValue";
-			m_CmdText = m_CmdText + " FROM LastCase";
-			m_CmdText = m_CmdText + " WHERE myKey='AgentID'";
+			string cmdText = " SELECT TOP 1 myKey, myValue";
+			cmdText = cmdText + " FROM LastCase";
+			cmdText = cmdText + " WHERE myKey='AgentID'";
 			
-			m_CmdText = m_CmdText + " ORDER BY myKey DESC";
+			cmdText = cmdText + " ORDER BY myKey DESC";
 
 
-			m_Cmd.CommandText = SafeSQL(m_CmdText);
+			cmd.CommandText = SafeSQL(cmdText);
 
-			sqlReader = m_Cmd.ExecuteReader();
+			sqlReader = cmd.ExecuteReader();
 			if (sqlReader.HasRows == true) 
 			{
 				sqlReader.Read();
@@ -467,8 +467,8 @@ namespace MiteTix.Utilities
 			sqlReader = null;
 			
 			//Release the command object resources
-			m_Cmd.Dispose();
-			m_Cmd= null;
+			cmd.Dispose();
+			cmd= null;
 			
 			//Release DB connection resources
 			oCn.Dispose();
@@ -485,22 +485,22 @@ namespace MiteTix.Utilities
 			//Open the database
 			oCn.Open();
 			//Create the command object
-			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			OleDbCommand cmd = new OleDbCommand("", oCn);
 			//Set the type of command on the server
-			m_Cmd.CommandType = CommandType.Text;
+			cmd.CommandType = CommandType.Text;
 			OleDbDataReader sqlReader;
 			
-			string m_CmdText = " SELECT TOP 1 ClientId, FirstName, LastName, DateOfBirth ";
-			m_CmdText = m_CmdText + " FROM Client";
-			m_CmdText = m_CmdText + " WHERE FirstName=? ";
-			m_CmdText = m_CmdText + " AND LastName=? ";
-			m_CmdText = m_CmdText + " AND DateOfBirth=" + DOB.ToString();
-			m_CmdText = m_CmdText + " Order by ClientID";
-			m_Cmd.CommandText = m_CmdText;
-			m_Cmd.Parameters.AddWithValue("@FirstName", (object)ClFName ?? string.Empty);
-			m_Cmd.Parameters.AddWithValue("@LastName", (object)ClLName ?? string.Empty);
+			string cmdText = " SELECT TOP 1 ClientId, FirstName, LastName, DateOfBirth ";
+			cmdText = cmdText + " FROM Client";
+			cmdText = cmdText + " WHERE FirstName=? ";
+			cmdText = cmdText + " AND LastName=? ";
+			cmdText = cmdText + " AND DateOfBirth=" + DOB.ToString();
+			cmdText = cmdText + " Order by ClientID";
+			cmd.CommandText = cmdText;
+			cmd.Parameters.AddWithValue("@FirstName", (object)ClFName ?? string.Empty);
+			cmd.Parameters.AddWithValue("@LastName", (object)ClLName ?? string.Empty);
 
-			sqlReader = m_Cmd.ExecuteReader();
+			sqlReader = cmd.ExecuteReader();
 			if (sqlReader.HasRows == true) 
 			{
 				sqlReader.Read();
@@ -510,10 +510,10 @@ namespace MiteTix.Utilities
 			else
 			{
 				sqlReader.Close();
-				m_Cmd.Parameters.Clear();
-				m_CmdText = " SELECT TOP 1 * FROM Client Order by ClientID desc";
-				m_Cmd.CommandText = m_CmdText;
-				sqlReader = m_Cmd.ExecuteReader();
+				cmd.Parameters.Clear();
+				cmdText = " SELECT TOP 1 * FROM Client Order by ClientID desc";
+				cmd.CommandText = cmdText;
+				sqlReader = cmd.ExecuteReader();
 				if (sqlReader.HasRows == true) 
 				{
 					sqlReader.Read();
@@ -526,8 +526,8 @@ namespace MiteTix.Utilities
 			}
 			//Release the command object resources
 			sqlReader = null;
-			m_Cmd.Dispose();
-			m_Cmd= null;
+			cmd.Dispose();
+			cmd= null;
 			//Release DB connection resources
 			oCn.Close();
 			oCn.Dispose();
@@ -563,21 +563,21 @@ namespace MiteTix.Utilities
 
 		private int GetQuoteID(string quoteConnectionString, int quoteID)
 		{
-			string m_CmdText;
+			string cmdText;
 			int iQuoteID=0;
 			
 			OleDbConnection oCn = new OleDbConnection(quoteConnectionString);
 			//Open the database
 			oCn.Open();
 			//Create the command object
-			OleDbCommand m_Cmd = new OleDbCommand("", oCn);
+			OleDbCommand cmd = new OleDbCommand("", oCn);
 			//Set the type of command on the server
-			m_Cmd.CommandType = CommandType.Text;
+			cmd.CommandType = CommandType.Text;
 			
-			m_CmdText = " SELECT TOP 1 QuoteID FROM Quote Order by QuoteID desc";
-			m_Cmd.CommandText = m_CmdText;
+			cmdText = " SELECT TOP 1 QuoteID FROM Quote Order by QuoteID desc";
+			cmd.CommandText = cmdText;
 			OleDbDataReader sqlReader;
-			sqlReader = m_Cmd.ExecuteReader();
+			sqlReader = cmd.ExecuteReader();
 			if (sqlReader.HasRows == true) 
 			{
 				sqlReader.Read();
@@ -587,8 +587,8 @@ namespace MiteTix.Utilities
 
 			//Release the command object resources
 			sqlReader = null;
-			m_Cmd.Dispose();
-			m_Cmd= null;
+			cmd.Dispose();
+			cmd= null;
 			oCn.Close();
 			//Release DB connection resources
 			oCn.Dispose();
