@@ -413,15 +413,12 @@ Partial Public Class frmInvIll
                 ' myIsNumeric replaces myValue with the cleaned number, so the control receives
                 ' the stripped text rather than the clipboard text.
                 If myIsNumeric(myValue, mainModule.Language) Then
-                    'changing indentation of cc tracker item #333, #266 CC
-                    'tracker item #1495,Array container, In Italian and French, Data is not clearing - 20090923
                     myControl.value = myValue
                 End If
             End If
         ElseIf TypeOf myControl Is MiteTix.Controls.TextBoxString Then
             ' Text boxes take the clipboard text unchanged, with no numeric check.
             If d.GetDataPresent(DataFormats.Text) Then
-                'tracker item #1495,Array container, In Italian and French, Data is not clearing - 20090923
                 myControl.value = d.GetData(DataFormats.Text)
             End If
         ElseIf TypeOf myControl Is MiteTix.Controls.ComboBox Then
@@ -431,9 +428,7 @@ Partial Public Class frmInvIll
         End If
     End Sub
     ' migrate from French version, 20060902
-    'tracker item #1495,Array container, In Italian and French, Data is not clearing - 20090923
     Public Function myIsNumeric(ByRef s As String, ByVal l As LanguageTypes) As Boolean
-        'tracker item #1495,Array container, In Italian and French, Data is not clearing - 20090923
         Dim result As Boolean = False
         Dim myS As String = CStr(s)
 

@@ -166,7 +166,7 @@ Partial Public Class frmInvIll
         oPermIniFile = Nothing
     End Sub
     Sub ReadLanguegeSettingFromInstallLog()
-        'bug #17373 take language setting from install.log when first use the product
+        'take language setting from install.log when first use the product
         Dim lang As LanguageTypes = LanguageTypes.English
         Dim line As String
         Dim langParsed As String
@@ -317,7 +317,7 @@ Partial Public Class frmInvIll
         AgentDatFile = Agent_Folder & "\agent.dat"
         agentPrefFile = PermFolder & "\agentPref.dat"
 
-        'bug #17393 when today is end of the month, calculated day will sometimes be 31 which mess up dateadd
+        'when today is end of the month, calculated day will sometimes be 31 which mess up dateadd
         Dim d As Date = Today
         ' Days 29 to 31 are clamped to 28 so that adding months always lands on a valid date. For
         ' example, a 31st becomes the 28th.
@@ -573,7 +573,7 @@ Partial Public Class frmInvIll
         dpIncomeStartDate.Visible = False
 
         If isGMWB Then
-            'Bug793: Remove controls from GMWB page: calc Salary, calc Value, calc Provision, Deposit Plan
+            'Remove controls from GMWB page: calc Salary, calc Value, calc Provision, Deposit Plan
             cboCalcWhat.Visible = False
             btnProjsalary.Visible = False
             btnProjValue.Visible = False

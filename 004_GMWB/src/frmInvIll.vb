@@ -46,7 +46,6 @@ Partial Public Class frmInvIll
     Dim furtureColumns2() As Int32
     Dim todayColumns2() As Int32
 
-    'Bug # 134
     Private m_wndRep As Integer
     ''' <summary>
     ''' These are typed as Object, so member calls on them are late bound. Such calls compile only

@@ -1627,7 +1627,6 @@ Public Class BizRules
             f.isCalcResultUpdatedForChart = False
         End If
 
-        'ticket 1201
         ' Generates a new seed and passes it to the Randomize function
         ' so that subsequent calls will pick different seeds.
         Randomize(GetNewSeed())
@@ -1637,11 +1636,9 @@ Public Class BizRules
         i = Int(100000 * Rnd() + 1)
         AFileName = "iig" & CStr(i) & ".iig"
 
-        'ticket 1201 Pic location
         ' file path should not be shortened (by win api), otherwise
         ' it will cause crash when more d drives are in comp
 
-        'ticket AC419 28 Sept/2009
         newDest = TempFolder & "\" & AFileName
         newDest = Replace(newDest, "\\", "\")
         newDest = Replace(newDest, "\\", "\")

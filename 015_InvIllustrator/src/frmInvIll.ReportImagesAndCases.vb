@@ -604,7 +604,7 @@ Partial Public Class frmInvIll
     ''' <param name="sender">The source of the event.</param>
     ''' <param name="e">The <see cref="System.EventArgs" /> instance containing the event data.</param>
     Private Sub chkSpDOB_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSpDOB.CheckedChanged
-        'IssueID: 360 - Default the DOB if not entered.
+        'Default the DOB if not entered.
         If chkSpDOB.Checked And txtSpAge.Value.Date = Date.MinValue Then
             txtSpAge.Value = txtClAge.Value
         End If
