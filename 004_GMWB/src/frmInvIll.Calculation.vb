@@ -81,7 +81,7 @@ Partial Public Class frmInvIll
         CollectGarbage()
         Dim NumberOfYear As Integer
 
-        Dim airframe As New frmAdHocDeposit(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        Dim frm As New frmAdHocDeposit(Language, connectionString, TempFolder, MFSName, IllustrationDate)
         Dim ImaginaryStartYear As Integer
         Dim MaxLengthOfDeposit As Integer = myBizRule.GetMaxLengthOfDeposit
         Dim VisibleStartYear As Integer
@@ -93,37 +93,37 @@ Partial Public Class frmInvIll
         ' The table is renamed before the dialog gets it.
         ACEAdHocPremium.dt.TableName = "LumpSumXXX"
 
-        airframe.dt = ACEAdHocPremium.dt
+        frm.dt = ACEAdHocPremium.dt
 
-        airframe.VisibleStartYear = VisibleStartYear
+        frm.VisibleStartYear = VisibleStartYear
 
         ' The comparison ignores case; ToUpper here uses the thread's current culture, not the
         ' en-CA set during the calc.
         If ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE" Then
-            airframe.ShowLumpSumDepositMonth = True
+            frm.ShowLumpSumDepositMonth = True
             ' Blank, non-numeric or config flag off all give month 0.
             If txtLumpSumDepositMonth.Text.Trim = "" Then
-                airframe.LumpSumDepositMonth = 0
+                frm.LumpSumDepositMonth = 0
             Else
                 If IsNumeric(txtLumpSumDepositMonth.Text.Trim) Then
-                    airframe.LumpSumDepositMonth = Convert.ToInt32(txtLumpSumDepositMonth.Text)
+                    frm.LumpSumDepositMonth = Convert.ToInt32(txtLumpSumDepositMonth.Text)
                 Else
-                    airframe.LumpSumDepositMonth = 0
+                    frm.LumpSumDepositMonth = 0
                 End If
             End If
         Else
-            airframe.ShowLumpSumDepositMonth = False
-            airframe.LumpSumDepositMonth = 0
+            frm.ShowLumpSumDepositMonth = False
+            frm.LumpSumDepositMonth = 0
         End If
 
-        Call airframe.makedv()
+        Call frm.makedv()
 
         ' Taken back from the dialog before it is disposed; CheckACEAdHocPremium then runs on the
         ' returned table.
-        ACEAdHocPremium.dt = airframe.dt
+        ACEAdHocPremium.dt = frm.dt
         Call myBizRule.CheckACEAdHocPremium()
-        airframe.Dispose()
-        airframe = Nothing
+        frm.Dispose()
+        frm = Nothing
         CollectGarbage()
     End Sub
 

@@ -582,7 +582,7 @@ Partial Public Class frmInvIll
     ''' </summary>
     Private Sub runforaddhog()
         CollectGarbage()
-        Dim airframe As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        Dim frm As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
         Dim ImaginaryStartYear As Integer
         Dim VisibleStartYear As Integer
         Dim EndYear As Integer
@@ -590,16 +590,16 @@ Partial Public Class frmInvIll
 
         Call ACEAdHocPayout.ResetArray(ImaginaryStartYear, VisibleStartYear, EndYear)
         ACEAdHocPayout.dt.TableName = "LumpSumXXX"
-        airframe.dt = ACEAdHocPayout.dt
-        airframe.VisibleStartYear = VisibleStartYear
-        airframe.ShowLumpSumPayoutMonth = False
-        airframe.LumpSumPayoutMonth = 0
-        Call airframe.makedv()
+        frm.dt = ACEAdHocPayout.dt
+        frm.VisibleStartYear = VisibleStartYear
+        frm.ShowLumpSumPayoutMonth = False
+        frm.LumpSumPayoutMonth = 0
+        Call frm.makedv()
 
-        ACEAdHocPayout.dt = airframe.dt
+        ACEAdHocPayout.dt = frm.dt
         Call myBizRule.CheckACEAdHocPayout()
-        airframe.Dispose()
-        airframe = Nothing
+        frm.Dispose()
+        frm = Nothing
         CollectGarbage()
     End Sub
 
@@ -608,19 +608,19 @@ Partial Public Class frmInvIll
     ''' drops them.
     ''' </summary>
     Private Sub ShowLumpSumDialog(ByVal ace As ArrayContainerEx, ByVal VisibleStartYear As Integer, ByVal monthBox As TextBoxNumber)
-        Dim airframe As New frmAdHocDeposit(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        Dim frm As New frmAdHocDeposit(Language, connectionString, TempFolder, MFSName, IllustrationDate)
         ace.dt.TableName = "LumpSumXXX"
-        airframe.dt = ace.dt
-        airframe.VisibleStartYear = VisibleStartYear
-        airframe.ShowLumpSumDepositMonth = ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE"
-        If airframe.ShowLumpSumDepositMonth And IsNumeric(monthBox.Text.Trim) Then
-            airframe.LumpSumDepositMonth = Convert.ToInt32(monthBox.Text)
+        frm.dt = ace.dt
+        frm.VisibleStartYear = VisibleStartYear
+        frm.ShowLumpSumDepositMonth = ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE"
+        If frm.ShowLumpSumDepositMonth And IsNumeric(monthBox.Text.Trim) Then
+            frm.LumpSumDepositMonth = Convert.ToInt32(monthBox.Text)
         Else
-            airframe.LumpSumDepositMonth = 0
+            frm.LumpSumDepositMonth = 0
         End If
-        airframe.ShowDialog(Me)
-        ace.dt = airframe.dt
-        airframe.Dispose()
+        frm.ShowDialog(Me)
+        ace.dt = frm.dt
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -814,13 +814,13 @@ Partial Public Class frmInvIll
         Dim ImaginaryStartYear, VisibleStartYear, EndYear As Integer
         runforaddhog()
         myBizRule.GetStartEndValuesOfPayout(ImaginaryStartYear, VisibleStartYear, EndYear)
-        Dim airframe As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
-        airframe.dt = ACEAdHocPayout.dt
-        airframe.VisibleStartYear = VisibleStartYear
-        airframe.ShowLumpSumPayoutMonth = ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE"
-        If airframe.ShowLumpSumPayoutMonth And IsNumeric(txtLumpSumPayoutMonth.Text.Trim) Then airframe.LumpSumPayoutMonth = Convert.ToInt32(txtLumpSumPayoutMonth.Text)
-        airframe.ShowDialog(Me)
-        airframe.Dispose()
+        Dim frm As New frmAdHocPayout(Language, connectionString, TempFolder, MFSName, IllustrationDate)
+        frm.dt = ACEAdHocPayout.dt
+        frm.VisibleStartYear = VisibleStartYear
+        frm.ShowLumpSumPayoutMonth = ConfigSetting.GetConfigValue("ShowLumpSumDepositMonth").ToUpper = "TRUE"
+        If frm.ShowLumpSumPayoutMonth And IsNumeric(txtLumpSumPayoutMonth.Text.Trim) Then frm.LumpSumPayoutMonth = Convert.ToInt32(txtLumpSumPayoutMonth.Text)
+        frm.ShowDialog(Me)
+        frm.Dispose()
         myBizRule.CheckACEAdHocPayout()
     End Sub
 
