@@ -55,49 +55,49 @@ Public Class frmSpecialProv
         End If
         Dim currProv As String = specialprov("cboClProv")
         If currProv = "C_Alberta" Then
-            Dim headIncGrove As Integer
+            Dim maxUnlockAmount As Integer
             ' The cap follows the parent form's portfolio allocation as it stands when this dialog
             ' loads; changing it later does not change the cap here.
             If f.cboPortfolioAlloc.SelectedChoiceID = "C_ImmediateIncome" Then
 
                 'Alberta
                 'CurrentSavings times 50%
-                headIncGrove = specialprov("txtCurrSav") * 0.50
+                maxUnlockAmount = specialprov("txtCurrSav") * 0.50
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 ' A saved zero counts as unset, so the amount reopens at the full cap.
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
-                    txtUnlockAmount.Value = headIncGrove
+                    txtUnlockAmount.Value = maxUnlockAmount
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
                 End If
 
             Else
                 ' Without immediate income the cap is this fixed 10000000, and an unset amount
                 ' starts at 0 instead of the cap.
-                headIncGrove = 10000000
+                maxUnlockAmount = 10000000
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
                     txtUnlockAmount.Value = 0
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
                 End If
             End If
         ElseIf currProv = "C_Ontario" Then
-            Dim headIncGrove As Integer
+            Dim maxUnlockAmount As Integer
             If f.cboPortfolioAlloc.SelectedChoiceID = "C_ImmediateIncome" Then
                 'Ontario
                 'CurrentSavings times 25%
-                headIncGrove = specialprov("txtCurrSav") * 0.25
+                maxUnlockAmount = specialprov("txtCurrSav") * 0.25
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
-                    txtUnlockAmount.Value = headIncGrove
+                    txtUnlockAmount.Value = maxUnlockAmount
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
                 End If
             Else
-                headIncGrove = 10000000
+                maxUnlockAmount = 10000000
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
                     txtUnlockAmount.Value = 0
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
@@ -105,21 +105,21 @@ Public Class frmSpecialProv
             End If
 
         ElseIf currProv = "C_Manitoba" Then
-            Dim headIncGrove As Integer
+            Dim maxUnlockAmount As Integer
             If f.cboPortfolioAlloc.SelectedChoiceID = "C_ImmediateIncome" Then
                 'Manitoba
                 'CurrentSavings times 50%
-                headIncGrove = specialprov("txtCurrSav") * 0.5
+                maxUnlockAmount = specialprov("txtCurrSav") * 0.5
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
-                    txtUnlockAmount.Value = headIncGrove
+                    txtUnlockAmount.Value = maxUnlockAmount
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
                 End If
             Else
-                headIncGrove = 10000000
+                maxUnlockAmount = 10000000
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
                     txtUnlockAmount.Value = 0
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
@@ -127,21 +127,21 @@ Public Class frmSpecialProv
             End If
 
         ElseIf currProv = "C_NewBrunswick" Then
-            Dim headIncGrove As Integer
+            Dim maxUnlockAmount As Integer
             If f.cboPortfolioAlloc.SelectedChoiceID = "C_ImmediateIncome" Then
                 'New Brunswick
                 'CurrentSavings times 25%
-                headIncGrove = specialprov("txtCurrSav") * 0.25
+                maxUnlockAmount = specialprov("txtCurrSav") * 0.25
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
-                    txtUnlockAmount.Value = headIncGrove
+                    txtUnlockAmount.Value = maxUnlockAmount
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
                 End If
             Else
-                headIncGrove = 10000000
+                maxUnlockAmount = 10000000
                 txtUnlockAmount.MinValue = 0
-                txtUnlockAmount.MaxValue = headIncGrove
+                txtUnlockAmount.MaxValue = maxUnlockAmount
                 If specialprov("txtUnlockAmount") Is Nothing Or specialprov("txtUnlockAmount") = "0" Then
                     txtUnlockAmount.Value = 0
                 Else : txtUnlockAmount.Value = specialprov("txtUnlockAmount")
