@@ -110,12 +110,12 @@ Partial Public Class frmInvIll
         Dim mylongTempFolder As String
         Dim mylongPermFolder As String
         Dim mylong As String
-        Dim canuUShorter As String
+        Dim indexFile As String
         Dim tmpFile As String
         mylongPermFolder = FixReadingPath(PermFolder)
         mylongTempFolder = FixReadingPath(TempFolder)
         mylong = String.Empty
-        canuUShorter = String.Empty
+        indexFile = String.Empty
         tmpFile = String.Empty
 
         Dim i As Integer
@@ -137,17 +137,17 @@ Partial Public Class frmInvIll
         myarray2 = mylongPermFolder.Split("\"c)
         For j = 0 To myarray2.GetUpperBound(0) - 2
             If j = 0 Then
-                canuUShorter = canuUShorter & myarray2(j)
+                indexFile = indexFile & myarray2(j)
             Else
-                canuUShorter = canuUShorter & "\" & myarray2(j)
+                indexFile = indexFile & "\" & myarray2(j)
             End If
 
         Next
         mylong = mylong & "Presentations\Temp\indexf.csf;"
-        canuUShorter = canuUShorter & "Presentations\Temp\index.csf;"
+        indexFile = indexFile & "Presentations\Temp\index.csf;"
         ' The viewer gets one argument string: "Lang=0;" or "Lang=1;", then "File=" with the
         ' index.csf path and "FileF=" with the indexf.csf path, each ending in a semicolon.
-        tmpFile = "File=" & canuUShorter & "FileF=" & mylong
+        tmpFile = "File=" & indexFile & "FileF=" & mylong
 
         If Language = LanguageTypes.English Then
             myUserguideProcess.StartInfo.FileName = UserGuideENG
