@@ -525,12 +525,12 @@ Partial Public Class frmInvIll
     Private Sub LaunchInvIllustrator()
         ' The InvIllustratorPath setting must exist and hold at least two characters. A value
         ' starting with ".." is resolved against the application's startup folder.
-        Dim esfCalc As String = System.Configuration.ConfigurationManager.AppSettings("InvIllustratorPath").ToString
-        If esfCalc.Substring(0, 2) = ".." Then
-            esfCalc = (Application.StartupPath & "\" & esfCalc).Replace("\"c, IO.Path.DirectorySeparatorChar)
+        Dim invIllPath As String = System.Configuration.ConfigurationManager.AppSettings("InvIllustratorPath").ToString
+        If invIllPath.Substring(0, 2) = ".." Then
+            invIllPath = (Application.StartupPath & "\" & invIllPath).Replace("\"c, IO.Path.DirectorySeparatorChar)
         End If
-        If File.Exists(esfCalc) Then
-            Dim esfProcess = New Process
+        If File.Exists(invIllPath) Then
+            Dim invIllProcess = New Process
             ' Only one InvIllustrator may run. If any process by that name is found, an error
             ' is shown and nothing is saved or launched.
             Dim n = Process.GetProcessesByName("InvIllustrator")
@@ -580,7 +580,7 @@ Partial Public Class frmInvIll
                 SaveShuffleData()
                 Try
                     myProcess = New Process
-                    myProcess.StartInfo.FileName = esfCalc
+                    myProcess.StartInfo.FileName = invIllPath
                     If Language = LanguageTypes.English Then
                         myProcess.StartInfo.Arguments = "sessionCP.tmp 1"
                     Else
