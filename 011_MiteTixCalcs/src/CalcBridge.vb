@@ -1467,8 +1467,8 @@ Public Class CalcBridge
         ' starts at row 1.
         If companyname = "COOP" Then
             For i As Integer = yearj To Math.Min(dt.Rows.Count - 1, arr.Length - 2)
-                Dim iunused As Integer = CType(dt.Rows(i).Item(0) - (dt.Rows(0).Item(0)) + 1, Integer)
-                arr(iunused) = CType(dt.Rows(i).Item("Value1"), Double)
+                Dim yearIndex As Integer = CType(dt.Rows(i).Item(0) - (dt.Rows(0).Item(0)) + 1, Integer)
+                arr(yearIndex) = CType(dt.Rows(i).Item("Value1"), Double)
             Next
         Else
             ' Row 0 is skipped; rows 1, 2, ... fill arr(2), arr(3), ..., leaving arr(1) at 0.
