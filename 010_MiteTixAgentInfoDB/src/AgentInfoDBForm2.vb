@@ -828,10 +828,10 @@ Public Class AgentInfoDBForm2
     ''' inserts it. The reader must be closed before the second command runs on the same connection.
     ''' </summary>
     Public Sub UpDateLastCase(ByVal myKey As String, ByVal myValue As String)
-        Dim PipeLine As String
+        Dim sqlstr As String
         Dim dataRdr As OleDbDataReader
 
-        PipeLine = "SELECT * FROM LastCase Where MyKey=?"
+        sqlstr = "SELECT * FROM LastCase Where MyKey=?"
 
         'Create the OleDbConnection object and assign a connection string to it.
 
@@ -842,7 +842,7 @@ Public Class AgentInfoDBForm2
         myConnection.Open()
 
         'Create the command object and run the query.
-        myCommand = New OleDbCommand(PipeLine, myConnection)
+        myCommand = New OleDbCommand(sqlstr, myConnection)
         myCommand.Parameters.AddWithValue("@MyKey", myKey)
         'Return a Data Reader for the LastCase table.
         dataRdr = myCommand.ExecuteReader
@@ -850,11 +850,11 @@ Public Class AgentInfoDBForm2
         If dataRdr.HasRows Then
             'OK, the key already exists, update its value
 
-            PipeLine = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
+            sqlstr = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
 
         Else
             'OK, this is a new key, insert it
-            PipeLine = "Insert into LastCase (myValue,myKey) Values (?, ?)"
+            sqlstr = "Insert into LastCase (myValue,myKey) Values (?, ?)"
 
         End If
 
@@ -863,7 +863,7 @@ Public Class AgentInfoDBForm2
         dataRdr.Close()
 
         'Attach the update or insert
-        myCommand = New OleDbCommand(PipeLine, myConnection)
+        myCommand = New OleDbCommand(sqlstr, myConnection)
         ' OleDb matches ? placeholders by position, not by name, so the value must be added before
         ' the key. Both the UPDATE and the INSERT text are written with MyValue first for that
         ' reason.
