@@ -827,9 +827,9 @@ Public Class CalcBridge
     ''' tables must be present as DataTables.
     ''' </summary>
     Public UDT As New UDTSortedList
-    Public CalcResult1(110, 10) As Double 'best scenario
-    Public CalcResult2(110, 10) As Double 'worst scenario
-    Public CalcResult3(110, 10) As Double 'expected scenario
+    Public CalcResult1(MAX_YEAR, 10) As Double 'best scenario
+    Public CalcResult2(MAX_YEAR, 10) As Double 'worst scenario
+    Public CalcResult3(MAX_YEAR, 10) As Double 'expected scenario
     Public IllustrationDate As Date = Today
     ''' <summary>
     ''' Compared for exact equality with one fixed name to choose an alternate policy-issue date and
@@ -914,9 +914,9 @@ Public Class CalcBridge
         _MAX_calc = 1
 
         '----------------------------------------------------
-        Dim arr2DOut1(110, 10) As Double
-        Dim arr2DOut2(110, 10) As Double
-        Dim arr2DOut3(110, 10) As Double
+        Dim arr2DOut1(MAX_YEAR, 10) As Double
+        Dim arr2DOut2(MAX_YEAR, 10) As Double
+        Dim arr2DOut3(MAX_YEAR, 10) As Double
         ' A result of 0 or less skips Get3DOutput, so the three buffers stay all zero and DoCalc1
         ' returns zeros rather than failing.
         _MAX_calc = X.DoCalc
