@@ -430,7 +430,7 @@ Partial Public Class frmInvIll
     ' migrate from French version, 20060902
     Public Function myIsNumeric(ByRef s As String, ByVal l As LanguageTypes) As Boolean
         Dim result As Boolean = False
-        Dim myS As String = CStr(s)
+        Dim myS As String = s
 
         myS = myS.Replace("$", "")
         myS = myS.Trim()

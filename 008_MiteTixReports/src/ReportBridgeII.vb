@@ -371,7 +371,7 @@ Public Class ReportBridgeII
 
         If R_Type = True Then
             MAXLWAA = CDbl(TagValueLst.Item("txtEmplrMax"))
-            If EOP - CDbl(MAXLWAA) >= 0 Then
+            If EOP - MAXLWAA >= 0 Then
                 LWA = MAXLWAA
                 EOP = EOP - MAXLWAA
             Else
