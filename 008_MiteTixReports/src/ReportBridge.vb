@@ -808,8 +808,7 @@ Public Class ReportBridge
 
    End Sub
    Private Function SafeSQL(ByVal S As String) As String
-      Dim R As String = S
-      Return R
+      Return S
    End Function
 
    ''' <summary>

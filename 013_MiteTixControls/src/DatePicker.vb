@@ -551,8 +551,7 @@ Partial Public Class DatePicker
 
     'check that a dd/mm/yyyy string is a valid date, return boolean
     Public Function IsDateString(ByVal s As String) As Boolean
-        Dim isValider As Boolean = MyIsDate(s)
-        Return isValider
+        Return MyIsDate(s)
     End Function
 
     ''' <summary>

@@ -1675,9 +1675,7 @@ Public Class BizRules
         Dim aString As String
         aString = aDateTime.Hour.ToString & Format(aDateTime.Minute, "00") & Format(aDateTime.Second, "00") _
         & Format(aDateTime.Millisecond, "00")
-        Dim aLong As Long
-        aLong = Convert.ToInt64(aString)
-        Return aLong
+        Return Convert.ToInt64(aString)
     End Function
 
     ''' <summary>
