@@ -49,7 +49,12 @@ Module Module1
 				agentdat.Replace("\\", "\")
 			End If
 		Else
-			agentdat = GetAgentDatPath()
+			Try
+				agentdat = GetAgentDatPath()
+			Catch ex As Exception
+				Console.WriteLine(ex.Message)
+				Return
+			End Try
 		End If
 
 		Try
@@ -62,7 +67,7 @@ Module Module1
 
 			Console.WriteLine("Agent data successfully copied.")
 		Catch ex As Exception
-
+			Console.WriteLine(ex.Message)
 		End Try
 	End Sub
 
