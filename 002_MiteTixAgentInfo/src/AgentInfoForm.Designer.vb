@@ -585,7 +585,7 @@ Partial Class AgentInfoForm
         Me.lblAgentCode.Name = "lblAgentCode"
         Me.lblAgentCode.Size = New System.Drawing.Size(88, 16)
         Me.lblAgentCode.TabIndex = 41
-        Me.lblAgentCode.Text = "Agent Name"
+        Me.lblAgentCode.Text = "Agent Code"
         '
         'AgentCode
         '
