@@ -166,7 +166,7 @@ Public Class AgentInfoForm
                     returnString += t.Substring(6, t.Length - 6)
                 End If
             Else
-                returnString += t.Substring(3, t.Length - 3)
+                returnString += t.Substring(Math.Min(3, t.Length), Math.Max(0, t.Length - 3))
             End If
         Else
             returnString = t
