@@ -218,7 +218,7 @@ Public Class BizRules
                 'SubsequentDeposite EndAt Age / Year
                 yMax = 99 'this does not represent real world maximum. Its purpose is to prevent user entering 1900, etc which causes invalid year in GMWB             
                 xMin = f.dpDepositStartDate.Value.Year - f.txtClAge.Value.Year + 1
-                yMax = MinWithoutZero(f.dpDepositStartDate.Value.Year - f.txtClAge.Value.Year, GetCalcAtAge())
+                yMax = MinWithoutZero(yMax, GetCalcAtAge())
                 yMax = MinWithoutZero(yMax, GetPayoutAtAge())
                 SetMinMax(f.txtSubDepEndAge, Math.Min(xMin, yMax), yMax)
                 SetMinMax(f.txtSubDepEndYear, Math.Min(Me.GetYearFromAge(xMin), Me.GetYearFromAge(yMax)), Me.GetYearFromAge(yMax))
@@ -1315,7 +1315,7 @@ Public Class BizRules
                             If solveType = 31 Then
                                 If f.txtClAge.Age < payoutMinAge And f.txtIncAtAge.Text = "0" Then
                                     f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_N")
-                                ElseIf f.txtClAge.Age < payoutMinAge And (f.txtIncAtAge.Text) >= payoutMinAge Then
+                                ElseIf f.txtClAge.Age < payoutMinAge AndAlso f.txtIncAtAge.Text <> "" AndAlso (f.txtIncAtAge.Text) >= payoutMinAge Then
                                     f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_R")
                                 Else f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_R")
                                 End If
@@ -1348,7 +1348,7 @@ Public Class BizRules
                                         If solveType = 31 Then
                                             If f.txtClAge.Age < payoutMinAge And f.txtIncAtAge.Text = "0" Then
                                                 f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_N")
-                                            ElseIf f.txtClAge.Age < payoutMinAge And f.txtIncAtAge.Text >= payoutMinAge Then
+                                            ElseIf f.txtClAge.Age < payoutMinAge AndAlso f.txtIncAtAge.Text <> "" AndAlso f.txtIncAtAge.Text >= payoutMinAge Then
                                                 f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_L")
                                             Else f.TitleEx1.RefreshItems(f.cboPOPrd, "cboPOPrd_L")
                                             End If
@@ -1773,6 +1773,7 @@ Public Class BizRules
         srcFile = Replace(srcFile, "\\", "\")
         srcFile = Replace(srcFile, "\\", "\")
 
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = Nothing
         picTag = PictureBox1.Tag
 
@@ -1780,7 +1781,7 @@ Public Class BizRules
             ' The PictureBox gets its own copy because a Bitmap built from a file keeps that file
             ' open. The chart file itself can then be deleted and regenerated.
             System.IO.File.Copy(newTempFile, srcFile)
-            tempPic = New Bitmap(IO.File.OpenRead(srcFile))
+            tempPic = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(srcFile)))
             PictureBox1.Image = tempPic
             PictureBox1.Tag = srcFile
         Else
@@ -1860,12 +1861,13 @@ Public Class BizRules
         srcFile = Replace(srcFile, "\\", "\")
         srcFile = Replace(srcFile, "\\", "\")
 
+        If pictureBox1.Image IsNot Nothing Then pictureBox1.Image.Dispose()
         pictureBox1.Image = Nothing
         picTag = pictureBox1.Tag
 
         If System.IO.File.Exists(newTempFile) Then
             System.IO.File.Copy(newTempFile, srcFile)
-            tempPic = New Bitmap(IO.File.OpenRead(srcFile))
+            tempPic = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(srcFile)))
             pictureBox1.Image = tempPic
             pictureBox1.Tag = srcFile
         Else
