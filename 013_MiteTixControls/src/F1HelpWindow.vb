@@ -57,8 +57,8 @@ Partial Public Class F1HelpWindow
     ''' <summary>
     ''' Breaks a line at the last space found at index MaxLength or lower, and the remainder keeps
     ''' that space at its start. With spaces at 55 and 65 in a 70-character line, the first line is
-    ''' characters 0 to 54. Any text longer than MaxLength needs a space within its first 61
-    ''' characters.
+    ''' characters 0 to 54. Text with no usable space within its first 61 characters is broken at
+    ''' MaxLength.
     ''' </summary>
     Private Function SplitByWord(ByVal str As String) As String
         Dim finalString As String
@@ -71,7 +71,9 @@ Partial Public Class F1HelpWindow
             While strTemp.LastIndexOf(" ") > MaxLength
                 strTemp = strTemp.Substring(0, strTemp.LastIndexOf(" "))
             End While
-            strTemp = strTemp.Substring(0, strTemp.LastIndexOf(" "))
+            Dim cut As Integer = strTemp.LastIndexOf(" ")
+            If cut <= 0 Then cut = MaxLength
+            strTemp = strTemp.Substring(0, cut)
             finalString += strTemp & NEW_LINE
             tempStr = tempStr.Substring(strTemp.Length)
         End While
@@ -114,6 +116,7 @@ Partial Public Class F1HelpWindow
         For iLine = 0 To RichTextBox1.Lines.Length - 1
             maxWidth = CInt(System.Math.Max(maxWidth, theGraph.MeasureString(RichTextBox1.Lines(iLine), Me.RichTextBox1.Font).Width))
         Next iLine
+        theGraph.Dispose()
         prefSize.Width = Math.Min(maxWidth, 400)
 
         prefSize.Height = RichTextBox1.Lines.Length * singleRowHeight
