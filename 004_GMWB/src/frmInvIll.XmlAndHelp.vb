@@ -139,6 +139,7 @@ Partial Public Class frmInvIll
         Dim fZoomChart As New frmZoomChart(Language, connectionString, TempFolder, MFSName, TempFolder & "\" & "Zm" & myBizRule.sDWChartName)
         myBizRule.ShowImageFromMemStream("Zm" & myBizRule.sDWChartName, fZoomChart.PictureBox1)
         fZoomChart.ShowDialog()
+        fZoomChart.Dispose()
     End Sub
 
     Private Sub btnClDOBHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClDOBHelp.Click
@@ -224,7 +225,7 @@ Partial Public Class frmInvIll
         End If
     End Sub
     Private Function OpenXML() As Boolean
-        ' Rules are off while the file loads and back on only after a successful load.
+        ' Rules are off while the file loads and back on once the load succeeds or is abandoned.
         myBizRule.isRuleOn = False
 
         'Save the UDT if necessary.
@@ -234,15 +235,20 @@ Partial Public Class frmInvIll
         CheckChanges()
 
         If Not isChanged Then
-            If Not LoadXMLFile() Then Return False
+            If Not LoadXMLFile() Then
+                myBizRule.isRuleOn = True
+                Return False
+            End If
         Else
             Dim fYesNo As New frmYesNo(Language, connectionString, TempFolder, MFSName)
 
             Dim drResult As DialogResult = fYesNo.ShowDialog(Me)
+            fYesNo.Dispose()
 
             ' Cancel aborts before any file is picked. Yes saves the current case first. No
             ' discards it.
             If drResult = DialogResult.Cancel Then
+                myBizRule.isRuleOn = True
                 Return False
             ElseIf drResult = DialogResult.Yes Then
                 SaveAsQuote()
@@ -250,9 +256,10 @@ Partial Public Class frmInvIll
                 'do nothing
             End If
 
-            If Not LoadXMLFile() Then Return False
-
-            fYesNo.Dispose()
+            If Not LoadXMLFile() Then
+                myBizRule.isRuleOn = True
+                Return False
+            End If
         End If
 
         dpIllustrationDate.Value = IllustrationDate
@@ -497,7 +504,7 @@ Partial Public Class frmInvIll
         End If
     End Sub
     Private Sub ResetXMLAdhocData(ByVal tempArrayContainer As ArrayContainerEx, ByVal orgArrayContainer As ArrayContainerEx)
-        tempArrayContainer = orgArrayContainer
+        tempArrayContainer.dt = orgArrayContainer.dt.Clone()
         tempArrayContainer.dt.Clear()
         For r As Integer = 0 To orgArrayContainer.dt.Rows.Count - 1
             Dim adr As DataRow = tempArrayContainer.dt.NewRow
