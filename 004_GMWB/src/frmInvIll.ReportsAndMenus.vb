@@ -64,7 +64,7 @@ Partial Public Class frmInvIll
 						' becomes "case.pdf", or "case_2.pdf" if case.pdf already exists in the
 						' output folder. Only the file part is kept, because InitialDirectory
 						' supplies the folder.
-						sfName = XMLFileName.Replace(".xml", ".pdf")
+						sfName = Strings.Replace(XMLFileName, ".xml", ".pdf", 1, -1, CompareMethod.Text)
 						sfName = sfName.Substring(sfName.LastIndexOf("\") + 1)
 						sfName = XMLOutputPDF_Folder & "\" & sfName
 						sfName = GenerateSerialFileName(sfName, ".pdf")
@@ -94,7 +94,7 @@ Partial Public Class frmInvIll
 				objRepCaller.CreatePDF(m_wndRep, ReportList, CalcResult1, CalcResult2, CalcResult3, Reports_Folder, RBName, RB_Folder, TempFolder, language.ToString, version, iiReport_Engine, pdfFileNumber)
 				' CreatePDF writes TempFolder\N.pdf, where N is pdfFileNumber. That file is copied
 				' to the final name and then deleted. Exceptions from creating or copying the file
-				' end in the outer Catch with no message shown.
+				' end in the outer Catch, which shows Rule 12.
 				If System.IO.File.Exists(TempFolder + "\" + pdfFileNumber.ToString + ".pdf") Then
 					System.IO.File.Copy(TempFolder & "\" & pdfFileNumber.ToString & ".pdf", fName)
 					System.IO.File.Delete(TempFolder & "\" & pdfFileNumber.ToString & ".pdf")
@@ -119,6 +119,7 @@ Partial Public Class frmInvIll
 					ShowRule12Error()
 				End If
 			Catch ex As Exception
+				ShowRule12Error()
 			End Try
 		Else
 			objRepCaller.DoRep(m_wndRep, ReportList, CalcResult1, CalcResult2, CalcResult3, Reports_Folder, RBName, RB_Folder, PDF_Folder, language.ToString, version, iiReport_Engine)
