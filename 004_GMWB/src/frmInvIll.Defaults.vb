@@ -473,6 +473,7 @@ Partial Public Class frmInvIll
 
         ' The dialog's list replaces the form's own, so the edits made in the dialog are kept.
         specialprov = specialfrm.specialprov
+        specialfrm.Dispose()
     End Sub
 
     Private Sub dpPurchaseDate_DateValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dpPurchaseDate.DateValueChanged
@@ -565,6 +566,7 @@ Partial Public Class frmInvIll
                     End Select
                 Catch ex As Exception
                     Debug.WriteLine("frmInvIll_Closing")
+                    isLaunchCancelled = True
                 End Try
 
                 myFrm.Dispose()
