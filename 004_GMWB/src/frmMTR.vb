@@ -131,7 +131,9 @@ Public Class frmMTR
     End Sub
 
     Private Sub lvMTR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvMTR.Click
-        MTR = Convert.ToDouble(lvMTR.SelectedItems(0).SubItems.Item(1).Text.ToString)
+        If lvMTR.SelectedItems.Count > 0 Then
+            MTR = Convert.ToDouble(lvMTR.SelectedItems(0).SubItems.Item(1).Text.ToString)
+        End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
