@@ -55,7 +55,7 @@ Public Class frmSOR
         lblSORName.Left = lblSOR.Left + lblSOR.Width
         'read csd file 
         Rates = New Double(110) {}
-        ReadCSDFile(iAge, iClass, CSDFileName, Rates, 101)
+        ReadCSDFile(iAge, iClass, CSDFileName, Rates, Rates.Length)
 
         ' The average rate sits at Rates(1), ahead of the yearly rates that start at index 2.
         lblSORAvgRate.Text = Rates(1).ToString("0.00")
@@ -117,6 +117,7 @@ Public Class frmSOR
             calc = Nothing
             Return rc
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
 End Class
