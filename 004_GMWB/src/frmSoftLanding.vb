@@ -145,7 +145,7 @@ Public Class frmSoftLanding
             lvItem.SubItems.Add(value)
             descr = GetDescription(SoftLandingErrors(row), row.ToString)
             lvItem.SubItems.Add(descr)
-            lvItem.SubItems.Add(SoftLandingErrors(row).name)
+            lvItem.SubItems.Add(row.ToString)
             ListView1.Items.AddRange(New ListViewItem() {lvItem})
         Next
     End Sub
@@ -260,8 +260,8 @@ Public Class frmSoftLanding
         If ListView1.SelectedIndices.Count < 1 Then
         Else
             lvSubItem = ListView1.Items(ListView1.SelectedIndices(0))
-            ' The hidden fifth column holds the control's Name, so this finds the entry whose key
-            ' equals that name.
+            ' The hidden fifth column holds the entry's key, so this finds the entry stored under
+            ' that key.
             aControl = CType(SoftLandingErrors(lvSubItem.SubItems(4).Text), Control)
             Me.Close()
         End If
