@@ -71,13 +71,12 @@ Public Class frmZoomChart
         '-- Zoom image
 
         PictureBox1.SizeMode = PictureBoxSizeMode.CenterImage
-        ' Adds back the 2 taken in the constructor, restoring 804 x 512; the form then gets 806 x
-        ' 514.
+        ' Adds back the 2 taken in the constructor, restoring 804 x 512; the form's client area
+        ' then gets 806 x 514.
         PictureBox1.Width = PicWidth + 2
         PictureBox1.Height = PicHeight + 2
         
-        Me.Width = PictureBox1.Width + 2
-        Me.Height = PictureBox1.Height + 2
+        Me.ClientSize = New System.Drawing.Size(PictureBox1.Width + 2, PictureBox1.Height + 2)
 
 
     End Sub
