@@ -122,9 +122,12 @@ Module mainModule
             ' Drops the last folder of the per-user application data path to get its parent, where
             ' System.dat is read.
             strPath = IO.Path.GetDirectoryName(strPath)
-            ' Directory.Delete without recursion throws if the folder holds anything, and the
-            ' message below is then not shown.
-            Directory.Delete(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData)
+            ' Directory.Delete without recursion throws if the folder holds anything; that is
+            ' ignored so the message below is still shown.
+            Try
+                Directory.Delete(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData)
+            Catch exDel As IOException
+            End Try
             Dim ini As New MiteTix.Utilities.IniFile(strPath & "\System.dat")
             '-------------------------------------------------------------------------------
             'This is the second instance
@@ -204,8 +207,11 @@ Module mainModule
         '-------------------------------------------------------------------------------
         Dim strIniPath As String = ""
         ' A missing key or value throws here, and ConvertAgentData catches it.
-        Dim ldmKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE").OpenSubKey("Empire Financial Group")
-        strIniPath = ldmKey.GetValue("InstallPath").ToString()
+        Using softKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE")
+            Using ldmKey As RegistryKey = softKey.OpenSubKey("Empire Financial Group")
+                strIniPath = ldmKey.GetValue("InstallPath").ToString()
+            End Using
+        End Using
         Return strIniPath
     End Function
     Public Function GetAgentDatPath() As String
@@ -215,8 +221,11 @@ Module mainModule
         Dim res() As String
         Dim i As Integer
         Dim adpPath As String
-        Dim ldmKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE").OpenSubKey("MiteTix")
-        adpPath = ldmKey.GetValue("MaplePath").ToString()
+        Using softKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE")
+            Using ldmKey As RegistryKey = softKey.OpenSubKey("MiteTix")
+                adpPath = ldmKey.GetValue("MaplePath").ToString()
+            End Using
+        End Using
         ' Drops the last segment of MaplePath and appends agent.dat, so "C:\A\B\x.exe" and
         ' "C:\A\B\" both give "C:\A\B\agent.dat".
         res = adpPath.Split("\"c)
@@ -240,7 +249,7 @@ Module mainModule
             strAgentIniPath = GetAgentIniPath() & "\Envision.ini"
             ' Collapses the doubled separator when InstallPath ends in "\", so "C:\Env\" +
             ' "\Envision.ini" becomes "C:\Env\Envision.ini".
-            IniFullPath = strAgentIniPath.Replace("\\", "\")
+            IniFullPath = strAgentIniPath.Substring(0, 1) & strAgentIniPath.Substring(1).Replace("\\", "\")
             '===================================================================
             '           AGENT INFORMATION             = Envision   Class Plus
             '===================================================================
@@ -399,25 +408,28 @@ Module mainModule
 
         wrk = eng.Workspaces.Item(0)
         oDb = eng.OpenDatabase(targetDBName, False, False, "MS Access;PWD=" & tartgetPwd)
-        '----------------------------------------------------------
-        ' delete previous table if exist
-        '----------------------------------------------------------
         Try
-            ' Append fails if the name is already taken, so the old definition is removed first. A
-            ' missing table throws, and that is ignored so a first run works.
-            oDb.TableDefs.Delete(targetTable)
-        Catch ex As Exception
-            ' table already deleted
+            '----------------------------------------------------------
+            ' delete previous table if exist
+            '----------------------------------------------------------
+            Try
+                ' Append fails if the name is already taken, so the old definition is removed first. A
+                ' missing table throws, and that is ignored so a first run works.
+                oDb.TableDefs.Delete(targetTable)
+            Catch ex As Exception
+                ' table already deleted
+            End Try
+            '----------------------------------------------------------
+            ' create new linked table
+            '----------------------------------------------------------
+            ltd = oDb.CreateTableDef(targetTable)
+            ltd.SourceTableName = sourceTable
+            ltd.Connect = ";DATABASE=" & sourceDBName & ";PWD=" & sourcePwd
+            oDb.TableDefs.Append(ltd)
+        Finally
+            oDb.Close()
+            wrk.Close()
         End Try
-        '----------------------------------------------------------
-        ' create new linked table
-        '----------------------------------------------------------
-        ltd = oDb.CreateTableDef(targetTable)
-        ltd.SourceTableName = sourceTable
-        ltd.Connect = ";DATABASE=" & sourceDBName & ";PWD=" & sourcePwd
-        oDb.TableDefs.Append(ltd)
-        oDb.Close()
-        wrk.Close()
 
     End Sub
     ''' <summary>
