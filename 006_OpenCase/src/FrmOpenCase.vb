@@ -214,11 +214,13 @@ Public Class FrmOpenCase
 	End Sub
 
 	''' <summary>
-	''' Raises the same report as OK with the last selected case, but leaves the buttons
-	''' enabled.
+	''' Raises the same report as OK with the selected case while OK is enabled, but leaves
+	''' the buttons enabled.
 	''' </summary>
 	Private Sub trCaseTree_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles trCaseTree.DoubleClick
-		ParentClass.OK_Click(CurrentCaseID, CurrentAgentID, CurrentClientID)
+		If cmdOK.Enabled Then
+			ParentClass.OK_Click(CurrentCaseID, CurrentAgentID, CurrentClientID)
+		End If
 	End Sub
 #End Region
 
