@@ -90,6 +90,7 @@ Public Class OpenCase
 	Public Sub ShowDialog()
 		' Language, CaseData and CurrentAgentID are read only here. Later changes reach an
 		' open dialog only through RefreshDialog.
+		If Not OpenCaseDialog Is Nothing Then OpenCaseDialog.Dispose()
 		OpenCaseDialog = New FrmOpenCase(LanguageValue, CaseDataValue, CurrentAgentID, Me)
 		' Modal, so this returns only after the form closes. The events are raised while it is
 		' open.
