@@ -489,12 +489,12 @@ Public Class ReportBridge
       fundvalue = dArr1(1, 4)
       iIndex = 1
       ' In dollar mode the employer share is capped at txtEmplrMax. With a fund value of 5000
-      ' and a max of 2000, dretFace = 2000 and dEndAge = 5000. With a fund value of 1500,
+      ' and a max of 2000, dretFace = 2000 and dEndAge = 3000. With a fund value of 1500,
       ' dretFace = 1500 and dEndAge = 0.
       If TagValueLst.Item("rdoDollars") Then
          If (fundvalue - TagValueLst.Item("txtEmplrMax")) >= 0 Then
             dretFace = TagValueLst.Item("txtEmplrMax")
-            dEndAge = fundvalue
+            dEndAge = fundvalue - dretFace
          Else
             dretFace = fundvalue
             dEndAge = 0
