@@ -104,6 +104,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         'delete table agent
@@ -147,10 +148,12 @@ Public Class ReportBridgeII
         OleDbCmd.ExecuteNonQuery()
 
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -161,6 +164,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         OleDbCmd.CommandType = CommandType.Text
@@ -194,10 +198,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = SafeSQL(TSQL)
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
