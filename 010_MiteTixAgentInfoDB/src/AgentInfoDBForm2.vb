@@ -1099,9 +1099,9 @@ Public Class AgentInfoDBForm2
         ' myAgentTable. PullAgentInfo and PullAgentIDInfo both rely on this.
         For rowCount = 0 To iRowCount
             currentRow = myAgentTable.Rows(rowCount)
-            code0 = currentRow("AgentCode")
-            fname = currentRow("AgentFName")
-            lname = currentRow("AgentLName")
+            code0 = SafeString(currentRow("AgentCode"))
+            fname = SafeString(currentRow("AgentFName"))
+            lname = SafeString(currentRow("AgentLName"))
             ' Each item reads "code lname,fname", e.g. "000123 LAST,FIRST". The code comes first
             ' so the selection handler can split it off at the first space.
             result = code0 + " " + lname + "," + fname
