@@ -69,6 +69,7 @@ Imports System.Data.OleDb
         ' The query must return at least two columns. Column 0 is locked and column 1 is left
         ' editable.
         Dim da As New OleDbDataAdapter(sqlString, ConnectionString)
+        ds = New DataSet
         da.Fill(ds)
         dt = ds.Tables(0)
         dt.Columns(0).ReadOnly = True
@@ -109,7 +110,7 @@ Imports System.Data.OleDb
         dt.Columns(columnIndex).ReadOnly = False
         ' Fills the column with an arithmetic sequence. For example, iSeed 2000, inc 5 and 3 rows
         ' give 2000, 2005, 2010.
-        If dt.Rows(0)(columnIndex) Is Nothing Then
+        If dt.Rows(0)(columnIndex) Is DBNull.Value Then
             Dim i As Integer
             For i = 0 To dt.Rows.Count - 1
                 dt.Rows(i)(columnIndex) = iSeed + inc * i
@@ -241,9 +242,9 @@ Imports System.Data.OleDb
             ElseIf GetMinYear(dt) > hiddenStartValue Then
                 Dim num As Integer
 
-                ' Treats the first row as holding the lowest value. For example, a first value of
+                ' Uses the lowest value in column 0. For example, a lowest value of
                 ' 2017 with hiddenStartValue 2015 appends 2015 and 2016.
-                num = dt.Rows(0)(0) - hiddenStartValue
+                num = GetMinYear(dt) - hiddenStartValue
                 For i = 1 To num
                     ivar = hiddenStartValue + i - 1
                     Dim myRow(1) As Object
