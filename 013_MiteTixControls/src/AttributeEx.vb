@@ -161,8 +161,7 @@ Imports System.Data.OleDb
     ''' This method should be called before calling refresh language and refresh caption or items.
     ''' </summary>
     Public Sub GetCaptionSet()
-        ' Adds three named tables to ds. A second call on the same instance throws, because a
-        ' table named "Captions" already exists.
+        ' Adds four named tables to ds, replacing any tables loaded by an earlier call.
         Dim myAdapter As OleDbDataAdapter
         Dim sSQL As String
         Dim myTable As DataTable
@@ -170,6 +169,7 @@ Imports System.Data.OleDb
         sSQL = "SELECT GUIFields.[ControlName], Choices.English, Choices.French"
         sSQL = sSQL & " FROM GUIFields INNER JOIN Choices ON GUIFields.ChoiceID = Choices.ChoiceID;"
         myAdapter = New OleDbDataAdapter(sSQL, ConnectionStringValue)
+        ds.Tables.Clear()
         myTable = ds.Tables.Add("Captions")
         ' This form's rows come first, so a control name that other forms use too (Label1) gets the
         ' caption of formName's row.
