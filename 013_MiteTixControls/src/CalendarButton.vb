@@ -180,6 +180,7 @@
         ' A Date that has never been assigned holds MinValue, and in that case the calendar is not
         ' opened.
         If ValueValue = System.DateTime.MinValue Then
+            F1HelpObject.Dispose()
             Exit Sub
         End If
         F1HelpObject.DefaultDate = ValueValue
@@ -189,6 +190,7 @@
         ' Modal with this button as owner, so the call returns only after the calendar closes.
         F1HelpObject.ShowDialog(Me)
         F1HelpObject.Focus()
+        F1HelpObject.Dispose()
     End Sub
 
 End Class
