@@ -11,7 +11,7 @@
 	Public InactiveForeColor As System.Drawing.Color = System.Drawing.SystemColors.WindowText
 
 	''' <summary>
-	''' ValueValue follows Checked. PreviousValueValue is the value before the latest change.
+	''' ValueValue follows Checked. PreviousValueValue is the value at the last ResetChangeFlag.
 	''' BackUpValue holds the value saved when the control was disabled.
 	''' </summary>
 	Protected ValueValue As Boolean = False
@@ -25,11 +25,9 @@
 			Return (ValueValue)
 		End Get
 		Set(ByVal Value As Boolean)
-			' The previous value is captured before ValueValue is overwritten.
-			PreviousValueValue = ValueValue
 			ValueValue = Value
 			' Assigning Checked raises CheckedChanged only when the state differs, and that
-			' handler reassigns both PreviousValueValue and ValueValue.
+			' handler reassigns ValueValue.
 			Checked = ValueValue
 		End Set
 	End Property
@@ -96,7 +94,7 @@
 	End Property
 
 	Protected RetainValueValue As Boolean = False
-	<ComponentModel.DefaultValue(True), _
+	<ComponentModel.DefaultValue(False), _
 	  ComponentModel.Category("MiteTix"), _
 	  ComponentModel.Description(""), _
 	  ComponentModel.Browsable(True)> _
@@ -253,11 +251,10 @@
 	End Sub
 
 	''' <summary>
-	''' Keeps ValueValue in step with user clicks; PreviousValueValue becomes the value just
-	''' before this click.
+	''' Keeps ValueValue in step with user clicks; PreviousValueValue keeps the value from the
+	''' last ResetChangeFlag.
 	''' </summary>
 	Private Sub CheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.CheckedChanged
-		PreviousValueValue = ValueValue
 		ValueValue = Me.Checked
 	End Sub
 
