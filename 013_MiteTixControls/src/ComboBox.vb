@@ -102,7 +102,7 @@ Imports System.ComponentModel
 	End Property
 
 	<ComponentModel.Category("MiteTix"),
-	  ComponentModel.DefaultValue(True),
+	  ComponentModel.DefaultValue(False),
 	  ComponentModel.Description(""),
 	  ComponentModel.Browsable(True)> _
 	  Public Property RetainValue() As Boolean
@@ -461,6 +461,7 @@ Imports System.ComponentModel
 	''' </summary>
 	Private Sub SetChoiceID(ByVal ChoiceID As String)
 		Dim i As Integer
+		Dim itemIndex As Integer = 0
 		Dim selectedText As String
 
 		If ChoiceID = "" Then
@@ -475,12 +476,13 @@ Imports System.ComponentModel
 
 		selectedText = Me.Text
 		For i = 0 To ChoiceSetValue.Length - 1
-			If ChoiceID = ChoiceSetValue(i)("ChoiceID") Then
-				' Uses the row index as the item index, which matches only while no row was
-				' skipped for DBNull text.
-				Me.SelectedIndex = i
+			If ChoiceID = ChoiceSetValue(i)("ChoiceID") AndAlso Not IsDBNull(ChoiceSetValue(i)(ColumnNameValue)) Then
+				' Uses the item index, which counts only rows that were not skipped for
+				' DBNull text.
+				Me.SelectedIndex = itemIndex
 				Exit For
 			End If
+			If Not IsDBNull(ChoiceSetValue(i)(ColumnNameValue)) Then itemIndex += 1
 		Next i
 
 	End Sub
@@ -663,7 +665,10 @@ Imports System.ComponentModel
 				disabledWithForm = True
 			ElseIf (Not Me.Parent Is Nothing) AndAlso Not (Me.Parent.Enabled) Then
 				BackupChoiceIDValue = SelectedChoiceIDValue
-				DisableAndEmpty()
+				noEvent = True
+				MyBase.SelectedIndex = -1
+				SelectedChoiceIDValue = ""
+				noEvent = False
 			End If
 		ElseIf disabledWithForm Then
 			disabledWithForm = False
