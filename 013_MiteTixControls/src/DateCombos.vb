@@ -14,10 +14,10 @@ Partial Public Class DateCombos
 
     ''' <summary>
     ''' Upper bound for every day list. RefreshCombos fills 1 to this value and the month
-    ''' handler takes the smaller of this and the month length, so with 28 no month offers days
-    ''' 29 to 31.
+    ''' handler takes the smaller of this and the month length, so with 31 every month offers
+    ''' all of its days.
     ''' </summary>
-    Public MaxLastDayOfMonth As Integer = 28
+    Public MaxLastDayOfMonth As Integer = 31
     Private EnglishMonths() As String = {"Jan", "Feb", "Mar", "Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec"}
     Private FrenchMonths() As String = {"jan", "fév", "mar", "avr", "mai", "jui", "jui", "aoû", "sep", "oct", "nov", "déc"}
     Private Years() As String
@@ -340,6 +340,8 @@ Partial Public Class DateCombos
             ValueValue = Nothing
         End If
 
+        If ValueValue <> PreviousValueValue Then CheckValueChange()
+
         Return ValueValue
     End Function
 
@@ -483,9 +485,10 @@ Partial Public Class DateCombos
     ' Event: cmbYYYY_SelectedIndexChanged
     '********************************************************************************
     Private Sub cmbYYYY_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYYYY.SelectedIndexChanged
-        ' Index 28 is day 29. When the new year has no 29 February, the day list is cut to 28
-        ' entries and day 28 is selected.
+        ' Index 28 is day 29. When February is selected and the new year has no 29 February,
+        ' the day list is cut to 28 entries and day 28 is selected.
         If (cmbDD.SelectedIndex = 28) _
+            And (cmbMM.SelectedIndex = 1) _
             And (28 = GetLastFebruaryDay()) Then
             'Remove excess numbers
             cmbDD.Items.Clear()
