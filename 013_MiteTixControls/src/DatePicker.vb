@@ -791,6 +791,7 @@ Partial Public Class DatePicker
 
 
         End If
+        wdo.Dispose()
     End Sub
 
 #End Region
@@ -809,13 +810,13 @@ Partial Public Class DatePicker
     Private Sub DatePicker_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
         txtDate.ForeColor = RegularForeColor
         ' Any exception, such as StatusBarControl being Nothing, is swallowed so entering the
-        ' control still works. The exception ends the block, so txtDate.F1HelpMessage is then
-        ' not set.
+        ' control still works. txtDate.F1HelpMessage is set before the status bar text, so it
+        ' is set even then.
         Try
             txtDate.PromptMessage = MessagePrompt()
             btnCalendar.PromptMessage = MessagePrompt()
-            StatusBarControlObject.Text = MessagePrompt()
             txtDate.F1HelpMessage = F1HelpMessageValue
+            StatusBarControlObject.Text = MessagePrompt()
         Catch ex As Exception
             'object can't be set
         End Try
