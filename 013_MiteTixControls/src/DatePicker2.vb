@@ -120,7 +120,7 @@ Partial Public Class DatePicker2
     End Function
 
     Public Function IsValueValid() As Boolean Implements IRedFlagable.IsValueValid
-        Return Value >= MinDate AndAlso Value < MaxDate
+        Return Value >= MinDate AndAlso Value <= MaxDate
     End Function
     ''' <summary>
     ''' Disabled or hidden controls are exempt from red-flag checks.
@@ -561,6 +561,7 @@ Partial Public Class DatePicker2
         ' A Date equal to Nothing is the default date, 01/01/0001. The calendar does not open for
         ' it.
         If ValueValue = Nothing Then
+            f.Dispose()
             Exit Sub
         End If
 
@@ -589,7 +590,9 @@ Partial Public Class DatePicker2
             ' Both bounds are inclusive here, as in the typed-entry path.
             If SelectedDate >= MinDateValue And SelectedDate <= MaxDateValue Then
                 If ValueValue <> f.SelectedDate Then
+                    PreviousValueValue = ValueValue
                     Value = f.SelectedDate
+                    CheckValueChange()
                     SelectedDateStringValue = FormatDate(ValueValue)
                     If LanguageValue = LanguageTypes.English Then
 
@@ -607,6 +610,7 @@ Partial Public Class DatePicker2
                 End If
             End If
         End If
+        f.Dispose()
 
 
     End Sub
