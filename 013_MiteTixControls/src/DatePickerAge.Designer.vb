@@ -62,7 +62,7 @@ Partial Class DatePickerAge
         Me.txtAge.Language = MiteTix.Controls.LanguageTypes.English
         Me.txtAge.Location = New System.Drawing.Point(176, 2)
         Me.txtAge.MaxLength = 2
-        Me.txtAge.MaxValue = 80.0R
+        Me.txtAge.MaxValue = 99.0R
         Me.txtAge.MinValue = 0.0R
         Me.txtAge.Name = "txtAge"
         Me.txtAge.NumberType = MiteTix.Controls.NumericalTypes.Number
