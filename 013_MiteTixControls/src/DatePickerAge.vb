@@ -96,7 +96,7 @@ Public Class DatePickerAge
         Set(ByVal value As Integer)
             ' The date is set to the end of the current month minus the age in years. For example,
             ' Age 30 set on 10/06/2024 gives 30/06/1994. Because that date falls on a month end,
-            ' GetAge in the Value setter returns exactly 30 again.
+            ' GetAgeMonth in the Value setter returns exactly 30 again.
             AgeValue = value
             AgeMonthValue = 0
             txtAge.Value = value
@@ -168,7 +168,8 @@ Public Class DatePickerAge
             txtDate.Value = SelectedDateStringValue.ToString
             ' Age is measured against the end of the current month, so anyone born within this
             ' month is counted as having had their birthday.
-            txtAge.Value = GetAge(value, GetMonthEndDate(Today))
+            GetAgeMonth(value, GetMonthEndDate(Today), AgeValue, AgeMonthValue)
+            txtAge.Value = AgeValue
         End Set
     End Property
 
@@ -452,6 +453,9 @@ Public Class DatePickerAge
         ' Any result other than OK leaves the value and both boxes untouched.
         If f.DialogResult = DialogResult.OK Then
             ValueValue = f.SelectedDate
+            YearValue = ValueValue.Year
+            MonthValue = ValueValue.Month
+            DayValue = ValueValue.Day
             ' Fills AgeValue and AgeMonthValue by reference.
             GetAgeMonth(ValueValue, GetMonthEndDate(Today), AgeValue, AgeMonthValue)
             SelectedDateStringValue = FormatDate(ValueValue)
@@ -464,8 +468,10 @@ Public Class DatePickerAge
             ' Restores the colour captured at Load, which the age handler may have replaced with
             ' the parent's back colour.
             txtDate.BackColor = DOBbackColor
+            CheckValueChange()
             RaiseEvent DateValueChanged(sender, e)
         End If
+        f.Dispose()
     End Sub
 
 
@@ -512,7 +518,7 @@ Public Class DatePickerAge
         YearValue = ValueValue.Year
         MonthValue = ValueValue.Month
         DayValue = ValueValue.Day
-        AgeValue = GetAge(ValueValue, Today)
+        AgeValue = GetAge(ValueValue, GetMonthEndDate(Today))
         txtAge.Value = AgeValue
         CheckValueChange()
         RaiseEvent DateValueChanged(sender, e)
@@ -542,6 +548,13 @@ Public Class DatePickerAge
             ' Same derivation as the Age setter: the end of the current month minus the age in
             ' years.
             ValueValue = DateAdd(DateInterval.Year, -AgeValue, GetMonthEndDate(Today))
+            YearValue = ValueValue.Year
+            MonthValue = ValueValue.Month
+            DayValue = ValueValue.Day
+            SelectedDateStringValue = FormatDate(ValueValue)
+            If DOBBehavior <> DOBBehaviorType.ClearDOBonAgeChange Then
+                txtDate.Value = SelectedDateStringValue
+            End If
         End If
         RaiseEvent ValidationSucceeded(sender, e)
     End Sub
