@@ -240,12 +240,13 @@ Public Class F1HelpMessageEx : Inherits Component : Implements IExtenderProvider
     ''' </summary>
     Public Sub RefreshF1HelpMessage(ByVal myCtrl As Control, ByVal msgID As String)
         Dim F1HelpMsgs2 As DataTable = ds.Tables("F1HelpMsgsExtra")
+        If F1HelpMsgs2 Is Nothing Then Return
 
         Dim ctrl As Object
 
         If ControlF1HelpMessageValues.ContainsKey(myCtrl) Then
             ctrl = myCtrl
-            Dim foundF1HelpMessageRows() As DataRow = F1HelpMsgs2.Select("[ControlName]='" & msgID.ToString & "'")
+            Dim foundF1HelpMessageRows() As DataRow = F1HelpMsgs2.Select("[F1HelpMsgID]='" & msgID.ToString & "'")
 
             If foundF1HelpMessageRows.Length > 0 Then
                 Dim F1HelpMessage As String
