@@ -249,7 +249,7 @@ Public Class MessageEx : Inherits Component : Implements IExtenderProvider
 
         If ControlMessageValues.ContainsKey(myCtrl) Then
             ctrl = myCtrl
-            Dim foundPromptRows() As DataRow = Prompts2.Select("[ControlName]='" & msgID.ToString & "'")
+            Dim foundPromptRows() As DataRow = Prompts2.Select("[PromptID]='" & msgID.ToString & "'")
 
             If foundPromptRows.Length > 0 Then
                 Dim Message As String
