@@ -45,7 +45,7 @@ Imports System.ComponentModel
             ControlTypeValue = value
         End Set
     End Property
-    <Browsable(True), DefaultValue(True), Category("MiteTix"), Description("")> _
+    <Browsable(True), DefaultValue(False), Category("MiteTix"), Description("")> _
     Public Property RetainValue() As Boolean
         Get
             RetainValue = RetainValueValue
@@ -72,7 +72,7 @@ Imports System.ComponentModel
             PreviousValueValue = ValueValue
             ValueValue = Value
             ' When the state differs, setting Checked raises CheckedChanged, whose handler
-            ' writes PreviousValueValue and ValueValue again.
+            ' leaves PreviousValueValue and ValueValue as they are because Value already matches.
             Me.Checked = ValueValue
         End Set
     End Property
@@ -230,7 +230,9 @@ Imports System.ComponentModel
     Private Sub RadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.CheckedChanged
         ' Keeps Value in step with Checked for mouse and keyboard changes, not just changes
         ' made through the Value property.
-        PreviousValueValue = ValueValue
-        ValueValue = Me.Checked
+        If ValueValue <> Me.Checked Then
+            PreviousValueValue = ValueValue
+            ValueValue = Me.Checked
+        End If
     End Sub
 End Class
