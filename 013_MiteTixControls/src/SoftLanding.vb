@@ -126,24 +126,27 @@ Public Class SoftLanding
         con = New OleDbConnection()
         con.ConnectionString = conn
         con.Open()
-        req = "Select * from Captions where control = ? and FormName = ?"
-        cmd = New OleDbCommand(req, con)
-        ' OLE DB binds ? markers by position, not by name, so parameters must be added in
-        ' query order.
-        cmd.Parameters.AddWithValue("@control", If(contolName, ""))
-        cmd.Parameters.AddWithValue("@FormName", If(formName, ""))
-        rea = cmd.ExecuteReader()
-        If rea.Read() Then
-            ' Option Compare Text makes this case-insensitive; any other language reads the
-            ' English column.
-            If language = "french" Then
-                s = CStr(rea.GetValue(rea.GetOrdinal("French")))
-            Else
-                s = CStr(rea.GetValue(rea.GetOrdinal("English")))
+        Try
+            req = "Select * from Captions where control = ? and FormName = ?"
+            cmd = New OleDbCommand(req, con)
+            ' OLE DB binds ? markers by position, not by name, so parameters must be added in
+            ' query order.
+            cmd.Parameters.AddWithValue("@control", If(contolName, ""))
+            cmd.Parameters.AddWithValue("@FormName", If(formName, ""))
+            rea = cmd.ExecuteReader()
+            If rea.Read() Then
+                ' Option Compare Text makes this case-insensitive; any other language reads the
+                ' English column.
+                If language = "french" Then
+                    s = CStr(rea.GetValue(rea.GetOrdinal("French")))
+                Else
+                    s = CStr(rea.GetValue(rea.GetOrdinal("English")))
+                End If
             End If
-        End If
-        rea.Close()
-        con.Close()
+        Finally
+            If rea IsNot Nothing Then rea.Close()
+            con.Close()
+        End Try
         rea = Nothing
         cmd = Nothing
         con = Nothing
@@ -167,17 +170,20 @@ Public Class SoftLanding
         End If
         connection.ConnectionString = CreateOleDbConnection()
         connection.Open()
-        cmd = New OleDbCommand(req, connection)
-        cmd.Parameters.AddWithValue("@FormName", If(formName, ""))
-        cmd.Parameters.AddWithValue("@Control", If(formName, ""))
-        dtr = cmd.ExecuteReader
+        Try
+            cmd = New OleDbCommand(req, connection)
+            cmd.Parameters.AddWithValue("@FormName", If(formName, ""))
+            cmd.Parameters.AddWithValue("@Control", If(formName, ""))
+            dtr = cmd.ExecuteReader
 
-        If dtr.Read Then
-            ' Only the language column is selected, so it is at index 0.
-            s = CStr(dtr.GetValue(0))
-        End If
-        dtr.Close()
-        connection.Close()
+            If dtr.Read Then
+                ' Only the language column is selected, so it is at index 0.
+                s = CStr(dtr.GetValue(0))
+            End If
+        Finally
+            If dtr IsNot Nothing Then dtr.Close()
+            connection.Close()
+        End Try
         Return s
 
     End Function
