@@ -109,8 +109,9 @@ Public Property ConnectionString() As String
         Dim t1 As DataTable = GetTabOrderSet()
 
         ' Every control that ever had SetTabOrder called is a key here, whatever its stored
-        ' Boolean, so both refresh modes reorder controls set to False too.
+        ' Boolean; this mode skips controls whose TabOrder is set to False.
         For Each key As Control In TabOrderExValues.Keys
+            If Not GetTabOrder(key) Then Continue For
             Dim dr As DataRow() = t1.Select("[ControlName]='" & key.Name.ToString & "'")
             ' A control gets a new TabIndex only when exactly one row carries its name and that
             ' row's TabOrder is numeric. Otherwise its TabIndex stays as it is.
