@@ -124,7 +124,11 @@ Public MustInherit Class TextBoxExBase
         ' at least two columns. With no rows the text becomes "0".
         Dim rows As DataRow() = dt.Select("")
         If rows.Length > 0 Then
-            Me.Text = rows(0).ItemArray(1)
+            If IsDBNull(rows(0).ItemArray(1)) Then
+                Me.Text = ""
+            Else
+                Me.Text = rows(0).ItemArray(1)
+            End If
         Else
             Me.Text = "0"
         End If
