@@ -160,7 +160,7 @@ Imports MiteTix.Misc
             ControlTypeValue = Value
         End Set
     End Property
-    <Description(""), DefaultValue(True), Category("MiteTix"), Browsable(True)> Public Property RetainValue() As Boolean
+    <Description(""), DefaultValue(False), Category("MiteTix"), Browsable(True)> Public Property RetainValue() As Boolean
         Get
             Return RetainValueValue
         End Get
@@ -578,9 +578,13 @@ Imports MiteTix.Misc
     Public Sub UnFormatText()
         IgnoreEvents = True
         ' Shows DisplayValue in the current culture with no formatting: 12345.6 appears as
-        ' "12345.6" or "12345,6". For PercentRatio this is the stored ratio (0.15), not the
-        ' percent shown when formatted.
-        Me.Text = DisplayValue.ToString
+        ' "12345.6" or "12345,6". For PercentRatio this is the percent (15 for a stored ratio
+        ' of 0.15), as shown when formatted.
+        If NumberTypeValue = NumericalTypes.PercentRatio Then
+            Me.Text = (DisplayValue * 100).ToString
+        Else
+            Me.Text = DisplayValue.ToString
+        End If
         IgnoreEvents = False
     End Sub
     'Pre : str = string for unformatting
