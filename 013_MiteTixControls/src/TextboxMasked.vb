@@ -336,7 +336,7 @@ Public Property [AutoHighlight]() As Boolean
         If AllowValidateValue Then
 
             ' Check All Blank
-            If AllowEmptyValue And Me.Text.Trim.Length = 0 Then
+            If AllowEmptyValue And (value.Trim.Length = 0 OrElse (Not MaskValue Is Nothing AndAlso value = MaskValue.Replace("#", "_").Replace("&", "_"))) Then
                 b = True
             Else
 
@@ -372,7 +372,10 @@ Public Property [AutoHighlight]() As Boolean
             Dim m() As String = d.Split("/"c)
             ' Input is expected as three '/'-separated parts and is reordered last/middle/first,
             ' e.g. "31/12/2020" becomes "2020/12/31", before IsDate checks it. Text with fewer
-            ' than two slashes throws here instead of returning False.
+            ' than two slashes is not a date.
+            If m.Length < 3 Then
+                Return False
+            End If
             Dim NewD As String = (m(2) + "/" + m(1) + "/" + m(0))
             If IsDate(NewD) Then
                 b = True
@@ -647,7 +650,7 @@ Public Property [AutoHighlight]() As Boolean
 
         ' With a mask, the caret starts at the first position so typing fills from the first slot.
         ' Auto-highlight applies only to unmasked text here.
-        If Me.MaskValue.Length > 0 Then
+        If Not Me.MaskValue Is Nothing AndAlso Me.MaskValue.Length > 0 Then
             Me.Select(0, 0)
         Else
             If AutoHighlightValue Then
@@ -828,7 +831,7 @@ Public Property [AutoHighlight]() As Boolean
 
 
         ' Backspace clears the slot left of the caret. When that position is a literal among . - \
-        ' / , the slot before the literal is cleared instead. With mask "##/##" and the caret at
+        ' / , ( ) or space, the slot before the literal is cleared instead. With mask "##/##" and the caret at
         ' 3, slot 1 is cleared and the caret goes to 1.
         If Asc(e.KeyChar) = 8 Then
 
@@ -836,7 +839,7 @@ Public Property [AutoHighlight]() As Boolean
             ' if yes then
 
             Select Case CStr(aMskMask.GetValue(pos - 1))
-                Case ".", "-", "\", "/", ","
+                Case ".", "-", "\", "/", ",", "(", ")", " "
                     pos -= 2
                     aMask.SetValue("_"c, pos)
                     pos -= 1
