@@ -19,6 +19,7 @@ Public Class AgentClientQuote
         Dim myDataTable As DataTable
 
         myConnection.Open()
+        Try
         mySelectCommand = New OleDbCommand(sql, myConnection)
         myDataAdapter = New OleDbDataAdapter(mySelectCommand)
         myDataSet = New DataSet("myDataSet")
@@ -27,7 +28,9 @@ Public Class AgentClientQuote
         myDataSet.Tables.Add(myDataTable)
         mySelectCommand = Nothing
         myDataAdapter = Nothing
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
         myConnection = Nothing
         Return myDataTable
     End Function
@@ -38,10 +41,13 @@ Public Class AgentClientQuote
         Dim myCommand As OleDbCommand
         Dim myConnection As New OleDbConnection(connectionString)
         myConnection.Open()
+        Try
         myCommand = New OleDbCommand(sql, myConnection)
         myCommand.ExecuteNonQuery()
         myCommand = Nothing
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
         myConnection = Nothing
     End Sub
     Friend Function GetAgentID() As String
@@ -149,9 +155,10 @@ Public Class AgentClientQuote
         Dim sql As String
         Dim cmd As OleDbCommand
         Dim myConnection As New OleDbConnection(connectionString)
-        Dim rdr As OleDbDataReader
+        Dim rdr As OleDbDataReader = Nothing
         sql = "SELECT * FROM LastCase Where MyKey=?"
         myConnection.Open()
+        Try
         cmd = New OleDbCommand(sql, myConnection)
         cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
         rdr = cmd.ExecuteReader()
@@ -176,7 +183,10 @@ Public Class AgentClientQuote
             cmd.Parameters.AddWithValue("@MyValue", If(myValue, String.Empty))
         End If
         cmd.ExecuteNonQuery()
-        myConnection.Close()
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
+            myConnection.Close()
+        End Try
 
     End Sub
 
