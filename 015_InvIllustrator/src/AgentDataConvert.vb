@@ -84,6 +84,8 @@ Public Class AgentDataConvert
 
         objRegsitryKeyMaple = Registry.LocalMachine.OpenSubKey("SOFTWARE").OpenSubKey("ValdeLin")
 
+        ' A missing key or value throws here; ConvertAgentData catches it and so leaves agent.dat
+        ' unwritten.
         acPath = objRegsitryKeyMaple.GetValue("InstallPath").ToString
         Return acPath
     End Function
@@ -128,7 +130,7 @@ Public Class AgentDataConvert
         If GetAgentIniPath() = "" Then          ' //  ie the path isnt even in the registry.  
             ReturnValue = False
         Else
-            ReturnValue = False
+            ReturnValue = True
             acPath = GetAgentIniPath() + "\" + IniFileName
             ' Collapses a doubled separator, e.g. an InstallPath of "C:\X\" gives
             ' "C:\X\\Envision.ini", which becomes "C:\X\Envision.ini".
@@ -147,6 +149,7 @@ Public Class AgentDataConvert
             Me.AgentAddress2 = ReadValue("Producer", "City")
             Me.AgentPostalCode = ReadValue("Producer", "PostalCode")
         End If
+        Return ReturnValue
     End Function
 
     Public Function GetProvince() As String
