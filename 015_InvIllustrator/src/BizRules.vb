@@ -246,7 +246,7 @@ Public Class BizRules
 
                 f2 = f.dpDepositStartDate.Value.Year - f.txtClAge.Value.Year + 1 'max InvIll
                 f2 = Math.Max(f2, f.txtClAge.Age + 1)
-                f1 = MinWithoutZero(f.txtClAge.Age, Me.GetCalcAtAge)
+                f1 = MinWithoutZero(99, Me.GetCalcAtAge)
                 f1 = MinWithoutZero(f1, Me.GetPayoutAtAge)
                 SetMinMax(f.txtSubDepEndAge, Math.Min(f2, f1), f1)
 
@@ -270,12 +270,12 @@ Public Class BizRules
                 f2 = Math.Max(f.txtClAge.Age, Me.GetDepositEndAtAge)
                 f2 = Math.Max(f2, f.txtIncAtAge.Value + 1)
                 f1 = MinWithoutZero(99, Me.GetCalcAtAge)
-                SetMinMax(f.txtEndFdAtAge, f2, f1)
+                SetMinMax(f.txtEndFdAtAge, Math.Min(f2, f1), f1)
             Else
                 f2 = Math.Max(f.txtClAge.Age, Me.GetDepositEndAtAge)
                 f2 = Math.Max(f2, f.txtIncAtAge.Value + 1)
                 f1 = MinWithoutZero(100, Me.GetCalcAtAge)
-                SetMinMax(f.txtEndFdAtAge, f2, f1)
+                SetMinMax(f.txtEndFdAtAge, Math.Min(f2, f1), f1)
             End If
 
         End If
@@ -305,11 +305,10 @@ Public Class BizRules
         End If
 
         'for msg #0050 must be at least 
-        If solveType = 31 And f.cboClProv.Text = "Federal" And f.cboPOPrd.SelectedChoiceID <> "C_SWP" Then
+        If solveType = 31 And f.cboClProv.SelectedChoiceID = "C_Federal" And f.cboPOPrd.SelectedChoiceID <> "C_SWP" Then
             f2 = Math.Max(f.txtClAge.Age + 1, Me.GetDepositEndAtAge)
             ' Raises the lower bound to the province's payout minimum. The test above compares the
-            ' displayed province text rather than the choice ID, so it matches only when the shown
-            ' text is exactly "Federal".
+            ' province choice ID, so it matches in every interface language.
             If f2 <= Me.GetPayoutMinAge() Then
                 f2 = Me.GetPayoutMinAge()
             End If
@@ -1643,7 +1642,9 @@ Public Class BizRules
         newDest = Replace(newDest, "\\", "\")
         newDest = Replace(newDest, "\\", "\")
 
+        Dim oldImage As Image = pictureBox1.Image
         pictureBox1.Image = Nothing
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         ' The previous copy's path is kept in Tag and handed to f.DeleteFile only after the new
         ' image is set.
@@ -1653,7 +1654,10 @@ Public Class BizRules
             File.Copy(picName, newDest)
 
             ' Drawn into a 32-bit copy: Mono's PictureBox paints no 24-bit (JPEG) image.
-            BitMap1 = New Bitmap(New Bitmap(newDest.Replace("\", "/")))
+            ' The file-backed Bitmap holds newDest open until disposed, so only the copy is kept.
+            Using fileImage As New Bitmap(newDest.Replace("\", "/"))
+                BitMap1 = New Bitmap(fileImage)
+            End Using
             pictureBox1.Image = BitMap1
             pictureBox1.Tag = newDest
         Else
