@@ -272,6 +272,8 @@ Partial Public Class frmAdHocPayout
                 ' allow all numbers
             Case "."c
                 'allow the decimal point
+            Case ControlChars.Back
+                'allow backspace
             Case Else
                 e.Handled = True
         End Select
