@@ -61,4 +61,11 @@ Public Class AgentDataConvertTests
 
         Assert.False(File.Exists(Path.Combine(folder, "agent.dat")))
     End Sub
+
+    <Fact>
+    Public Sub EndsWithoutACrashWhenNoMaplePathIsRegistered()
+        WriteEnvisionIni()
+
+        RunProgram("")
+    End Sub
 End Class
