@@ -112,6 +112,16 @@ Public Class AgentCaseTests
     End Sub
 
     <Fact>
+    Public Sub AgentInfoDBModeLoadsAnAgentWithNoFirstName()
+        Dim conn As String = CopyDb("agentclient.csm")
+        Query("agentclient.csm", "UPDATE Agent SET AgentFName=NULL WHERE AgentID=1")
+        Dim f As New MiteTix.AgentInfoDB.AgentInfoDBForm2(MiteTix.Controls.LanguageTypes.English, conn, False, 4)
+        f.Show()
+        Assert.Equal("Tremblay", Find(Of MiteTix.Controls.TextBoxString)(f, "AgentLName").Value)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub AgentInfoDBModeHoldsANewEntryOpenWhileRequiredFieldsAreEmpty()
         Dim f As New MiteTix.AgentInfoDB.AgentInfoDBForm2(MiteTix.Controls.LanguageTypes.English, CopyDb("agentclient.csm"), False, 7)
         f.Show()
@@ -179,6 +189,32 @@ Public Class AgentCaseTests
         oc.ShowDialog()
 
         Assert.Equal(New Integer() {61, 2, 6}, got)
+    End Sub
+
+    <Fact>
+    Public Sub OpenCaseDoubleClickOnNoCaseAfterADeleteRaisesNoOK()
+        Dim oc As New OpenCase.OpenCase()
+        oc.CaseData = CaseData()
+        oc.CurrentAgentID = 2
+        Dim got As Integer() = Nothing
+        AddHandler oc.OnDeleteCase, Sub(s As Object, e As Integer)
+                                        For Each r As DataRow In oc.CaseData.Select("QuoteID = " & e)
+                                            oc.CaseData.Rows.Remove(r)
+                                        Next
+                                        oc.RefreshDialog()
+                                    End Sub
+        AddHandler oc.OnOKCase, Sub(s As Object, e1 As Integer, e2 As Integer, e3 As Integer)
+                                    got = New Integer() {e1, e2, e3}
+                                    oc.CloseDialog()
+                                End Sub
+        OnDialog("FrmOpenCase", Sub(f)
+                                    PickCase(f, 60, "cmdDelete")
+                                    ' a double-click in the tree, on no case
+                                    GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Find(Of TreeView)(f, "trCaseTree"), New Object() {EventArgs.Empty})
+                                End Sub)
+        oc.ShowDialog()
+
+        Assert.Null(got)
     End Sub
 
 End Class
