@@ -195,6 +195,7 @@ Partial Public Class frmInvIll
         Dim zoomChart As New frmZoomChart(mainModule.Language, connectionString, TempFolder, Me.MFSName, TempFolder + "\Zm" + myBizRule.sFVchartName)
         myBizRule.ShowImageFromMemStream("Zm" + myBizRule.sFVchartName, zoomChart.PictureBox1)
         zoomChart.ShowDialog()
+        zoomChart.Dispose()
     End Sub
 
 
