@@ -421,6 +421,24 @@ Public Class GmwbTests
     End Sub
 
     <Fact>
+    Public Sub ACancelledXmlImportKeepsTheLumpSumsAndTheRules()
+        Run({"1"}, Sub(f)
+                       f.dpIPDDpstStartDate.Value = New Date(f.IllustrationDate.Year + 1, 6, 28)
+                       f.dpDepositStartDate.Value = f.dpIPDDpstStartDate.Value
+                       OnDialog("frmAdHocDeposit", Sub(d)
+                                                       CType(d.GetType().GetField("dv", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), DataView)(2)(1) = 5000
+                                                       Find(Of Button)(d, "btnOK").PerformClick()
+                                                   End Sub)
+                       f.btnLumpSumDpst.PerformClick()
+                       ' the file dialog of the XML import (Mono's has no name) closed, as Cancel does
+                       OnDialog("", Sub(d) d.Close())
+                       Invoke(f, "ProcessXML")
+                       Assert.Single(f.ACEAdHocPremium.dt.Select("Value1 = 5000"))
+                       Assert.True(f.myBizRule.isRuleOn)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AFieldShowsItsPromptAndItsQuestionMarkButtonItsHelp()
         Run({"1"}, Sub(f)
                        f.txtCurrSav.Focus()
@@ -649,6 +667,22 @@ Public Class GmwbTests
                        f.txtSubDepEndAge.Text = "70"
                        f.txtClFName.Focus()
                        Assert.Equal(70 - (f.dpIPDDpstStartDate.Value.Year - f.txtClAge.Value.Year) + 1, CInt(f.txtSubDepEndYear.Value))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AGroupRrspTakesDepositsUntilTheEndAgeTyped()
+        Run({"1"}, Sub(f)
+                       ' from a non-registered plan withdrawn by SWP to a group RRSP
+                       f.cboAccPrd.SelectedChoiceID = "C_Non-RRSP"
+                       f.cboAccPrd.SelectedChoiceID = "C_GroupRRSP"
+                       Assert.Equal("C_SWP", f.cboPOPrd.SelectedChoiceID)
+                       f.txtSubDepEndAge.Focus()
+                       f.txtSubDepEndAge.Text = "70"
+                       f.txtClFName.Focus()
+                       ' within the field's limits: not shown in the error colour
+                       Assert.False(f.txtSubDepEndAge.HasError)
+                       Assert.Equal(70 - (f.dpDepositStartDate.Value.Year - f.txtClAge.Value.Year) + 1, CInt(f.txtSubDepEndYear.Value))
                    End Sub)
     End Sub
 
