@@ -102,4 +102,13 @@ Public Class F1HelpWindowTests
         GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {Message.Create(box.Handle, &H100, New IntPtr(Keys.A), IntPtr.Zero)})
         Assert.True(w.IsDisposed)
     End Sub
+
+    <Fact>
+    Public Sub HelpWindowBreaksAWordLongerThanALine()
+        Dim w As New F1HelpWindow With {.F1HelpMessage = New String("x"c, 70)}
+        Dim box As RichTextBox = Find(Of RichTextBox)(w, "RichTextBox1")
+        ' no space to break at: cut at 60 characters
+        Assert.Equal({New String("x"c, 60), New String("x"c, 10), ""}, box.Lines)
+        w.Dispose()
+    End Sub
 End Class

@@ -106,6 +106,10 @@ Public Class ExtenderTests
         ACEAdHocPremium.ResetArray(2030, 2030, 2032)
         Assert.Equal("Year", ACEAdHocPremium.dt.Columns(0).ColumnName)
         Assert.Equal({2030, 2031, 2032}, ACEAdHocPremium.dt.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))))
+        ' the start year moves back twice: each missing year is added once
+        ACEAdHocPremium.ResetArray(2028, 2030, 2032)
+        ACEAdHocPremium.ResetArray(2027, 2030, 2032)
+        Assert.Equal({2027, 2028, 2029, 2030, 2031, 2032}, ACEAdHocPremium.dt.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).OrderBy(Function(y) y))
     End Sub
 
     <Fact>
