@@ -244,6 +244,7 @@ Public Class MessageEx : Inherits Component : Implements IExtenderProvider
     ''' </summary>
     Public Sub RefreshMessage(ByVal myCtrl As Control, ByVal msgID As String)
         Dim Prompts2 As DataTable = ds.Tables("PromptMsgsExtra")
+        If Prompts2 Is Nothing Then Return
 
         Dim ctrl As Object
 
