@@ -691,7 +691,11 @@ Imports MiteTix.Misc
         IgnoreEvents = True
         If rws.Length > 0 Then
             rw = rws(0)
-            Me.Text = rw.ItemArray(1)
+            If IsDBNull(rw.ItemArray(1)) Then
+                Me.Text = ""
+            Else
+                Me.Text = rw.ItemArray(1)
+            End If
         Else
             Me.Text = "0"
         End If
