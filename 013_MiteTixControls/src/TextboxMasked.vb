@@ -436,7 +436,11 @@ Public Property [AutoHighlight]() As Boolean
         ' Only the second column of the first row is shown. With no rows the text becomes "0".
         Dim drs As DataRow() = dt.Select("")
         If drs.Length > 0 Then
-            Me.[Text] = drs(0).ItemArray(1)
+            If IsDBNull(drs(0).ItemArray(1)) Then
+                Me.[Text] = ""
+            Else
+                Me.[Text] = drs(0).ItemArray(1)
+            End If
         Else
             Me.[Text] = "0"
         End If
