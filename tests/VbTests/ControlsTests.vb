@@ -64,6 +64,25 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TextboxMasked_BackspaceAfterALiteralKeepsTheLiteral()
+        Dim t As New TextboxMasked With {.Mask = "(###)###-####", .TextBoxType = MaskedTextBoxType.OfficePhone}
+        t.Value = "(613)555-0100"
+        t.SelectionStart = 5
+        GetType(TextboxMasked).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, {New KeyPressEventArgs(ChrW(8))})
+        Assert.Equal("(61_)555-0100", t.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TextBoxNumber_PercentRatioKeepsItsValueThroughAVisit()
+        Dim t As New TextBoxNumber With {.NumberType = NumericalTypes.PercentRatio, .DecimalPoint = 2}
+        t.Value = 0.15
+        GetType(Control).GetMethod("OnEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, {EventArgs.Empty})
+        Assert.Equal("15", t.Text)
+        Leave(t)
+        Assert.Equal(0.15, t.Value)
+    End Sub
+
+    <Fact>
     Public Sub TextBoxString_PostalCodeRule()
         Dim t As New TextBoxString With {.TextBoxType = StringTextBoxType.PostalCode, .RedFlagListID = "postal", .Name = "txtPostal"}
         t.Text = "K1A 0B1"
