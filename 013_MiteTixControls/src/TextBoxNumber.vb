@@ -1054,7 +1054,14 @@ Imports MiteTix.Misc
                 disabledWithForm = True
             ' start disable, if the parent is also disabled, empty and disable the number textbox
             ElseIf Not Me.Parent Is Nothing AndAlso Not Me.Parent.Enabled Then
-                DisableAndEmpty()
+                HasErrorValue = False
+                PreviousValueValue = 0
+                BackupValue = ValueValue
+                ValueValue = 0
+                DisplayValue = 0
+                IgnoreEvents = True
+                Me.Text = ""
+                IgnoreEvents = False
             End If
         ElseIf disabledWithForm Then
             disabledWithForm = False

@@ -757,7 +757,9 @@ Public Property [AutoHighlight]() As Boolean
                 ' the box alone keeps its value, and so does a form disabled while it shows a modal
                 ' dialog (Mono disables the owner form itself).
                 If Me.Parent.Enabled = False AndAlso (FindForm() Is Nothing OrElse FindForm().Enabled) Then
-                    Me.DisableAndEmpty()
+                    Me.Value = ""
+                    Me.Text = ""
+                    SetMask()
                 End If
             End If
         End If
