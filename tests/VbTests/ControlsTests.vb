@@ -83,6 +83,19 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TextBoxNumber_EmptiedWithItsPanelComesBackWithIt()
+        Dim p As New Panel
+        Dim t As New TextBoxNumber With {.RetainValue = True}
+        p.Controls.Add(t)
+        t.Value = 500
+        p.Enabled = False
+        Assert.Equal(0.0, t.Value)
+        p.Enabled = True
+        Assert.True(t.Enabled)
+        Assert.Equal(500.0, t.Value)
+    End Sub
+
+    <Fact>
     Public Sub TextBoxString_PostalCodeRule()
         Dim t As New TextBoxString With {.TextBoxType = StringTextBoxType.PostalCode, .RedFlagListID = "postal", .Name = "txtPostal"}
         t.Text = "K1A 0B1"
