@@ -59,6 +59,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         OleDbCmd.CommandType = CommandType.Text
@@ -68,10 +69,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = "Update view_kit set Protected=no where CSR_ID='Inv_Withdrawals_IA'"
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
     End Sub
 
     Private Sub Display2Reports()
@@ -81,6 +84,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         OleDbCmd.CommandType = CommandType.Text
@@ -90,10 +94,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = "Update view_kit set Protected=yes where CSR_ID='Inv_Withdrawals_IA'"
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
     End Sub
 
     Private Sub CleanUpReportBridge()
@@ -214,6 +220,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
 
@@ -251,10 +258,12 @@ Public Class ReportBridgeII
             End If
         End If
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -266,6 +275,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
 
@@ -299,10 +309,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = SafeSQL(TSQL)
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -312,6 +324,7 @@ Public Class ReportBridgeII
         Dim TSQL As String
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
         Dim ProductIDX As Integer = 1
@@ -348,10 +361,12 @@ Public Class ReportBridgeII
         End If
 
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -366,6 +381,7 @@ Public Class ReportBridgeII
         Dim MAXLWAA As Double
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
         Dim ProductIDX As Integer = 1
@@ -438,10 +454,12 @@ Public Class ReportBridgeII
             OleDbCmd.ExecuteNonQuery()
         End If
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -455,6 +473,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
 
@@ -519,10 +538,12 @@ Public Class ReportBridgeII
             OleDbCmd.ExecuteNonQuery()
         End If
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -533,6 +554,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
         OleDbCmd.CommandType = CommandType.Text
         TSQL = "Update ProductType Set CSRPATH=?"
@@ -540,10 +562,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = SafeSQL(TSQL)
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -554,6 +578,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         OleDbCmd.CommandType = CommandType.Text
@@ -570,10 +595,12 @@ Public Class ReportBridgeII
         OleDbCmd.CommandText = SafeSQL(TSQL)
         OleDbCmd.ExecuteNonQuery()
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
@@ -892,6 +919,7 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
+        Try
         OleDbCnn.Open()
 
         OleDbCmd.CommandType = CommandType.Text
@@ -907,10 +935,12 @@ Public Class ReportBridgeII
 
         End Try
 
+        Finally
         OleDbCmd.Dispose()
         OleDbCmd = Nothing
         OleDbCnn.Dispose()
         OleDbCnn = Nothing
+        End Try
 
     End Sub
 
