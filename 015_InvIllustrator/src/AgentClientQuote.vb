@@ -58,6 +58,7 @@ Public Class AgentClientQuote
         Dim rdr As OleDbDataReader
 
         myConnection.Open()
+        Try
         mySelectCommand = New OleDbCommand(sql, myConnection)
         rdr = mySelectCommand.ExecuteReader()
         ' Returns the text as first read. A non-numeric value is replaced in the table but still
@@ -87,7 +88,9 @@ Public Class AgentClientQuote
             End If
         End If
         mySelectCommand = Nothing
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
         myConnection = Nothing
 
         Return sAgentID
@@ -99,6 +102,7 @@ Public Class AgentClientQuote
         Dim myConnection As New OleDbConnection(connectionString)
 
         myConnection.Open()
+        Try
         mySelectCommand = New OleDbCommand(sql, myConnection)
         NumberOfAgents = mySelectCommand.ExecuteScalar
 
@@ -108,7 +112,9 @@ Public Class AgentClientQuote
             GetAgentID()
         End If
         mySelectCommand = Nothing
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
         myConnection = Nothing
 
         Return NumberOfAgents
@@ -125,6 +131,7 @@ Public Class AgentClientQuote
         Dim rdr As OleDbDataReader
 
         myConnection.Open()
+        Try
         mySelectCommand = New OleDbCommand(sql, myConnection)
         rdr = mySelectCommand.ExecuteReader()
         If rdr.HasRows Then
@@ -143,7 +150,9 @@ Public Class AgentClientQuote
         End If
 
         mySelectCommand = Nothing
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
         myConnection = Nothing
 
         Return LastAgentID
