@@ -840,6 +840,7 @@ Public Class AgentInfoDBForm2
         'Open the connection object to the database.
 
         myConnection.Open()
+        Try
 
         'Create the command object and run the query.
         myCommand = New OleDbCommand(sqlstr, myConnection)
@@ -874,7 +875,9 @@ Public Class AgentInfoDBForm2
         myCommand.ExecuteNonQuery()
 
         'Close the connection and exit.
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
 
     End Sub
 

@@ -282,6 +282,7 @@ Public Class frmAgentPref
         sqlstr = "SELECT * FROM LastCase Where MyKey=?"
         myConnection = New OleDbConnection(AgentPrefConnectionString)
         myConnection.Open()
+        Try
 
         myCommand = New OleDbCommand(sqlstr, myConnection)
         myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
@@ -305,7 +306,9 @@ Public Class frmAgentPref
             myCommand.Parameters.AddWithValue("@MyValue", If(myValue, ""))
         End If
         myCommand.ExecuteNonQuery()
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Both Nothing and DBNull give "".
