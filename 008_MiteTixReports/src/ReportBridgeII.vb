@@ -60,20 +60,20 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        OleDbCmd.CommandType = CommandType.Text
-        OleDbCmd.CommandText = "Update view_kit set Protected=no where CSR_ID='Inv_Withdrawals'"
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandText = "Update view_kit set Protected=no where CSR_ID='Inv_Withdrawals'"
+            OleDbCmd.ExecuteNonQuery()
 
-        OleDbCmd.CommandText = "Update view_kit set Protected=no where CSR_ID='Inv_Withdrawals_IA'"
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandText = "Update view_kit set Protected=no where CSR_ID='Inv_Withdrawals_IA'"
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
     End Sub
 
@@ -85,20 +85,20 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        OleDbCmd.CommandType = CommandType.Text
-        OleDbCmd.CommandText = "Update view_kit set Protected=yes where CSR_ID='Inv_Withdrawals'"
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandText = "Update view_kit set Protected=yes where CSR_ID='Inv_Withdrawals'"
+            OleDbCmd.ExecuteNonQuery()
 
-        OleDbCmd.CommandText = "Update view_kit set Protected=yes where CSR_ID='Inv_Withdrawals_IA'"
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandText = "Update view_kit set Protected=yes where CSR_ID='Inv_Withdrawals_IA'"
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
     End Sub
 
@@ -111,54 +111,54 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        'delete table agent
-        OleDbCmd.CommandType = CommandType.Text
-        OleDbCmd.CommandText = "delete * from agent"
-        OleDbCmd.ExecuteNonQuery()
-
-
-        'delete table client
-        OleDbCmd.CommandText = "delete * from client"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table agent
+            OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandText = "delete * from agent"
+            OleDbCmd.ExecuteNonQuery()
 
 
-        'delete table client_product 
-        OleDbCmd.CommandText = "delete * from client_product"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table client
+            OleDbCmd.CommandText = "delete * from client"
+            OleDbCmd.ExecuteNonQuery()
 
 
-        'delete table fund
-        OleDbCmd.CommandText = "delete * from fund"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table client_product 
+            OleDbCmd.CommandText = "delete * from client_product"
+            OleDbCmd.ExecuteNonQuery()
 
-        'delete table fundInterestRateLookup
-        OleDbCmd.CommandText = "delete * from fundInterestRateLookup"
-        OleDbCmd.ExecuteNonQuery()
 
-        'delete table owner
-        OleDbCmd.CommandText = "delete * from owner"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table fund
+            OleDbCmd.CommandText = "delete * from fund"
+            OleDbCmd.ExecuteNonQuery()
 
-        'delete table product
-        OleDbCmd.CommandText = "delete * from product"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table fundInterestRateLookup
+            OleDbCmd.CommandText = "delete * from fundInterestRateLookup"
+            OleDbCmd.ExecuteNonQuery()
 
-        'delete table policy
-        OleDbCmd.CommandText = "delete * from policy"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table owner
+            OleDbCmd.CommandText = "delete * from owner"
+            OleDbCmd.ExecuteNonQuery()
 
-        'delete table PolicyLookUp
-        OleDbCmd.CommandText = "delete * from PolicyLookUp"
-        OleDbCmd.ExecuteNonQuery()
+            'delete table product
+            OleDbCmd.CommandText = "delete * from product"
+            OleDbCmd.ExecuteNonQuery()
+
+            'delete table policy
+            OleDbCmd.CommandText = "delete * from policy"
+            OleDbCmd.ExecuteNonQuery()
+
+            'delete table PolicyLookUp
+            OleDbCmd.CommandText = "delete * from PolicyLookUp"
+            OleDbCmd.ExecuteNonQuery()
 
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -171,44 +171,44 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandType = CommandType.Text
 
-        TSQL = "Insert into Policy ("
-        TSQL &= " QuoteID, "
-        TSQL &= " Province, "
-        TSQL &= " SolveTypeScenario1,SolveTypeScenario2,SolveTypeScenario3,"
-        TSQL &= " PolicyIssueDate, "
-        TSQL &= " PolicyAnniversaryDate, "
-        TSQL &= " DepositStartDate, PayoutStartDate,"
-        TSQL &= " AgentId,CaseName,GUIVersion )"
+            TSQL = "Insert into Policy ("
+            TSQL &= " QuoteID, "
+            TSQL &= " Province, "
+            TSQL &= " SolveTypeScenario1,SolveTypeScenario2,SolveTypeScenario3,"
+            TSQL &= " PolicyIssueDate, "
+            TSQL &= " PolicyAnniversaryDate, "
+            TSQL &= " DepositStartDate, PayoutStartDate,"
+            TSQL &= " AgentId,CaseName,GUIVersion )"
 
-        TSQL &= " Values("
-        TSQL &= QuoteID.ToString & ","
+            TSQL &= " Values("
+            TSQL &= QuoteID.ToString & ","
 
-        TSQL &= " ?,"
-        OleDbCmd.Parameters.AddWithValue("Province", TagValueLst.Item("cboClProv").ToString)
+            TSQL &= " ?,"
+            OleDbCmd.Parameters.AddWithValue("Province", TagValueLst.Item("cboClProv").ToString)
 
-        TSQL &= GetScenarioType(CBool(TagValueLst.Item("rdoAccumPayout"))).ToString & ","
+            TSQL &= GetScenarioType(CBool(TagValueLst.Item("rdoAccumPayout"))).ToString & ","
 
-        TSQL &= "11, 11,"
-        TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpIPDDpstStartDate")) & ""","
-        TSQL &= """" & GetMonDD(TagValueLst.Item("dpIPDDpstStartDate")) & ""","
-        TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpDepositStartDate")) & ""","
-        TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpIncomeStartDate")) & ""","
-        TSQL &= """1"","
+            TSQL &= "11, 11,"
+            TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpIPDDpstStartDate")) & ""","
+            TSQL &= """" & GetMonDD(TagValueLst.Item("dpIPDDpstStartDate")) & ""","
+            TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpDepositStartDate")) & ""","
+            TSQL &= """" & GetEmpireDate(TagValueLst.Item("dpIncomeStartDate")) & ""","
+            TSQL &= """1"","
 
-        TSQL &= " ""Illustration"", ?)"
-        OleDbCmd.Parameters.AddWithValue("GUIVersion", If(versionNumber, ""))
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
+            TSQL &= " ""Illustration"", ?)"
+            OleDbCmd.Parameters.AddWithValue("GUIVersion", If(versionNumber, ""))
+            OleDbCmd.CommandText = SafeSQL(TSQL)
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -221,48 +221,48 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
 
-        TSQL = "Insert into Client ("
-        TSQL &= " QuoteID,ClientId,FirstName, "
-        TSQL &= " LastName, Age, DateOfBirth )"
+            TSQL = "Insert into Client ("
+            TSQL &= " QuoteID,ClientId,FirstName, "
+            TSQL &= " LastName, Age, DateOfBirth )"
 
-        TSQL &= " Values("
-        TSQL &= QuoteID.ToString & ","
-        TSQL &= ClientID.ToString & ","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtClFName")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtClLName")).ToString & ""","
-        TSQL &= ConvertToInteger(TagValueLst.Item("txtClAge2")).ToString & ","
-        TSQL &= " """ & GetEmpireDate(TagValueLst.Item("txtClAge_Date")) & """)"
+            TSQL &= " Values("
+            TSQL &= QuoteID.ToString & ","
+            TSQL &= ClientID.ToString & ","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtClFName")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtClLName")).ToString & ""","
+            TSQL &= ConvertToInteger(TagValueLst.Item("txtClAge2")).ToString & ","
+            TSQL &= " """ & GetEmpireDate(TagValueLst.Item("txtClAge_Date")) & """)"
 
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandText = SafeSQL(TSQL)
+            OleDbCmd.ExecuteNonQuery()
 
-        ' 14999 To pick up the data stored on legacy cases
-        If Not TagValueLst.Item("chkSpDOB") Is Nothing Then
-            If TagValueLst.Item("chkSpDOB").ToString.ToUpper = "TRUE" Then
-                TSQL = "Insert into Client ("
-                TSQL &= " QuoteID,ClientId,FirstName, "
-                TSQL &= " LastName, DateOfBirth )"
+            ' 14999 To pick up the data stored on legacy cases
+            If Not TagValueLst.Item("chkSpDOB") Is Nothing Then
+                If TagValueLst.Item("chkSpDOB").ToString.ToUpper = "TRUE" Then
+                    TSQL = "Insert into Client ("
+                    TSQL &= " QuoteID,ClientId,FirstName, "
+                    TSQL &= " LastName, DateOfBirth )"
 
-                TSQL &= " Values("
-                TSQL &= QuoteID.ToString & ","
-                TSQL &= "2" & ","
-                TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtSpsFName")).ToString & ""","
-                TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtSpsLName")).ToString & ""","
-                TSQL &= " """ & GetEmpireDate(TagValueLst.Item("txtSpAge_Date")) & """)"
+                    TSQL &= " Values("
+                    TSQL &= QuoteID.ToString & ","
+                    TSQL &= "2" & ","
+                    TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtSpsFName")).ToString & ""","
+                    TSQL &= " """ & Me.SafeString(TagValueLst.Item("txtSpsLName")).ToString & ""","
+                    TSQL &= " """ & GetEmpireDate(TagValueLst.Item("txtSpAge_Date")) & """)"
 
-                OleDbCmd.CommandText = SafeSQL(TSQL)
-                OleDbCmd.ExecuteNonQuery()
+                    OleDbCmd.CommandText = SafeSQL(TSQL)
+                    OleDbCmd.ExecuteNonQuery()
+                End If
             End If
-        End If
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -276,44 +276,44 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
 
-        TSQL = "Insert into Agent ("
-        TSQL &= " AgentID, AgentFName, AgentLName,"
-        TSQL &= " AgentMI, Qualification, Title, BusinessPhone,"
-        TSQL &= " Extension, Email, Fax, CellNo, HomeNo,"
-        TSQL &= " AgencyName, Address1, Address2, Address3,"
-        TSQL &= " City, Province, PostalCode) "
+            TSQL = "Insert into Agent ("
+            TSQL &= " AgentID, AgentFName, AgentLName,"
+            TSQL &= " AgentMI, Qualification, Title, BusinessPhone,"
+            TSQL &= " Extension, Email, Fax, CellNo, HomeNo,"
+            TSQL &= " AgencyName, Address1, Address2, Address3,"
+            TSQL &= " City, Province, PostalCode) "
 
-        TSQL &= " Values(1,"
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentFName")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentLName")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentInitial")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentQualification")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentTitle")).ToString & ""","
-        TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentBusPhNo")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentBusPhNoExt")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentEmail")).ToString & ""","
-        TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentFaxNo")).ToString & ""","
-        TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentCellNo")).ToString & ""","
-        TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentHomeNo")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAgencyName")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress1")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress2")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress3")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentCity")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentProvince")).ToString & ""","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentPostalCode")).ToString & """)"
+            TSQL &= " Values(1,"
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentFName")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentLName")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentInitial")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentQualification")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentTitle")).ToString & ""","
+            TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentBusPhNo")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentBusPhNoExt")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentEmail")).ToString & ""","
+            TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentFaxNo")).ToString & ""","
+            TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentCellNo")).ToString & ""","
+            TSQL &= " """ & Me.SafeString4Phone(TagValueLst.Item("AgentHomeNo")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAgencyName")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress1")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress2")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentAddress3")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentCity")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentProvince")).ToString & ""","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("AgentPostalCode")).ToString & """)"
 
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandText = SafeSQL(TSQL)
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -325,26 +325,10 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
-        Dim ProductIDX As Integer = 1
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
+            Dim ProductIDX As Integer = 1
 
-        TSQL = "Insert into Client_Product ("
-        TSQL &= " QuoteID, ProductID, ClientId, "
-        TSQL &= " Age, DateOfBirth)"
-
-        TSQL &= " Values("
-        TSQL &= QuoteID.ToString & ","
-        TSQL &= ProductIDX.ToString & ","
-        TSQL &= ClientID.ToString & ","
-        TSQL &= ConvertToInteger(TagValueLst.Item("txtClAge2")).ToString & ","
-        TSQL &= FormatDate(TagValueLst.Item("txtClAge_Date")).ToString & ")"
-
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
-        ProductIDX += 1
-
-        If TagValueLst.Item("cboPOPrd") <> "" Then
             TSQL = "Insert into Client_Product ("
             TSQL &= " QuoteID, ProductID, ClientId, "
             TSQL &= " Age, DateOfBirth)"
@@ -358,14 +342,30 @@ Public Class ReportBridgeII
 
             OleDbCmd.CommandText = SafeSQL(TSQL)
             OleDbCmd.ExecuteNonQuery()
-        End If
+            ProductIDX += 1
+
+            If TagValueLst.Item("cboPOPrd") <> "" Then
+                TSQL = "Insert into Client_Product ("
+                TSQL &= " QuoteID, ProductID, ClientId, "
+                TSQL &= " Age, DateOfBirth)"
+
+                TSQL &= " Values("
+                TSQL &= QuoteID.ToString & ","
+                TSQL &= ProductIDX.ToString & ","
+                TSQL &= ClientID.ToString & ","
+                TSQL &= ConvertToInteger(TagValueLst.Item("txtClAge2")).ToString & ","
+                TSQL &= FormatDate(TagValueLst.Item("txtClAge_Date")).ToString & ")"
+
+                OleDbCmd.CommandText = SafeSQL(TSQL)
+                OleDbCmd.ExecuteNonQuery()
+            End If
 
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -382,83 +382,83 @@ Public Class ReportBridgeII
 
         OleDbCmd = New OleDbCommand("", OleDbCnn)
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
-        Dim ProductIDX As Integer = 1
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
+            Dim ProductIDX As Integer = 1
 
-        Dim R_Type As Boolean = CBool(TagValueLst.Item("rdoDollars"))
-        EOP = dArr1(1, 4)
+            Dim R_Type As Boolean = CBool(TagValueLst.Item("rdoDollars"))
+            EOP = dArr1(1, 4)
 
-        ProductIDX = 1
+            ProductIDX = 1
 
-        If R_Type = True Then
-            MAXLWAA = CDbl(TagValueLst.Item("txtEmplrMax"))
-            If EOP - MAXLWAA >= 0 Then
-                LWA = MAXLWAA
-                EOP = EOP - MAXLWAA
+            If R_Type = True Then
+                MAXLWAA = CDbl(TagValueLst.Item("txtEmplrMax"))
+                If EOP - MAXLWAA >= 0 Then
+                    LWA = MAXLWAA
+                    EOP = EOP - MAXLWAA
+                Else
+                    LWA = EOP
+                    EOP = 0
+                End If
             Else
-                LWA = EOP
-                EOP = 0
+                LWA = TagValueLst.Item("txtEmplrMaxPercent") * -1
+
+                'RED=PB*(1-LWAR/100)
+
+                EOP = EOP * (1 - (TagValueLst.Item("txtEmplrMaxPercent") / 100))
+
             End If
-        Else
-            LWA = TagValueLst.Item("txtEmplrMaxPercent") * -1
-
-            'RED=PB*(1-LWAR/100)
-
-            EOP = EOP * (1 - (TagValueLst.Item("txtEmplrMaxPercent") / 100))
-
-        End If
-        '' DEPOSIT-PERIOD-PRODUCT
-        TSQL = "Insert into Product ("
-        TSQL &= " QuoteID,ProductID,ProductName, Face, "
-        TSQL &= " ProdStbl1, Duration, DBIncreaseRate, IssueDate,"
-        TSQL &= " reserved16, reserved17, CoverageNo, JointType) "
-
-        TSQL &= " Values("
-        TSQL &= QuoteID.ToString & ","
-        TSQL &= ProductIDX.ToString & ","
-        TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboAccPrd")).ToString & ""","
-        TSQL &= EOP.ToString & ","
-        TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboSubDepFreq"))).ToString & ""","
-        TSQL &= ConvertToInteger(TagValueLst.Item("txtSubDepEndAge")).ToString & ","
-        TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepIndRt")).ToString & ","
-        TSQL &= ConvertToDouble(TagValueLst.Item("txtEmplrMaxPercent")).ToString & ","
-        TSQL &= IIf(CBool(TagValueLst.Item("rdoDollars")), 1, 0).ToString & ","
-        TSQL &= LWA.ToString & ","
-        TSQL &= """1"", "
-        TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
-
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
-
-        ' 14999 To pick the legacy cases
-        If TagValueLst.Item("cboPOPrd") <> "" Then
-            ProductIDX += 1
+            '' DEPOSIT-PERIOD-PRODUCT
             TSQL = "Insert into Product ("
-            TSQL &= " QuoteID,ProductID,ProductName,Face, ProdStbl1,"
-            TSQL &= " Duration, DBIncreaseRate, IssueDate, CoverageNo, JointType)"
+            TSQL &= " QuoteID,ProductID,ProductName, Face, "
+            TSQL &= " ProdStbl1, Duration, DBIncreaseRate, IssueDate,"
+            TSQL &= " reserved16, reserved17, CoverageNo, JointType) "
+
             TSQL &= " Values("
             TSQL &= QuoteID.ToString & ","
             TSQL &= ProductIDX.ToString & ","
-            TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboPOPrd")).ToString & ""","
-            TSQL &= GetFace(CDbl(TagValueLst.Item("txtIncAmt")), CStr(TagValueLst.Item("cboInitInc"))).ToString & ","
-
-            TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboPOFreq"))).ToString & ""","
-            TSQL &= ConvertToInteger(TagValueLst.Item("txtEndFdAtAge")).ToString & ","
-            TSQL &= ConvertToDouble(TagValueLst.Item("txtIncIndRt")).ToString & ","
-            TSQL &= ConvertToInteger(TagValueLst.Item("txtIncAtAge")).ToString & ","
+            TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboAccPrd")).ToString & ""","
+            TSQL &= EOP.ToString & ","
+            TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboSubDepFreq"))).ToString & ""","
+            TSQL &= ConvertToInteger(TagValueLst.Item("txtSubDepEndAge")).ToString & ","
+            TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepIndRt")).ToString & ","
+            TSQL &= ConvertToDouble(TagValueLst.Item("txtEmplrMaxPercent")).ToString & ","
+            TSQL &= IIf(CBool(TagValueLst.Item("rdoDollars")), 1, 0).ToString & ","
+            TSQL &= LWA.ToString & ","
             TSQL &= """1"", "
             TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
 
             OleDbCmd.CommandText = SafeSQL(TSQL)
             OleDbCmd.ExecuteNonQuery()
-        End If
+
+            ' 14999 To pick the legacy cases
+            If TagValueLst.Item("cboPOPrd") <> "" Then
+                ProductIDX += 1
+                TSQL = "Insert into Product ("
+                TSQL &= " QuoteID,ProductID,ProductName,Face, ProdStbl1,"
+                TSQL &= " Duration, DBIncreaseRate, IssueDate, CoverageNo, JointType)"
+                TSQL &= " Values("
+                TSQL &= QuoteID.ToString & ","
+                TSQL &= ProductIDX.ToString & ","
+                TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboPOPrd")).ToString & ""","
+                TSQL &= GetFace(CDbl(TagValueLst.Item("txtIncAmt")), CStr(TagValueLst.Item("cboInitInc"))).ToString & ","
+
+                TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboPOFreq"))).ToString & ""","
+                TSQL &= ConvertToInteger(TagValueLst.Item("txtEndFdAtAge")).ToString & ","
+                TSQL &= ConvertToDouble(TagValueLst.Item("txtIncIndRt")).ToString & ","
+                TSQL &= ConvertToInteger(TagValueLst.Item("txtIncAtAge")).ToString & ","
+                TSQL &= """1"", "
+                TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
+
+                OleDbCmd.CommandText = SafeSQL(TSQL)
+                OleDbCmd.ExecuteNonQuery()
+            End If
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -474,75 +474,75 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
 
-        '' INVESTMENT STREAM DEPOSIT PRODUCT
+            '' INVESTMENT STREAM DEPOSIT PRODUCT
 
-        If TagValueLst.Item("cboAccPrd") <> "" Then
-            TSQL = "Insert into Product ("
-            TSQL &= " QuoteID, ProductID, ProductName, "
-            TSQL &= " Face, ProdStbl1, Duration,"
-            TSQL &= " DBIncreaseRate,reserved16,"
-            TSQL &= " CoverageNo, JointType)"
+            If TagValueLst.Item("cboAccPrd") <> "" Then
+                TSQL = "Insert into Product ("
+                TSQL &= " QuoteID, ProductID, ProductName, "
+                TSQL &= " Face, ProdStbl1, Duration,"
+                TSQL &= " DBIncreaseRate,reserved16,"
+                TSQL &= " CoverageNo, JointType)"
 
-            TSQL &= " Values("
-            TSQL &= QuoteID.ToString & ","
-            TSQL &= ProductIDX.ToString & ","
-            TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboAccPrd")).ToString & ""","
-            TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepAmt")).ToString & ","
-            TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboSubDepFreq"))).ToString & ""","
-            TSQL &= ConvertToInteger(TagValueLst.Item("txtSubDepEndAge")).ToString & ","
-            TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepIndRt")).ToString & ","
-            TSQL &= IIf(CBool(TagValueLst.Item("rdoDollars")), 1, 0).ToString & ","
-            TSQL &= "1, "
-            TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
+                TSQL &= " Values("
+                TSQL &= QuoteID.ToString & ","
+                TSQL &= ProductIDX.ToString & ","
+                TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboAccPrd")).ToString & ""","
+                TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepAmt")).ToString & ","
+                TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboSubDepFreq"))).ToString & ""","
+                TSQL &= ConvertToInteger(TagValueLst.Item("txtSubDepEndAge")).ToString & ","
+                TSQL &= ConvertToDouble(TagValueLst.Item("txtSubDepIndRt")).ToString & ","
+                TSQL &= IIf(CBool(TagValueLst.Item("rdoDollars")), 1, 0).ToString & ","
+                TSQL &= "1, "
+                TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
 
-            OleDbCmd.CommandText = SafeSQL(TSQL)
-            OleDbCmd.ExecuteNonQuery()
-        End If
+                OleDbCmd.CommandText = SafeSQL(TSQL)
+                OleDbCmd.ExecuteNonQuery()
+            End If
 
-        ProductIDX += 1
+            ProductIDX += 1
 
-        '' Lifetime Amount Product
-        If TagValueLst.Item("cboPOPrd") <> "" Then
-            TSQL = "Insert into Product ("
-            TSQL &= " QuoteID, ProductID, ProductName, "
-            TSQL &= " Face, ProdStbl1, Duration,"
-            TSQL &= " DBIncreaseRate, IssueDate, CoverageNo, JointType)"
+            '' Lifetime Amount Product
+            If TagValueLst.Item("cboPOPrd") <> "" Then
+                TSQL = "Insert into Product ("
+                TSQL &= " QuoteID, ProductID, ProductName, "
+                TSQL &= " Face, ProdStbl1, Duration,"
+                TSQL &= " DBIncreaseRate, IssueDate, CoverageNo, JointType)"
 
-            TSQL &= " Values("
-            TSQL &= QuoteID.ToString & ","
-            TSQL &= ProductIDX.ToString & ","
-            TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboPOPrd")).ToString & ""","
+                TSQL &= " Values("
+                TSQL &= QuoteID.ToString & ","
+                TSQL &= ProductIDX.ToString & ","
+                TSQL &= " """ & Me.SafeString(TagValueLst.Item("cboPOPrd")).ToString & ""","
 
-            Select Case TagValueLst.Item("cboInitInc").ToString
-                Case "C_WM_LifeTimeAmt"
-                    TSQL &= "-5,"
-                Case "C_Maximum"
-                    TSQL &= "-2,"
-                Case "C_MAP"
-                    TSQL &= "-3,"
-                Case Else
-                    TSQL &= ConvertToDouble(TagValueLst.Item("txtIncAmt")).ToString & ","
-            End Select
+                Select Case TagValueLst.Item("cboInitInc").ToString
+                    Case "C_WM_LifeTimeAmt"
+                        TSQL &= "-5,"
+                    Case "C_Maximum"
+                        TSQL &= "-2,"
+                    Case "C_MAP"
+                        TSQL &= "-3,"
+                    Case Else
+                        TSQL &= ConvertToDouble(TagValueLst.Item("txtIncAmt")).ToString & ","
+                End Select
 
-            TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboPOFreq"))).ToString & ""","
-            TSQL &= "100,"
-            TSQL &= ConvertToDouble(TagValueLst.Item("txtIncIndRt")).ToString & ","
-            TSQL &= ConvertToInteger(TagValueLst.Item("txtIncAtAge")).ToString & ","
-            TSQL &= "1, "
-            TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
+                TSQL &= " """ & GetFrequency(CStr(TagValueLst.Item("cboPOFreq"))).ToString & ""","
+                TSQL &= "100,"
+                TSQL &= ConvertToDouble(TagValueLst.Item("txtIncIndRt")).ToString & ","
+                TSQL &= ConvertToInteger(TagValueLst.Item("txtIncAtAge")).ToString & ","
+                TSQL &= "1, "
+                TSQL &= IIf(TagValueLst.Item("cboLWAType") = "C_LWA_Single_Tier", 0, 1).ToString & ")"
 
-            OleDbCmd.CommandText = SafeSQL(TSQL)
-            OleDbCmd.ExecuteNonQuery()
-        End If
+                OleDbCmd.CommandText = SafeSQL(TSQL)
+                OleDbCmd.ExecuteNonQuery()
+            End If
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -555,18 +555,18 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
-        OleDbCmd.CommandType = CommandType.Text
-        TSQL = "Update ProductType Set CSRPATH=?"
-        OleDbCmd.Parameters.AddWithValue("CSRPATH", TempFolder & "\")
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCnn.Open()
+            OleDbCmd.CommandType = CommandType.Text
+            TSQL = "Update ProductType Set CSRPATH=?"
+            OleDbCmd.Parameters.AddWithValue("CSRPATH", TempFolder & "\")
+            OleDbCmd.CommandText = SafeSQL(TSQL)
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -579,27 +579,27 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandType = CommandType.Text
 
-        TSQL = "Insert into PolicyLookup ("
-        TSQL &= " QuoteID, AddPrem, DurYear,Tax) "
+            TSQL = "Insert into PolicyLookup ("
+            TSQL &= " QuoteID, AddPrem, DurYear,Tax) "
 
-        TSQL &= " Values("
-        TSQL &= QuoteID.ToString & ","
-        TSQL &= ConvertToDouble(TagValueLst.Item("txtCurrSav")).ToString & ","
-        TSQL &= "1,"
-        TSQL &= ConvertToDouble(TagValueLst.Item("txtClMTR")).ToString & ")"
+            TSQL &= " Values("
+            TSQL &= QuoteID.ToString & ","
+            TSQL &= ConvertToDouble(TagValueLst.Item("txtCurrSav")).ToString & ","
+            TSQL &= "1,"
+            TSQL &= ConvertToDouble(TagValueLst.Item("txtClMTR")).ToString & ")"
 
-        OleDbCmd.CommandText = SafeSQL(TSQL)
-        OleDbCmd.ExecuteNonQuery()
+            OleDbCmd.CommandText = SafeSQL(TSQL)
+            OleDbCmd.ExecuteNonQuery()
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub
@@ -920,26 +920,26 @@ Public Class ReportBridgeII
         OleDbCmd = New OleDbCommand("", OleDbCnn)
 
         Try
-        OleDbCnn.Open()
+            OleDbCnn.Open()
 
-        OleDbCmd.CommandType = CommandType.Text
+            OleDbCmd.CommandType = CommandType.Text
 
-        TSQL = "UPDATE Misc SET [Value]=?"
-        TSQL &= " WHERE Key=""ReptLan"""
-        OleDbCmd.Parameters.AddWithValue("Value", If(language, ""))
+            TSQL = "UPDATE Misc SET [Value]=?"
+            TSQL &= " WHERE Key=""ReptLan"""
+            OleDbCmd.Parameters.AddWithValue("Value", If(language, ""))
 
-        Try
-            OleDbCmd.CommandText = SafeSQL(TSQL)
-            OleDbCmd.ExecuteNonQuery()
-        Catch ex As Exception
+            Try
+                OleDbCmd.CommandText = SafeSQL(TSQL)
+                OleDbCmd.ExecuteNonQuery()
+            Catch ex As Exception
 
-        End Try
+            End Try
 
         Finally
-        OleDbCmd.Dispose()
-        OleDbCmd = Nothing
-        OleDbCnn.Dispose()
-        OleDbCnn = Nothing
+            OleDbCmd.Dispose()
+            OleDbCmd = Nothing
+            OleDbCnn.Dispose()
+            OleDbCnn = Nothing
         End Try
 
     End Sub

@@ -842,39 +842,39 @@ Public Class AgentInfoDBForm2
         myConnection.Open()
         Try
 
-        'Create the command object and run the query.
-        myCommand = New OleDbCommand(sqlstr, myConnection)
-        myCommand.Parameters.AddWithValue("@MyKey", myKey)
-        'Return a Data Reader for the LastCase table.
-        dataRdr = myCommand.ExecuteReader
+            'Create the command object and run the query.
+            myCommand = New OleDbCommand(sqlstr, myConnection)
+            myCommand.Parameters.AddWithValue("@MyKey", myKey)
+            'Return a Data Reader for the LastCase table.
+            dataRdr = myCommand.ExecuteReader
 
-        If dataRdr.HasRows Then
-            'OK, the key already exists, update its value
+            If dataRdr.HasRows Then
+                'OK, the key already exists, update its value
 
-            sqlstr = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
+                sqlstr = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
 
-        Else
-            'OK, this is a new key, insert it
-            sqlstr = "Insert into LastCase (myValue,myKey) Values (?, ?)"
+            Else
+                'OK, this is a new key, insert it
+                sqlstr = "Insert into LastCase (myValue,myKey) Values (?, ?)"
 
-        End If
+            End If
 
-        'Close the data reader
+            'Close the data reader
 
-        dataRdr.Close()
+            dataRdr.Close()
 
-        'Attach the update or insert
-        myCommand = New OleDbCommand(sqlstr, myConnection)
-        ' OleDb matches ? placeholders by position, not by name, so the value must be added before
-        ' the key. Both the UPDATE and the INSERT text are written with MyValue first for that
-        ' reason.
-        myCommand.Parameters.AddWithValue("@MyValue", myValue)
-        myCommand.Parameters.AddWithValue("@MyKey", myKey)
+            'Attach the update or insert
+            myCommand = New OleDbCommand(sqlstr, myConnection)
+            ' OleDb matches ? placeholders by position, not by name, so the value must be added before
+            ' the key. Both the UPDATE and the INSERT text are written with MyValue first for that
+            ' reason.
+            myCommand.Parameters.AddWithValue("@MyValue", myValue)
+            myCommand.Parameters.AddWithValue("@MyKey", myKey)
 
-        'Execute the command
-        myCommand.ExecuteNonQuery()
+            'Execute the command
+            myCommand.ExecuteNonQuery()
 
-        'Close the connection and exit.
+            'Close the connection and exit.
         Finally
             myConnection.Close()
         End Try

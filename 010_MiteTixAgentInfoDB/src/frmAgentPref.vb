@@ -284,28 +284,28 @@ Public Class frmAgentPref
         myConnection.Open()
         Try
 
-        myCommand = New OleDbCommand(sqlstr, myConnection)
-        myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
-        agentReader = myCommand.ExecuteReader
-        isUpdate = agentReader.HasRows
-        If isUpdate Then
-            sqlstr = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
-        Else
-            sqlstr = "Insert into LastCase (myKey,myValue) Values (?, ?)"
-        End If
-        agentReader.Close()
+            myCommand = New OleDbCommand(sqlstr, myConnection)
+            myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
+            agentReader = myCommand.ExecuteReader
+            isUpdate = agentReader.HasRows
+            If isUpdate Then
+                sqlstr = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
+            Else
+                sqlstr = "Insert into LastCase (myKey,myValue) Values (?, ?)"
+            End If
+            agentReader.Close()
 
-        ' OleDb binds parameters by position, not by name, so the order added must match the ?
-        ' placeholders. The UPDATE takes the value first and the INSERT takes the key first.
-        myCommand = New OleDbCommand(sqlstr, myConnection)
-        If isUpdate Then
-            myCommand.Parameters.AddWithValue("@MyValue", If(myValue, ""))
-            myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
-        Else
-            myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
-            myCommand.Parameters.AddWithValue("@MyValue", If(myValue, ""))
-        End If
-        myCommand.ExecuteNonQuery()
+            ' OleDb binds parameters by position, not by name, so the order added must match the ?
+            ' placeholders. The UPDATE takes the value first and the INSERT takes the key first.
+            myCommand = New OleDbCommand(sqlstr, myConnection)
+            If isUpdate Then
+                myCommand.Parameters.AddWithValue("@MyValue", If(myValue, ""))
+                myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
+            Else
+                myCommand.Parameters.AddWithValue("@MyKey", If(myKey, ""))
+                myCommand.Parameters.AddWithValue("@MyValue", If(myValue, ""))
+            End If
+            myCommand.ExecuteNonQuery()
         Finally
             myConnection.Close()
         End Try

@@ -20,14 +20,14 @@ Public Class AgentClientQuote
 
         myConnection.Open()
         Try
-        mySelectCommand = New OleDbCommand(sql, myConnection)
-        myDataAdapter = New OleDbDataAdapter(mySelectCommand)
-        myDataSet = New DataSet("myDataSet")
-        myDataTable = New DataTable(tableName)
-        myDataAdapter.Fill(myDataTable)
-        myDataSet.Tables.Add(myDataTable)
-        mySelectCommand = Nothing
-        myDataAdapter = Nothing
+            mySelectCommand = New OleDbCommand(sql, myConnection)
+            myDataAdapter = New OleDbDataAdapter(mySelectCommand)
+            myDataSet = New DataSet("myDataSet")
+            myDataTable = New DataTable(tableName)
+            myDataAdapter.Fill(myDataTable)
+            myDataSet.Tables.Add(myDataTable)
+            mySelectCommand = Nothing
+            myDataAdapter = Nothing
         Finally
             myConnection.Close()
         End Try
@@ -42,9 +42,9 @@ Public Class AgentClientQuote
         Dim myConnection As New OleDbConnection(connectionString)
         myConnection.Open()
         Try
-        myCommand = New OleDbCommand(sql, myConnection)
-        myCommand.ExecuteNonQuery()
-        myCommand = Nothing
+            myCommand = New OleDbCommand(sql, myConnection)
+            myCommand.ExecuteNonQuery()
+            myCommand = Nothing
         Finally
             myConnection.Close()
         End Try
@@ -59,35 +59,35 @@ Public Class AgentClientQuote
 
         myConnection.Open()
         Try
-        mySelectCommand = New OleDbCommand(sql, myConnection)
-        rdr = mySelectCommand.ExecuteReader()
-        ' Returns the text as first read. A non-numeric value is replaced in the table but still
-        ' returned, and an absent row returns an empty string even when a row is inserted.
-        If rdr.HasRows Then
-            rdr.Read()
-            sAgentID = rdr("MyValue").ToString
-            ' Closed before ExecuteNonQuery reuses the same connection.
-            rdr.Close()
-            If Not IsNumeric(sAgentID) Then
-                sql = "delete * from LastCase where myKey='AgentID'"
-                mySelectCommand.CommandText = sql
-                mySelectCommand.ExecuteNonQuery()
-                Dim newAgentID As String = GetLastAgentID()
-                sql = "insert into LastCase (myKey, myValue) values ('AgentID','" & newAgentID & "')"
-                mySelectCommand.CommandText = sql
-                mySelectCommand.ExecuteNonQuery()
+            mySelectCommand = New OleDbCommand(sql, myConnection)
+            rdr = mySelectCommand.ExecuteReader()
+            ' Returns the text as first read. A non-numeric value is replaced in the table but still
+            ' returned, and an absent row returns an empty string even when a row is inserted.
+            If rdr.HasRows Then
+                rdr.Read()
+                sAgentID = rdr("MyValue").ToString
+                ' Closed before ExecuteNonQuery reuses the same connection.
+                rdr.Close()
+                If Not IsNumeric(sAgentID) Then
+                    sql = "delete * from LastCase where myKey='AgentID'"
+                    mySelectCommand.CommandText = sql
+                    mySelectCommand.ExecuteNonQuery()
+                    Dim newAgentID As String = GetLastAgentID()
+                    sql = "insert into LastCase (myKey, myValue) values ('AgentID','" & newAgentID & "')"
+                    mySelectCommand.CommandText = sql
+                    mySelectCommand.ExecuteNonQuery()
+                End If
+            Else
+                rdr.Close()
+                Dim sLastAgentID As String = GetLastAgentID()
+                ' "0" means no agent with AgentID above zero exists, so no row is inserted.
+                If sLastAgentID <> "0" Then
+                    sql = "insert into LastCase (myKey, myValue) values ('AgentID','" & sLastAgentID & "')"
+                    mySelectCommand.CommandText = sql
+                    mySelectCommand.ExecuteNonQuery()
+                End If
             End If
-        Else
-            rdr.Close()
-            Dim sLastAgentID As String = GetLastAgentID()
-            ' "0" means no agent with AgentID above zero exists, so no row is inserted.
-            If sLastAgentID <> "0" Then
-                sql = "insert into LastCase (myKey, myValue) values ('AgentID','" & sLastAgentID & "')"
-                mySelectCommand.CommandText = sql
-                mySelectCommand.ExecuteNonQuery()
-            End If
-        End If
-        mySelectCommand = Nothing
+            mySelectCommand = Nothing
         Finally
             myConnection.Close()
         End Try
@@ -103,15 +103,15 @@ Public Class AgentClientQuote
 
         myConnection.Open()
         Try
-        mySelectCommand = New OleDbCommand(sql, myConnection)
-        NumberOfAgents = mySelectCommand.ExecuteScalar
+            mySelectCommand = New OleDbCommand(sql, myConnection)
+            NumberOfAgents = mySelectCommand.ExecuteScalar
 
-        ' Called only for its side effect of creating or repairing the AgentID row in LastCase;
-        ' its result is discarded.
-        If NumberOfAgents > 0 Then
-            GetAgentID()
-        End If
-        mySelectCommand = Nothing
+            ' Called only for its side effect of creating or repairing the AgentID row in LastCase;
+            ' its result is discarded.
+            If NumberOfAgents > 0 Then
+                GetAgentID()
+            End If
+            mySelectCommand = Nothing
         Finally
             myConnection.Close()
         End Try
@@ -132,24 +132,24 @@ Public Class AgentClientQuote
 
         myConnection.Open()
         Try
-        mySelectCommand = New OleDbCommand(sql, myConnection)
-        rdr = mySelectCommand.ExecuteReader()
-        If rdr.HasRows Then
-            rdr.Read()
-            LastAgentID = rdr("AgentID").ToString
-        Else
-            LastAgentID = CInt("0")
-        End If
+            mySelectCommand = New OleDbCommand(sql, myConnection)
+            rdr = mySelectCommand.ExecuteReader()
+            If rdr.HasRows Then
+                rdr.Read()
+                LastAgentID = rdr("AgentID").ToString
+            Else
+                LastAgentID = CInt("0")
+            End If
 
-        If IsNumeric(LastAgentID) Then
+            If IsNumeric(LastAgentID) Then
 
-            LastAgentID = Convert.ToInt32(LastAgentID)
+                LastAgentID = Convert.ToInt32(LastAgentID)
 
-        Else
-            LastAgentID = 0
-        End If
+            Else
+                LastAgentID = 0
+            End If
 
-        mySelectCommand = Nothing
+            mySelectCommand = Nothing
         Finally
             myConnection.Close()
         End Try
@@ -168,30 +168,30 @@ Public Class AgentClientQuote
         sql = "SELECT * FROM LastCase Where MyKey=?"
         myConnection.Open()
         Try
-        cmd = New OleDbCommand(sql, myConnection)
-        cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
-        rdr = cmd.ExecuteReader()
-        ' Captured before the reader closes; the reader must close before another command runs on
-        ' this connection.
-        Dim hasRows As Boolean = rdr.HasRows
-        If hasRows Then
-            sql = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
-        Else
-            sql = "Insert into LastCase (myKey,myValue) Values (?, ?)"
-        End If
-        rdr.Close()
+            cmd = New OleDbCommand(sql, myConnection)
+            cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
+            rdr = cmd.ExecuteReader()
+            ' Captured before the reader closes; the reader must close before another command runs on
+            ' this connection.
+            Dim hasRows As Boolean = rdr.HasRows
+            If hasRows Then
+                sql = "UPDATE LastCase SET MyValue = ? WHERE MyKey=?"
+            Else
+                sql = "Insert into LastCase (myKey,myValue) Values (?, ?)"
+            End If
+            rdr.Close()
 
-        cmd = New OleDbCommand(sql, myConnection)
-        ' OLE DB binds "?" placeholders by position and ignores the names, so the order of adding
-        ' must match the SQL: value then key for UPDATE, key then value for INSERT.
-        If hasRows Then
-            cmd.Parameters.AddWithValue("@MyValue", If(myValue, String.Empty))
-            cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
-        Else
-            cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
-            cmd.Parameters.AddWithValue("@MyValue", If(myValue, String.Empty))
-        End If
-        cmd.ExecuteNonQuery()
+            cmd = New OleDbCommand(sql, myConnection)
+            ' OLE DB binds "?" placeholders by position and ignores the names, so the order of adding
+            ' must match the SQL: value then key for UPDATE, key then value for INSERT.
+            If hasRows Then
+                cmd.Parameters.AddWithValue("@MyValue", If(myValue, String.Empty))
+                cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
+            Else
+                cmd.Parameters.AddWithValue("@MyKey", If(myKey, String.Empty))
+                cmd.Parameters.AddWithValue("@MyValue", If(myValue, String.Empty))
+            End If
+            cmd.ExecuteNonQuery()
         Finally
             If rdr IsNot Nothing Then rdr.Close()
             myConnection.Close()
