@@ -505,7 +505,6 @@ Partial Public Class frmInvIll
     End Sub
     Private Sub ResetXMLAdhocData(ByVal tempArrayContainer As ArrayContainerEx, ByVal orgArrayContainer As ArrayContainerEx)
         tempArrayContainer.dt = orgArrayContainer.dt.Clone()
-        tempArrayContainer.dt.Clear()
         For r As Integer = 0 To orgArrayContainer.dt.Rows.Count - 1
             Dim adr As DataRow = tempArrayContainer.dt.NewRow
             adr("Value1") = 0
