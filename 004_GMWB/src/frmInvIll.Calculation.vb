@@ -374,7 +374,7 @@ Partial Public Class frmInvIll
         If i = -1 Or i = -2 Or i = -5 Then ' Assure that calculation will be done before creating reports
 
 
-            If iscalc = True Then
+            If i = -5 And iscalc = True Then
                 Call ShowRule5Error() 'amount calc error
             End If
 
@@ -796,6 +796,7 @@ Partial Public Class frmInvIll
                 agentUDT.ControlList.Add("AgentProvince", myReader("Province"))
                 agentUDT.ControlList.Add("AgentPostalCode", myReader("PostalCode"))
             End If
+            myConn.Close()
 
         Else
             Dim AgentQuoteSave As Utilities.QuoteSave

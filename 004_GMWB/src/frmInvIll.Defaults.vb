@@ -359,10 +359,10 @@ Partial Public Class frmInvIll
             mnuDefaultOpen1.Enabled = False
         End If
         If GetdefaultYN(2) Then
-            mnuDefaultOpen1.Enabled = False
+            mnuDefaultOpen2.Enabled = False
         End If
         If GetdefaultYN(3) Then
-            mnuDefaultOpen1.Enabled = False
+            mnuDefaultOpen3.Enabled = False
         End If
     End Sub
 

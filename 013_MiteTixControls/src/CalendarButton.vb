@@ -190,6 +190,8 @@
         ' Modal with this button as owner, so the call returns only after the calendar closes.
         F1HelpObject.ShowDialog(Me)
         F1HelpObject.Focus()
+        ' Any result other than OK leaves the value untouched.
+        If F1HelpObject.DialogResult = DialogResult.OK Then ValueValue = F1HelpObject.SelectedDate
         F1HelpObject.Dispose()
     End Sub
 

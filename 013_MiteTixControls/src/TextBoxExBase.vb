@@ -176,6 +176,7 @@ Public MustInherit Class TextBoxExBase
         If e.KeyCode = Windows.Forms.Keys.F1 Then
             ' Each F1 press opens another modeless window.
             Dim f1 As New F1HelpWindow
+            f1.F1HelpMessage = F1HelpMessageValue
 
             ' The position is 10 pixels right of and below the control's top-left corner, in
             ' screen coordinates.

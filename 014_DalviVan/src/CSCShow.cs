@@ -137,6 +137,7 @@ namespace DalviVan
 				// The chart is rendered to a metafile in memory and loaded as a Bitmap, so any of
 				// the formats below can be written from a single render.
 				m_chart1.Export(FileFormat.Metafile, msRet);
+				msRet.Position = 0;
 				objBitmap = new Bitmap(msRet);
 
 				// GDI+ takes the name as it is: the callers' "\" becomes this system's separator.
@@ -374,8 +375,9 @@ namespace DalviVan
 			TitleDockable objTitle = new TitleDockable(myCSC.strChartTitle);
 			objTitle.Font = new Font(myCSC.strChartTitleFontName, Convert.ToSingle(myCSC.strChartTitleFontSize), 
 			(FontStyle)Convert.ToInt16(myCSC.strChartTitleFontStyle));
-			// Titles are added, not replaced. SetChartData and WriteInfoToCSCFile only ever use
-			// Titles[0], the first title added.
+			// The title replaces any earlier one. SetChartData and WriteInfoToCSCFile only ever use
+			// Titles[0].
+			chart1.Titles.Clear();
 			chart1.Titles.Add(objTitle);
 
 			//do the legend
@@ -416,12 +418,12 @@ namespace DalviVan
 
 			//set the series properties here
 			int intNumberSeries = myCSC.m_Series.GetLength(0);
-			// The series count is set before indexing Series[i] below, so every index up to
-			// intNumberSeries - 1 exists.
-			chart1.Data.Series = intNumberSeries;
 			if (intNumberSeries > 0) {
 				chart1.Series.Clear();
 			}
+			// The series count is set after the Clear and before indexing Series[i] below, so
+			// every index up to intNumberSeries - 1 exists.
+			chart1.Data.Series = intNumberSeries;
 			for (int i = 0; i < intNumberSeries; i++) {
 				chart1.Series[i].Gallery = DalviVan.CSCShow.GetGalaryInt(myCSC.m_Series[i].strSeriesGallery);
 				chart1.Series[i].PointLabels.Visible = Convert.ToBoolean(myCSC.m_Series[i].strSeriesPointLabels);

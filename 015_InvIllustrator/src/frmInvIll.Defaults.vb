@@ -702,11 +702,11 @@ Partial Public Class frmInvIll
 
         End If
         If Me.GetdefaultYN(2) Then
-            mnuDefaultOpen1.Enabled = False
+            mnuDefaultOpen2.Enabled = False
 
         End If
         If Me.GetdefaultYN(3) Then
-            mnuDefaultOpen1.Enabled = False
+            mnuDefaultOpen3.Enabled = False
 
         End If
     End Sub

@@ -199,6 +199,7 @@ namespace ChartFX.WinForms
     {
         readonly List<TitleDockable> items = new List<TitleDockable>();
         public void Add(TitleDockable t) { items.Add(t); }
+        public void Clear() { items.Clear(); }
         public TitleDockable this[int i] { get { return items[i]; } }
         internal int Count { get { return items.Count; } }
     }

@@ -85,6 +85,22 @@ public class ChartTests
     }
 
     [Fact]
+    public void GetInfoFromCSCFile_ASecondDefinitionReplacesTheTitle()
+    {
+        // As the editor does: open one definition, then another, then save.
+        string dir = NewFolder(), saved = Path.Combine(dir, "saved.csc");
+        Unpack("dw.dat", Path.Combine(dir, "dw.csc"));
+        Unpack("fv.dat", Path.Combine(dir, "fv.csc"));
+        var chart = new Chart();
+        CSCShow.GetInfoFromCSCFile(ref chart, Path.Combine(dir, "dw.csc"), "");
+        CSCShow.GetInfoFromCSCFile(ref chart, Path.Combine(dir, "fv.csc"), "");
+        CSCShow.WriteInfoToCSCFile(chart, saved, "");
+        var read = new CSCFile.CSCFile(saved);
+        Assert.True(read.ReadCSCFile());
+        Assert.Equal("Fund Value", read.strChartTitle);
+    }
+
+    [Fact]
     public void EditCSCFile_SaveCommandWritesTheFile()
     {
         string file = Path.Combine(NewFolder(), "edit.csc");
